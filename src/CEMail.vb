@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 Friend Class CEMail
 	
-	Private Declare Function ShellExecute Lib "shell32.dll"  Alias "ShellExecuteA"(ByVal hWnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 	
 	Public Sub OpenEmail(ByRef sEmail As Object)
 		

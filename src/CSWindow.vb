@@ -13,7 +13,6 @@ Friend Class CSWindow
 	Private Const iCB_PASTE_ERR As Integer = vbObjectError + 517
 	Private Const FORM_LOCN As String = "FormLocation"
 	
-	Private Declare Function SetWindowPos Lib "user32"(ByVal hwnd As Integer, ByVal hWndInsertAfter As Integer, ByVal X As Integer, ByVal Y As Integer, ByVal Cx As Integer, ByVal Cy As Integer, ByVal wFlags As Integer) As Integer
 	
 	Private Const HWND_TOP As Short = 0
 	Private Const HWND_TOPMOST As Short = (-1)

@@ -13,13 +13,6 @@ Module CameraData
     Private Const REG_SECT_CAMERA As String = "Camera"
     Private Const REG_KEY_CAMERA_PATH As String = "Data Path"
     'shell
-    Private Declare Ansi Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" ( _
-        ByVal hwnd As Integer, _
-        ByVal lpOperation As String, _
-        ByVal lpFile As String, _
-        ByVal lpParameters As String, _
-        ByVal lpDirectory As String, _
-        ByVal nShowCmd As Integer) As Integer
 #End Region
 #End Region
 #Region "Camera Path Finding"

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 Imports Microsoft.VisualBasic.Compatibility
 Module DataEntry
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As Integer, ByVal Wmsg As Integer, ByVal wParam As Integer, ByRef lParam As Integer) As Integer
 
     Private Const WM_USER As Integer = &H400
     ''' <summary>

@@ -267,18 +267,6 @@ Public Module INICode
 
     '09/30/2009 Removed key enum, ValteLixconts XXX_Maxi, NOT_USED as needed
 
-    '---------------------------------------------------------------------------------------
-    'Externs
-    Public Declare Function GetPrivateProfileInt Lib "kernel32" Alias "GetPrivateProfileIntA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal nDefault As Integer, ByVal lpFileName As String) As Integer
-    ''' <summary>
-    ''' The A entry points pass ANSI strings, so text outside the system code page does not survive
-    ''' a round trip through the file.
-    ''' </summary>
-    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-    ''' <summary>
-    ''' WritePrivateProfileString creates the settings file if it does not exist yet.
-    ''' </summary>
-    Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
 
     Private mszNotesFile As String
     Private Const MVNOTES_FILE = "ValteLixNotes.txt"

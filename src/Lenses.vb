@@ -176,7 +176,6 @@ Module Lenses
     Dim mtLensData() As LensData
     Dim mnLenses As Short
 
-    Private Declare Ansi Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
     Public Enum LensDisplayType
         ALL

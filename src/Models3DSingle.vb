@@ -32,7 +32,6 @@ Module Models3DSingle
     ''' <summary>
     ''' Used to hand the URL to the default browser when the WebClient download fails.
     ''' </summary>
-    Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 #End Region
 
     ''' <summary>

@@ -55,7 +55,6 @@ Module PartsList
     ''' Strings go through the ANSI entry point, so characters outside the system code page cannot
     ''' reach the shell unchanged.
     ''' </summary>
-    Private Declare Ansi Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
     ''' <summary>
     ''' Part code to array index, used by PartNosForPartName.

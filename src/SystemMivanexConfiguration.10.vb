@@ -10,18 +10,6 @@ Partial Module SystemMivanexConfiguration
 #End Region
 
 #Region "Config Interpreter - Type Values"
-    Property ConfigTypeLayout As MIVANEX_CONFIG_TYPE_LAYOUT
-    Property ConfigTypeAnalysis As MIVANEX_CONFIG_TYPE_ANALYSIS
-    ''' <summary>
-    ''' When True, nBranch 1 gets an extra anticlockwise mirror cube straight after its splitter
-    ''' cube.
-    ''' </summary>
-    Property MirrorCubeBr2LRCorrection As Boolean
-    ''' <summary>
-    ''' When True, every branch starts with a mirror cube and its adapter before the lower lens,
-    ''' entered moving left.
-    ''' </summary>
-    Property MirrorCubeLvl5Tip As Boolean
 #End Region
 #Region "Misc"
 #End Region

@@ -3,14 +3,6 @@ Imports System.Math
 
 Partial Module SystemStandardBasic
 
-    Public Property BLS_HitChkLensCaption As String ' holds a caption for lenses hit in hit detection
-    ''' <summary>
-    ''' This is a 1-based index, as Collection is. 0 means no lens; a value above the list count
-    ''' makes the range plots draw nothing.
-    ''' </summary>
-    Public Property BLS_HitChkLensInCol As Integer '       index in collection colLensInListHitChk for lens chosen by pointer click or number enter, null if not in list
-    Public Property BLS_Flag_ShowBackCurvesFromPrimaryVal As Boolean
-    Public Property BLS_Flag_ShowBackCurvesFromSecondaryVal As Boolean
 
     ' =================================================Baseline& Plot 05 Lens BLS_Flag_ShowBackLensCurves
     ' Green line from EFL/f number to EFL/minimum object size = max telescope Fno, shadow line from EFL/minimum object size to EFL/max Sno = max microscope Fno

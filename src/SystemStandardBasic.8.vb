@@ -5,9 +5,6 @@ Partial Module SystemStandardBasic
 
 #Region "Private Definitions etc."
 
-    Private Const TICK_SF_MAJOR As Single = 0.6! '60%
-    Private Const SENSOR_TEXT_OFFSET As Int32 = 10
-    Private Const MTF_AT_50PC As Single = 0.40397!
 
 #End Region
 

@@ -11,7 +11,6 @@ Module VersionCheck
     Private Const mszVersionFile As String = "valtelix_versioninfo.txt" ' file listing most current version number of mv
     Private Const mszDownloadPage As String = "http://www.lensmaker.example/request-valtelix-software.html"
 
-    Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
     Private mbFailedDownload As Boolean = False
     Private mnBytesInFile As Long = 0

@@ -6,7 +6,6 @@ Module WebEmail
 
     Private Const SW_SHOWNORMAL As Short = 1
 
-    Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
     Public Sub UrlMidabexMV()
         Dim szAddress As String

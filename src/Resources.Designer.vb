@@ -1,3 +1,4 @@
+Namespace My
 '''<summary>
 '''  A strongly-typed resource class, for looking up localized strings, etc.
 '''</summary>
@@ -2151,3 +2152,4 @@ Friend Class Resources
         End Get
     End Property
 End Class
+End Namespace

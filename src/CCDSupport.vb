@@ -383,6 +383,20 @@ L0:
         mbDuringMenuChange = False
 
     End Sub
+
+    Public Sub MenuSetup(ByVal tlbsplOpen As ToolStripSplitButton)
+        'one drop-down entry per recent file slot; MenuSync then gives each its file and shows it
+        Dim nItem As Integer
+        Dim tsItem As ToolStripMenuItem
+
+        For nItem = 1 To MAX_FILES
+            tsItem = New ToolStripMenuItem
+            ' A pick opens the file named by the entry's text (frmMain.tlbsplOpen_Click).
+            AddHandler tsItem.Click, AddressOf frmMain.tlbsplOpen_Click
+            tlbsplOpen.DropDownItems.Add(tsItem)
+        Next nItem
+
+    End Sub
 End Class
 
 

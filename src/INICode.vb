@@ -519,17 +519,17 @@ Public Module INICode
 
         ' The NIR key below is always written as true whatever gReq holds, so INIReqsRead always
         ' restores the NIR flag as set.
-        WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_STANDARD, INIBoolToIntStr(gReq.bLensFlags(Lens.LENS_FLAG_STANDARD)))
+        WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_STANDARD, INIBoolToIntStr(gReq.bLensFlags(LensFlags.enLFg_00Standard)))
         ' NIR support removed for now
         WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_NIR, INIBoolToIntStr(True))
-        WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_PRISM, INIBoolToIntStr(gReq.bLensFlags(Lens.LENS_FLAG_PRISM)))
-        WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_REDUNDANT, INIBoolToIntStr(gReq.bLensFlags(Lens.LENS_FLAG_REDUNDANT)))
-        WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_METAL, INIBoolToIntStr(gReq.bLensFlags(Lens.LENS_FLAG_METAL)))
-        WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_AZIMUTH, INIBoolToIntStr(gReq.bLensFlags(Lens.LENS_FLAG_AZIMUTH)))
+        WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_PRISM, INIBoolToIntStr(gReq.bLensFlags(LensFlags.enLFg_02Prism)))
+        WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_REDUNDANT, INIBoolToIntStr(gReq.bLensFlags(LensFlags.enLFg_03Redundant)))
+        WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_METAL, INIBoolToIntStr(gReq.bLensFlags(LensFlags.enLFg_04Metal)))
+        WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_AZIMUTH, INIBoolToIntStr(gReq.bLensFlags(LensFlags.enLFg_05Azimuth)))
         ' The Spare1 and Spare2 keys carry the camera regular and camera macro flags. INIReqsRead
         ' uses the same pairing, and both sides must change together.
-        WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_SPARE1, INIBoolToIntStr(gReq.bLensFlags(Lens.LENS_FLAG_CAMERA_REGULAR)))
-        WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_SPARE2, INIBoolToIntStr(gReq.bLensFlags(Lens.LENS_FLAG_CAMERA_MACRO)))
+        WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_SPARE1, INIBoolToIntStr(gReq.bLensFlags(LensFlags.enLFg_06spare1)))
+        WriteToINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_SPARE2, INIBoolToIntStr(gReq.bLensFlags(LensFlags.enLFg_07spare2)))
 
         'VIS: Record MagX Config -----------------------------------------------------------
         bLensMagX = Systems.AnySolutionsMagX()
@@ -688,14 +688,14 @@ Public Module INICode
             End If
 
 
-            gReq.bLensFlags(Lens.LENS_FLAG_STANDARD) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_STANDARD, INIBoolToIntStr(True)))
-            gReq.bLensFlags(Lens.LENS_FLAG_NIR) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_NIR, INIBoolToIntStr(True)))
-            gReq.bLensFlags(Lens.LENS_FLAG_PRISM) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_PRISM, INIBoolToIntStr(True)))
-            gReq.bLensFlags(Lens.LENS_FLAG_REDUNDANT) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_REDUNDANT, INIBoolToIntStr(True)))
-            gReq.bLensFlags(Lens.LENS_FLAG_METAL) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_METAL, INIBoolToIntStr(True)))
-            gReq.bLensFlags(Lens.LENS_FLAG_AZIMUTH) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_AZIMUTH, INIBoolToIntStr(True)))
-            gReq.bLensFlags(Lens.LENS_FLAG_CAMERA_REGULAR) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_SPARE1, INIBoolToIntStr(True)))
-            gReq.bLensFlags(Lens.LENS_FLAG_CAMERA_MACRO) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_SPARE2, INIBoolToIntStr(True)))
+            gReq.bLensFlags(LensFlags.enLFg_00Standard) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_STANDARD, INIBoolToIntStr(True)))
+            gReq.bLensFlags(LensFlags.enLFg_01NIR) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_NIR, INIBoolToIntStr(True)))
+            gReq.bLensFlags(LensFlags.enLFg_02Prism) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_PRISM, INIBoolToIntStr(True)))
+            gReq.bLensFlags(LensFlags.enLFg_03Redundant) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_REDUNDANT, INIBoolToIntStr(True)))
+            gReq.bLensFlags(LensFlags.enLFg_04Metal) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_METAL, INIBoolToIntStr(True)))
+            gReq.bLensFlags(LensFlags.enLFg_05Azimuth) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_AZIMUTH, INIBoolToIntStr(True)))
+            gReq.bLensFlags(LensFlags.enLFg_06spare1) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_SPARE1, INIBoolToIntStr(True)))
+            gReq.bLensFlags(LensFlags.enLFg_07spare2) = CBool(ReadFromINIString(INI_SECT_LENSFLAGS, INI_REQ_LENS_FLAG_SPARE2, INIBoolToIntStr(True)))
 
             ' A missing key makes the current Windows user the designer.
             szTmp = ReadFromINIString(INI_SECT_MISC, INI_MISC_DESIGNER, System.Environment.UserName)

@@ -4,6 +4,11 @@ Module MVFileIO
 
     Public Const CHR_PIPE As String = "|"
 
+    ' Save dialog for .SPEC files: its filter, the filter's index and the default extension.
+    Public Const IO_FILTER_SPEC As String = "Test file (*.SPEC)|*.SPEC"
+    Public Const FILE_SPEC_VERSION As Short = 1
+    Public Const FILE_SPEC_TYPE As String = "SPEC"
+
     ''' <summary>
     ''' Reads the key/value pairs written by FileSaveData until end of file, then applies them as
     ''' the current requirements.
@@ -103,7 +108,7 @@ Module MVFileIO
                     Case "MagXConfigDataEnd" : Input(nFreeFile, szDataLine) : bMagXData = False
 
                     Case "hasMivanexSolns" : Input(nFreeFile, szDataLine) : bMivanexData = True
-                    Case "MagXConfigDataEnd" : Input(nFreeFile, szDataLine) : bMivanexData = False
+                    Case "MivanexConfigDataEnd" : Input(nFreeFile, szDataLine) : bMivanexData = False
                 End Select
             End With
 

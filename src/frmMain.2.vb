@@ -23,10 +23,10 @@ Partial Friend Class frmMain
 		
 		' If another handler already holds the init state, jump to CleanUp so the box is redrawn
 		' from the stored length instead of applying the typed value.
-		If (SMGet() = enSState.enState01_Init) Then
+		If (SMGet() = STATE_CHANGING) Then
 			GoTo CleanUp
 		Else
-			Call SMSet(enSState.enState01_Init)
+			Call SMSet(STATE_CHANGING)
 		End If
 		
 		' The sign is dropped, so -30 is treated as 30. The accepted range is 1 to 250 mm
@@ -40,7 +40,7 @@ Partial Friend Class frmMain
 		If (sngCameraBodyCustLen <> sngLensBackFlangeL) Then
 			' The backup is taken only on a real change and before the setter, so an unchanged
 			' entry leaves no undo step.
-			Call BackupReqs(enBackupTypes.enCameraCustomBodyDepth)
+			Call BackupReqs(enReqType.RQ_LINOCameraBodyCustVal)
 			Call SetCameraBodyCustLenVal(sngLensBackFlangeL)
 			Call UpdateResults()
 		End If
@@ -49,7 +49,7 @@ Partial Friend Class frmMain
 		
 		Call SyncCtrlsForCustCameraBody()
 		
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 		Exit Sub
 		
 		'****************
@@ -64,7 +64,7 @@ CleanUp:
 		
 		Call SyncCtrlsForCustCameraBody()
 		
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 		
 	End Sub
 	
@@ -218,10 +218,10 @@ CleanUp:
 		Dim sNewProjDesigner As String
 		Dim sOldProjDesigner As String
 		
-		If (SMGet() = enSState.enState01_Init) Then
+		If (SMGet() = STATE_CHANGING) Then
 			Exit Sub
 		Else
-			Call SMSet(enSState.enState01_Init)
+			Call SMSet(STATE_CHANGING)
 		End If
 		sNewProjDesigner = txtProjDesigner.Text
 		sOldProjDesigner = GetProjectDesigner
@@ -230,7 +230,7 @@ CleanUp:
 			Call SetProjectDesigner(sNewProjDesigner)
 		End If
 		Call ShowProjectDesigner()
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 		
 	End Sub
 	
@@ -238,21 +238,21 @@ CleanUp:
 		Dim sNewProjNotes As String
 		Dim sOldProjNotes As String
 		
-		If (SMGet() = enSState.enState01_Init) Then
+		If (SMGet() = STATE_CHANGING) Then
 			Exit Sub
 		Else
-			Call SMSet(enSState.enState01_Init)
+			Call SMSet(STATE_CHANGING)
 		End If
 		sNewProjNotes = txtProjNotes.Text
 		sOldProjNotes = GetProjectNotes
 		' Notes changes are backed up and trigger a recalculation, like the specification entries.
 		If (sOldProjNotes <> sNewProjNotes) Then
-			Call BackupReqs(enBackupTypes.enProjNotes)
+			Call BackupReqs(enReqType.RQ_Notes)
 			Call SetProjectNotes(sNewProjNotes)
 			Call UpdateResults()
 		End If
 		Call ShowProjectNotes()
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 	End Sub
 	
 	
@@ -267,10 +267,10 @@ CleanUp:
 		End If
 		
 		' A busy state exits at once, leaving the typed text in the box unchanged.
-		If (SMGet() = enSState.enState01_Init) Then
+		If (SMGet() = STATE_CHANGING) Then
 			Exit Sub
 		Else
-			Call SMSet(enSState.enState01_Init)
+			Call SMSet(STATE_CHANGING)
 		End If
 		
 		sngCongVal = System.Math.Abs(CSng(txtSpecCongVal.Text))
@@ -280,15 +280,15 @@ CleanUp:
 		End If
 		sngOldCongVal = ReqsGetSpecCongVal
 		If (sngCongVal <> sngOldCongVal) Then
-			Call BackupReqs(enBackupTypes.enConjugateVal)
+			Call BackupReqs(enReqType.RQ_SpecCongVal)
 			Call ReqsSetSpecCongVal(sngCongVal)
 			
-			Call SliderBkup(enBackupTypes.enConjugateVal)
+			Call SliderBkup(enReqType.RQ_SpecCongVal)
 			
 			Call UpdateResults()
 		End If
 		Call ShowSpecCongVal()
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 		Exit Sub
 		
 		'****************
@@ -298,7 +298,7 @@ ErrorHandler:
 		MsgBox("Value must be more than " & VB6.Format(4, "0mm") & " and less than " & VB6.Format(100000000000.0, "0mm"))
 		Call ShowSpecCongVal()
 		
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 		
 	End Sub
 	
@@ -315,10 +315,10 @@ ErrorHandler:
 		End If
 		
 		'-------Do not respond if in the midst of processing another event-------
-		If (SMGet() = enSState.enState01_Init) Then
+		If (SMGet() = STATE_CHANGING) Then
 			GoTo CleanUp
 		Else
-			Call SMSet(enSState.enState01_Init)
+			Call SMSet(STATE_CHANGING)
 		End If
 		
 		sngNewSensSize = System.Math.Abs(CSng(txtSpecImgSizeCustHeight.Text))
@@ -334,13 +334,13 @@ ErrorHandler:
 		' Index 0 selects the height entry. The width handler uses 1.
 		sngOldSensSize = GetSpecImgSizeCustForDisplay(lSensIndex)
 		If sngOldSensSize <> sngHalfNewSensSize Then
-			Call BackupReqs(enBackupTypes.enImageSizeCustHeight)
+			Call BackupReqs(enReqType.RQ_SpecImgSizeCust)
 			Call ReqsSetSpecImgSizeCustHeight(sngHalfNewSensSize)
 			
 			Call UpdateResults()
 		End If
 		Call ShowSpecImgSizeCustHeight()
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 		Exit Sub
 		
 		'****************
@@ -350,7 +350,7 @@ ErrorHandler:
 		MsgBox("Value must be more than " & VB6.Format(0.1, "0mm") & " and less than " & VB6.Format(100, "0mm"))
 CleanUp: 
 		Call ShowSpecImgSizeCustHeight()
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 		
 	End Sub
 	
@@ -366,10 +366,10 @@ CleanUp:
 		End If
 		
 		'-------Do not respond if in the midst of processing another event-------
-		If (SMGet() = enSState.enState01_Init) Then
+		If (SMGet() = STATE_CHANGING) Then
 			GoTo CleanUp
 		Else
-			Call SMSet(enSState.enState01_Init)
+			Call SMSet(STATE_CHANGING)
 		End If
 		
 		sngNewSensSize = System.Math.Abs(CSng(txtSpecImgSizeCustWidth.Text))
@@ -383,13 +383,13 @@ CleanUp:
 		lSensIndex = 1
 		sngOldSensSize = GetSpecImgSizeCustForDisplay(lSensIndex)
 		If sngOldSensSize <> sngHalfNewSensSize Then
-			Call BackupReqs(enBackupTypes.enImageSizeCustHeight)
+			Call BackupReqs(enReqType.RQ_SpecImgSizeCust)
 			Call ReqsSetSpecImgSizeCustWidth(sngHalfNewSensSize)
 			
 			Call UpdateResults()
 		End If
 		Call ShowSpecImgSizeCustWidth()
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 		Exit Sub
 		
 		'****************
@@ -399,7 +399,7 @@ ErrorHandler:
 		MsgBox("Value must be more than " & VB6.Format(0, "0mm") & " and less than " & VB6.Format(1000, "0mm"))
 CleanUp: 
 		Call ShowSpecImgSizeCustWidth()
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 		
 	End Sub
 	
@@ -438,10 +438,10 @@ CleanUp:
 			
 			sngOldObjSize = ReqsGetSpecObjSizeVal
 			If sngOldObjSize <> sngHalfNewObjSize Then
-				Call BackupReqs(enBackupTypes.enObjectSize)
+				Call BackupReqs(enReqType.RQ_SpecObjSizeVal)
 				Call ReqsSetSpecObjSizeVal(sngHalfNewObjSize)
 				
-				Call SliderBkup(enBackupTypes.enObjectSize)
+				Call SliderBkup(enReqType.RQ_SpecObjSizeVal)
 				
 				Call UpdateResults()
 			End If
@@ -458,16 +458,16 @@ CleanUp:
 			
 			sngOldObjSize = ReqsGetSpecObjSize_Mag
 			If sngOldObjSize <> sngNewObjSize Then
-				Call BackupReqs(enBackupTypes.enmagnification)
+				Call BackupReqs(enReqType.RQ_SpecObjSize_Mag)
 				Call ReqsSetSpecObjSize_Mag(sngNewObjSize)
 				
-				Call SliderBkup(enBackupTypes.enmagnification)
+				Call SliderBkup(enReqType.RQ_SpecObjSize_Mag)
 				Call UpdateResults()
 			End If
 		End If
 		Call ShowSpecObjSizeVal()
 		
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 		Exit Sub
 		
 		'----------------
@@ -482,7 +482,7 @@ ErrorHandler:
 		End If
 		Call ShowSpecObjSizeVal()
 		
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 		
 	End Sub
 	
@@ -513,13 +513,13 @@ ErrorHandler:
 		
 		sngOldPixelSizeUM = ReqsGetSpecCircOfConf
 		If sngOldPixelSizeUM <> sngPixelSizeUM Then
-			Call BackupReqs(enBackupTypes.enCircleOfConfCustVal)
+			Call BackupReqs(enReqType.RQ_SpecCofC)
 			Call ReqsSetSpecCircOfConf(sngPixelSizeUM)
 			
 			Call UpdateResults()
 		End If
 		Call ShowSpecCofCCustom(True)
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 		Exit Sub
 		
 		
@@ -529,7 +529,7 @@ ErrorHandler:
 		System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 		MsgBox("Pixel szie must be more than " & VB6.Format(0.1, "0.0um") & " and less than " & VB6.Format(50, "0um"), MsgBoxStyle.Information, "Object size warning!")
 		Call ShowSpecCofCCustom(True)
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 		
 	End Sub
 	
@@ -652,8 +652,8 @@ ErrorHandler:
 	End Sub
 	
 	Private Sub Do02Undo()
-		Dim nTypeMainUndo As enBackupTypes
-		Dim nTypeSubUndo As enBackupTypes
+		Dim nTypeMainUndo As enReqType
+		Dim nTypeSubUndo As enReqType
 		
 		If (ReadyForUndo() = False) Then
 			Exit Sub
@@ -680,14 +680,14 @@ ErrorHandler:
 		Call SMSet(1)
 		' The backup is taken before INIReqsRead overwrites the requirements, so a recall can be
 		' undone.
-		Call BackupReqs(enBackupTypes.enInitialStartup)
+		Call BackupReqs(enReqType.RQ_ActRecall)
 		Call INIReqsRead()
 		
 		Call SyncLists()
 		Call SyncCtrls()
 		Call SyncWarnings()
 		
-		Call SliderBkup(enBackupTypes.enInitialStartup)
+		Call SliderBkup(enReqType.RQ_ActRecall)
 		
 		Call UpdateResults()
 		
@@ -698,14 +698,14 @@ ErrorHandler:
 	Private Sub Do04New()
 		Call SMSet(1)
 		' The backup is taken before ReqsDefault resets the requirements, so New can be undone.
-		Call BackupReqs(enBackupTypes.enDefault)
+		Call BackupReqs(enReqType.RQ_ActFileNew)
 		Call ReqsDefault()
 		
 		Call SyncLists()
 		Call SyncCtrls()
 		Call SyncWarnings()
 		
-		Call SliderBkup(enBackupTypes.enSetDefault)
+		Call SliderBkup(enReqType.RQ_ActFileRead)
 		
 		Call UpdateResults()
 		
@@ -733,12 +733,12 @@ ErrorHandler:
 		
 		frmTmp = Nothing
 		
-		If (SMGet() = enSState.enState01_Init) Then
+		If (SMGet() = STATE_CHANGING) Then
 			Exit Sub
 		End If
-		Call SMSet(enSState.enState01_Init)
+		Call SMSet(STATE_CHANGING)
 		
-		Call BackupReqs(enBackupTypes.enStdBasicSetup)
+		Call BackupReqs(enReqType.RQ_SpecUseSysBasic)
 		Call BLS_SetSpecsForStandardLenses()
 		
 		Call SyncLists()
@@ -746,11 +746,11 @@ ErrorHandler:
 		Call SyncWarnings()
 		
 		'Need to re-evaluate slider list.
-		Call SliderBkup(enBackupTypes.enSetDefault)
+		Call SliderBkup(enReqType.RQ_ActFileRead)
 		
 		Call UpdateResults()
 		
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 	End Sub
 	
 	Private Sub Standard_SetupSingleLens()
@@ -781,12 +781,12 @@ ErrorHandler:
 			Exit Sub
 		End If
 		
-		If (SMGet() = enSState.enState01_Init) Then
+		If (SMGet() = STATE_CHANGING) Then
 			Exit Sub
 		End If
-		Call SMSet(enSState.enState01_Init)
+		Call SMSet(STATE_CHANGING)
 		
-		Call BackupReqs(enBackupTypes.enStdSingleSetup)
+		Call BackupReqs(enReqType.RQ_SpecUseSysStandard)
 		Call SLS_SetSpecsForStandardLenses()
 		
 		Call SyncLists()
@@ -794,11 +794,11 @@ ErrorHandler:
 		Call SyncWarnings()
 		
 		'Need to re-evaluate slider list.
-		Call SliderBkup(enBackupTypes.enSetDefault)
+		Call SliderBkup(enReqType.RQ_ActFileRead)
 		
 		Call UpdateResults()
 		
-		Call SMSet(enSState.enState00_Idle)
+		Call SMSet(STATE_GROUND)
 	End Sub
 	
 	Private Sub Do04Open()
@@ -831,7 +831,7 @@ ErrorHandler:
 		
 		Call SMSet(1)
 		' The backup is taken before the file is read, so opening a file can be undone.
-		Call BackupReqs(enBackupTypes.enSetDefault)
+		Call BackupReqs(enReqType.RQ_ActFileRead)
 		
 		'Add full path to file
 		sFileTitle = Trim(sFileTitle)
@@ -851,7 +851,7 @@ ErrorHandler:
 		Call SyncMenus()
 		Call SyncWarnings()
 		
-		Call SliderBkup(enBackupTypes.enSetDefault)
+		Call SliderBkup(enReqType.RQ_ActFileRead)
 		
 		Call UpdateResults()
 		

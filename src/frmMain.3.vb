@@ -81,7 +81,7 @@ Partial Friend Class frmMain
         szTitle = "Save specifications/options to disk for re-use"
         szDirectory = tApp.Path & "UserData"
 
-        If Not FileSave(IO_FILTER_SPEC, nSpecType, sFileType, szTitle, szDirectory, szFileName) Then Exit Sub
+        If Not mcCMD.FileSave(IO_FILTER_SPEC, nSpecType, sFileType, szTitle, szDirectory, szFileName) Then Exit Sub
 
         szFileName = Trim(szFileName)
         On Error Resume Next
@@ -664,9 +664,9 @@ notuse:
 
         ' Other configuration types leave the current tooltip unchanged.
         Select Case ReqsGetSpecCongType()
-            Case SpecCongJobs.enSC_00FreeWD
+            Case SpecCong.enSC_FrontWD
                 ToolTip1.SetToolTip(txtSpecCongVal, "Enter free working" & vbNewLine & " distance in mm")
-            Case SpecCongJobs.enSC_01TotalWD
+            Case SpecCong.enSC_TotalWD
                 ToolTip1.SetToolTip(txtSpecCongVal, "Enter total working distance in mm")
         End Select
 

@@ -16,11 +16,11 @@ Partial Friend Class frmMain
 
         ' Changing a control from code fires this event again. This state check stops those nested
         ' runs from recording a second undo step or recalculating in the middle of a change.
-        If SMGet() = SM_CHANGING_SPECIFICATIONS Then Exit Sub
-        SMSet(SM_CHANGING_SPECIFICATIONS)
+        If SMGet() = STATE_CHANGING Then Exit Sub
+        SMSet(STATE_CHANGING)
         ' Backup is taken before the requirement is written, so undo returns the value that was
         ' showing before this selection.
-        Undo.BackupReqs(enUE_RQ_ObjSizeUnits)
+        Undo.BackupReqs(enReqType.RQ_SpecObjSizeDim)
 
         With cmbSpecObjSizeDim
             ' The stored value is the item's ItemData, not its position, so the list can be
@@ -34,16 +34,16 @@ Partial Friend Class frmMain
         ' The state is cleared only after UpdateResults, so controls refreshed during the
         ' recalculation do not re-enter these handlers.
         UpdateResults()
-        SMSet(SM_CLR)
+        SMSet(STATE_GROUND)
 
     End Sub
 
     'Event change - Object Type
     Private Sub cmbSpecObjType_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbSpecObjType.SelectedIndexChanged
 
-        If SMGet() = SM_CHANGING_SPECIFICATIONS Then Exit Sub
-        SMSet(SM_CHANGING_SPECIFICATIONS)
-        Undo.BackupReqs(enUE_SpecObjType)
+        If SMGet() = STATE_CHANGING Then Exit Sub
+        SMSet(STATE_CHANGING)
+        Undo.BackupReqs(enReqType.RQ_SpecObjType)
 
         With cmbSpecObjType
             ReqsSetSpecObjType(VB6.GetItemData(cmbSpecObjType, .SelectedIndex))
@@ -51,12 +51,12 @@ Partial Friend Class frmMain
 
         ' The slider copy is refreshed after the new object type is stored, so later slider moves
         ' start from this type.
-        SliderBkup(enUE_SpecObjType)
+        SliderBkup(enReqType.RQ_SpecObjType)
 
         ShowSpecObjSizeVal()
 
         UpdateResults()
-        SMSet(SM_CLR)
+        SMSet(STATE_GROUND)
 
     End Sub
 
@@ -78,8 +78,8 @@ Partial Friend Class frmMain
 
         ' The state is set before anything else so that control events raised by SyncLists and
         ' SyncCtrls are skipped and the whole reset is one undo step.
-        SMSet(SM_CHANGING_SPECIFICATIONS)
-        Undo.BackupReqs(enUE_ResetDefaults)
+        SMSet(STATE_CHANGING)
+        Undo.BackupReqs(enReqType.RQ_ActDefault)
 
         ReqsDefault()
         ' Lists are synced before controls, then results are recalculated from the restored
@@ -88,7 +88,7 @@ Partial Friend Class frmMain
         SyncCtrls()
         UpdateResults()
 
-        SMSet(SM_CLR)
+        SMSet(STATE_GROUND)
 
     End Sub
 
@@ -130,7 +130,7 @@ Partial Friend Class frmMain
 
         Dim theApp As New CSApplication
         ' The first undo point holds the requirements as they stand after Old_Main.
-        Undo.BackupReqs(enUE_Any)
+        Undo.BackupReqs(enReqType.RQ_ProgStart)
         theApp.FormPosnGet(Me)
 
         INIShowHideRead(mbShowColType)
@@ -149,7 +149,7 @@ Partial Friend Class frmMain
         Me.Text = theApp.FormCaption
         ' Guards every SelectedIndexChanged handler while the lists and controls below are filled,
         ' so start-up records no undo steps and skips per-control recalculation.
-        SMSet(SM_CHANGING_SPECIFICATIONS)
+        SMSet(STATE_CHANGING)
         SetupNoCAWarning()
         FillLists()
         SystemDisplayHeaders(grdResNET)
@@ -161,7 +161,7 @@ Partial Friend Class frmMain
         Me.lblResOptMagScale.Text = MagnificationTextWarnAll()
         ' The slider copy is taken after the controls are synced, so it matches what the user
         ' sees.
-        SliderBkup(enUE_Any)      'Make a copy of the requirements specs, incase the user changes a slider
+        SliderBkup(enReqType.RQ_ProgStart)      'Make a copy of the requirements specs, incase the user changes a slider
 
         CostGridSetup(grdCostsNET)
 
@@ -200,7 +200,7 @@ Partial Friend Class frmMain
         ' The flag is cleared before the state, so a resize after this point never repeats the
         ' camera shift.
         mbDuringLoad = False
-        SMSet(SM_CLR)
+        SMSet(STATE_GROUND)
 
         Me.TopMost = True
         Me.tmrOnTop.Enabled = True
@@ -476,7 +476,7 @@ Partial Friend Class frmMain
         If e.RowIndex > -1 Then
 
             'Get the selected system index
-            mnSelectedSys = e.RowIndex - SYS_DISPLAY_ROW_0 + 1
+            mnSelectedSys = e.RowIndex - EXTR_ROWS + 1
 
             With grdResNET
 
@@ -504,7 +504,7 @@ Partial Friend Class frmMain
         If e.RowIndex > -1 Then
 
             'Get the selected system index
-            mnSelectedSys = e.RowIndex - SYS_DISPLAY_ROW_0 + 1
+            mnSelectedSys = e.RowIndex - EXTR_ROWS + 1
 
             With grdResNET
 
@@ -530,7 +530,7 @@ Partial Friend Class frmMain
         If e.Button <> Windows.Forms.MouseButtons.Right Then Exit Sub
         If e.RowIndex < 0 Then Exit Sub
 
-        Dim nRow As Integer = e.RowIndex - SYS_DISPLAY_ROW_0 + 1
+        Dim nRow As Integer = e.RowIndex - EXTR_ROWS + 1
         ' The configurator opens only when the right-clicked row is already the selected system.
         ' Lens families other than MagX and Mivanex are ignored.
         If mnSelectedSys = nRow Then
@@ -633,10 +633,10 @@ Partial Friend Class frmMain
 
     Private Sub lstLINOCameraAdapter_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lstLINOCameraAdapter.SelectedIndexChanged
 
-        If SMGet() = SM_CHANGING_SPECIFICATIONS Then Exit Sub
-        SMSet(SM_CHANGING_SPECIFICATIONS)
+        If SMGet() = STATE_CHANGING Then Exit Sub
+        SMSet(STATE_CHANGING)
         'UNDO:
-        Undo.BackupReqs(enUE_MIDABEXCameraAdapIndex)
+        Undo.BackupReqs(enReqType.RQ_LINOCameraAdapter)
 
         'Bond camera/adapter costs do not update until they leave this cost:
         Dim lDisplayOrderIndex As Integer = CInt(Me.lstLINOCameraAdapter.SelectedIndex)
@@ -660,7 +660,7 @@ Partial Friend Class frmMain
 
         'UPDATE the sheet:
         UpdateResults()
-        SMSet(SM_CLR)
+        SMSet(STATE_GROUND)
 
     End Sub
 
@@ -675,11 +675,11 @@ Partial Friend Class frmMain
         ' A cancelled dialog returns before the state is touched, so no undo step is recorded.
         If Not frmAfocalLimits.Display(getResTheoryMag(), getResTheoryFWD()) Then Exit Sub
 
-        If SMGet() = SM_CHANGING_SPECIFICATIONS Then Exit Sub
+        If SMGet() = STATE_CHANGING Then Exit Sub
 
-        SMSet(SM_CHANGING_SPECIFICATIONS)
+        SMSet(STATE_CHANGING)
         ' Backup comes before LimValuesTempApply, so undo restores the previous plot limits.
-        Undo.BackupReqs(enUE_PlotLimits_Afocal)
+        Undo.BackupReqs(enReqType.RQ_ResOptNosSolnsMivanex)
 
         'Ask form if OK to apply new specs:
         PlotMagFWDAfocal.LimValuesTempApply()
@@ -687,7 +687,7 @@ Partial Friend Class frmMain
         SyncWarnings()
 
         UpdateResults()
-        SMSet(SM_CLR)
+        SMSet(STATE_GROUND)
 
     End Sub
 
@@ -710,10 +710,10 @@ Partial Friend Class frmMain
             Exit Sub
         End If
 
-        If SMGet() = SM_CHANGING_SPECIFICATIONS Then Exit Sub
+        If SMGet() = STATE_CHANGING Then Exit Sub
 
-        SMSet(SM_CHANGING_SPECIFICATIONS)
-        Undo.BackupReqs(enUE_MagXSensor)
+        SMSet(STATE_CHANGING)
+        Undo.BackupReqs(enReqType.RQ_SpecUseSysMagX)
 
         SetSpecsForMagX(xNew, yNew)
 
@@ -721,10 +721,10 @@ Partial Friend Class frmMain
         SyncCtrls()
         SyncWarnings()
 
-        SliderBkup(enUE_MagXSys)
+        SliderBkup(enReqType.RQ_ActFileRead)
 
         UpdateResults()
-        SMSet(SM_CLR)
+        SMSet(STATE_GROUND)
 
     End Sub
 
@@ -761,10 +761,10 @@ Partial Friend Class frmMain
             Exit Sub
         End If
 
-        If SMGet() = SM_CHANGING_SPECIFICATIONS Then Exit Sub
+        If SMGet() = STATE_CHANGING Then Exit Sub
 
-        SMSet(SM_CHANGING_SPECIFICATIONS)
-        Undo.BackupReqs(enUE_MivanexSolnCamAd)
+        SMSet(STATE_CHANGING)
+        Undo.BackupReqs(enReqType.RQ_SpecUseSysMivanex)
 
         SystemMivanex.SetSpecsForMivanex(nSolnIndex)
 
@@ -772,10 +772,10 @@ Partial Friend Class frmMain
         SyncCtrls()
         SyncWarnings()
 
-        SliderBkup(enUE_MagXSys)
+        SliderBkup(enReqType.RQ_ActFileRead)
 
         UpdateResults()
-        SMSet(SM_CLR)
+        SMSet(STATE_GROUND)
 
     End Sub
 
@@ -1085,8 +1085,8 @@ Partial Friend Class frmMain
 
     Private Sub tlbbuViewPDF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tlbbuViewPDF.Click
 
-        If SMGet() = SM_CHANGING_SPECIFICATIONS Then Exit Sub
-        SMSet(SM_CHANGING_SPECIFICATIONS)
+        If SMGet() = STATE_CHANGING Then Exit Sub
+        SMSet(STATE_CHANGING)
 
         ' The first request turns preview on and ticks chkPDFPreview while the state is set, so
         ' handlers that check the state skip the change.
@@ -1098,7 +1098,7 @@ Partial Friend Class frmMain
             Me.CurrSysPDFPreviewDisplay()
         End If
 
-        SMSet(SM_CLR)
+        SMSet(STATE_GROUND)
 
     End Sub
 

@@ -37,18 +37,18 @@ Partial Class frmMain
         Dim nCamDataIndex As Integer
 
         ' A false return from the camera dialog leaves everything unchanged. This is tested before
-        ' the state guard, so the dialog still opens during SM_NOMODE_1 but its result is then
+        ' the state guard, so the dialog still opens during STATE_CHANGING but its result is then
         ' dropped.
         If (Not frmCamera.Display(nCamDataIndex)) Then Exit Sub
 
-        If (StateMachine.SMGet = SM_NOMODE_1) Then Exit Sub
+        If (StateMachine.SMGet = STATE_CHANGING) Then Exit Sub
 
-        ' SM_NOMODE_1 makes the guarded handlers exit early, so control events raised by
-        ' SyncLists/SyncCtrls below do not re-enter and log extra undo steps. SM_VISIBLE_0 is set
+        ' STATE_CHANGING makes the guarded handlers exit early, so control events raised by
+        ' SyncLists/SyncCtrls below do not re-enter and log extra undo steps. STATE_GROUND is set
         ' again at the end.
-        StateMachine.SMSet(SM_NOMODE_1)
+        StateMachine.SMSet(STATE_CHANGING)
         ' The undo snapshot must be taken before the requirements change.
-        Undo.BackupReqs(UETYPE_CAMERA_14)
+        Undo.BackupReqs(enReqType.RQ_SpecUseCameraData)
         ' Index 0 turns camera-data options off. Any other index also applies that list entry.
         If (nCamDataIndex = 0) Then
             ReqsSetCD_ActivateCameraDataOptions(False)
@@ -63,7 +63,7 @@ Partial Class frmMain
         SyncCtrls()
         UpdateResults()
 
-        StateMachine.SMSet(SM_VISIBLE_0)
+        StateMachine.SMSet(STATE_GROUND)
     End Sub
 
     Private Sub TabPage1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabPage1.Click
@@ -80,7 +80,7 @@ Partial Class frmMain
         Dim nVal As Single
         Dim nRefVal As Single
 
-        If (StateMachine.SMGet = SM_NOMODE_1) Then Exit Sub
+        If (StateMachine.SMGet = STATE_CHANGING) Then Exit Sub
 
         nRefVal = msSpecObjSizeRefVal(ReqsGetSpecObjType())
 
@@ -107,9 +107,9 @@ Partial Class frmMain
         Dim sCurr As Single
         Dim nRefVal As Single
 
-        If (StateMachine.SMGet = SM_NOMODE_1) Then Exit Sub
+        If (StateMachine.SMGet = STATE_CHANGING) Then Exit Sub
 
-        StateMachine.SMSet(SM_NOMODE_1)
+        StateMachine.SMSet(STATE_CHANGING)
 
         nRefVal = msSpecObjSizeRefVal(ReqsGetSpecObjType())
         ' Same 5%-per-tick mapping as in Scroll. The result is stored as a half-height for type 0
@@ -127,17 +127,17 @@ Partial Class frmMain
             If (ReqsGetSpecObjType() = 0) Then
                 ' BackupReqs runs before the new value is set and SliderBkup after, with the same
                 ' undo type, so each slider change gets an undo step.
-                Undo.BackupReqs(UETYPE_OBJ_SIZE_ANGL_8)
+                Undo.BackupReqs(enReqType.RQ_SpecObjSizeVal_bySlider)
 
                 ReqsSetSpecObjSizeVal(sNew)
 
-                SliderBkup(UETYPE_OBJ_SIZE_ANGL_8)
+                SliderBkup(enReqType.RQ_SpecObjSizeVal_bySlider)
             Else
-                Undo.BackupReqs(UETYPE_OBJ_SIZE_MAG_10)
+                Undo.BackupReqs(enReqType.RQ_SpecObjSize_Mag_bySlider)
 
                 ReqsSetSpecObjSize_Mag(sNew)
 
-                SliderBkup(UETYPE_OBJ_SIZE_MAG_10)
+                SliderBkup(enReqType.RQ_SpecObjSize_Mag_bySlider)
             End If
 
             UpdateResults()
@@ -146,13 +146,13 @@ Partial Class frmMain
         ' Runs even when nothing changed, so the text box is reset to the stored value.
         ShowSpecObjSizeVal()
 
-        StateMachine.SMSet(SM_VISIBLE_0)
+        StateMachine.SMSet(STATE_GROUND)
     End Sub
 
     Private Sub tbarSpecCongVal_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbarSpecCongVal.Scroll
         Dim sVal As Single = 0
 
-        If (StateMachine.SMGet = SM_NOMODE_1) Then Exit Sub
+        If (StateMachine.SMGet = STATE_CHANGING) Then Exit Sub
 
         ' 5% of msSpecCongRefVal per tick. Example: base 2.0 mm, tick 5 gives 2.5 mm.
         sVal = msSpecCongRefVal + tbarSpecCongVal.Value * 0.05 * msSpecCongRefVal
@@ -163,29 +163,32 @@ Partial Class frmMain
         Dim sNew As Single
         Dim sCurr As Single
 
-        If (StateMachine.SMGet = SM_NOMODE_1) Then Exit Sub
+        If (StateMachine.SMGet = STATE_CHANGING) Then Exit Sub
 
-        StateMachine.SMSet(SM_NOMODE_1)
+        StateMachine.SMSet(STATE_CHANGING)
 
         sNew = msSpecCongRefVal + tbarSpecCongVal.Value * 0.05 * msSpecCongRefVal
         sCurr = ReqsGetSpecCongVal()
 
         If (sNew <> sCurr) Then
-            Undo.BackupReqs(UETYPE_ELLIPT_ANGLE_4)
+            Undo.BackupReqs(enReqType.RQ_SpecCongVal_bySlider)
 
             ReqsSetSpecCongVal(sNew)
 
-            SliderBkup(UETYPE_ELLIPT_ANGLE_4)
+            SliderBkup(enReqType.RQ_SpecCongVal_bySlider)
 
             UpdateResults()
         End If
         ShowSpecCongVal()
 
-        StateMachine.SMSet(SM_VISIBLE_0)
+        StateMachine.SMSet(STATE_GROUND)
     End Sub
 
     Private Sub pctMIDABEX_CBDMsg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pctMIDABEX_CBDMsg.Click
-
+        ' The warning asks for a positive camera body depth: bring the Specifications tab forward
+        ' and put the cursor in its custom camera body depth box.
+        tabSetupNET.SelectedTab = TabPage1
+        txtLINOCameraBodyCustVal.Focus()
     End Sub
 
     Private Sub grdCostsNET_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdCostsNET.CellClick
@@ -379,9 +382,9 @@ Partial Class frmMain
     End Sub
 
     Private Sub chkPDFPreview_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkPDFPreview.CheckedChanged
-        If (StateMachine.SMGet = SM_NOMODE_1) Then Exit Sub
+        If (StateMachine.SMGet = STATE_CHANGING) Then Exit Sub
 
-        StateMachine.SMSet(SM_NOMODE_1)
+        StateMachine.SMSet(STATE_CHANGING)
 
         If (chkPDFPreview.Checked) Then
             mbShowPreview = True
@@ -397,7 +400,7 @@ Partial Class frmMain
             Call CurrSysPDFPreviewClear()
         End If
 
-        StateMachine.SMSet(SM_VISIBLE_0)
+        StateMachine.SMSet(STATE_GROUND)
     End Sub
 
     Private Sub CurrSysPDFPreviewDisplay()
@@ -454,7 +457,7 @@ Partial Class frmMain
 
     Public Sub PreviewClosed()
         ' Unchecking raises chkPDFPreview_CheckedChanged unless the state machine is in
-        ' SM_NOMODE_1. That handler runs CurrSysPDFPreviewClear while mchildFrmPreviewPDF is still
+        ' STATE_CHANGING. That handler runs CurrSysPDFPreviewClear while mchildFrmPreviewPDF is still
         ' set, so the reference is only cleared afterwards.
         chkPDFPreview.Checked = False
         mbShowPreview = False

@@ -218,4 +218,6 @@ Partial Class frmMain
 	Private Const PIC_FOR_PRINT_WDTH As Short = 825
 	Private mnVideoState As Short = 0
 	Private Const DEMO_MODE_KEY As Integer = 113
+	' Lens family for a preview with no selected system: no family, so no family brochure.
+	Private Const PDF_UNKNOWN_FAMILY_NEG_1 As Short = -1
 End Class

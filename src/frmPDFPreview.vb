@@ -114,7 +114,7 @@ Public Class frmPDFPreview
     End Sub
 
     Private Sub FormPosnGet()
-        Dim CSWindow1 As New Intense.Classes.CSWindow
+        Dim CSWindow1 As New CSWindow
         Dim darrPosn() As String
         Dim nLeft As Integer
         Dim nTop As Integer
@@ -186,7 +186,7 @@ Public Class frmPDFPreview
     End Sub
 
     Private Sub frmPDFPreview_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        Dim CSApplication1 As New Intense.Classes.CSApplication
+        Dim CSApplication1 As New CSApplication
 
         FormPosnSet()
         ' The owner is notified by form name; a parent whose name is not listed here is not told

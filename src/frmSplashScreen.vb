@@ -8,7 +8,7 @@ Imports VB = Microsoft.VisualBasic
 Partial Public NotInheritable Class frmSplashScreen
 
     Private Sub frmSplashScreen_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Dim CSApplication1 As New Intense.Classes.CSApplication
+        Dim CSApplication1 As New CSApplication
 
         Dim szVersion As String = ""
 

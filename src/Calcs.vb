@@ -21,9 +21,9 @@ Module Calcs
     Public Function CalcResTheory(ByRef tReq As Reqs, ByRef tLens As LensData) As Results
         CalcResTheory = New Results
         Select Case tReq.nSpecCongType
-            Case enSCT_specs_l_h_hd
+            Case SpecCong.enSC_FrontWD
                 CalcResTheory = CalcRes_l_h_hd_theory(tReq, tLens)
-            Case enSCT_specs_totalWD
+            Case SpecCong.enSC_TotalWD
                 CalcResTheory = CalcResTotalWDtheory(tReq, tLens)
         End Select
 
@@ -47,16 +47,16 @@ Module Calcs
             CalcResActual = CalcRes_afocal(tReq, tLens)
         Else
             Select Case tReq.nSpecCongType
-                Case enSCT_specs_l_h_hd
+                Case SpecCong.enSC_FrontWD
                     'ActualOptVary h_hd or vary_l or vary_T same here as spec not used
                     Select Case tReq.nResOptVary
-                        Case enROvary_l_h_hd
+                        Case ResOptVary.enRO_vary_h
                             CalcResActual = CalcRes_h_hd(tReq, tLens)
-                        ' For enROvary_l and enROvary_none the blank Results from above is kept.
-                        Case enROvary_l
-                        Case enROvary_none
+                        ' For enRO_vary_l and enRO_vary_hd the blank Results from above is kept.
+                        Case ResOptVary.enRO_vary_l
+                        Case ResOptVary.enRO_vary_hd
                     End Select
-                Case enSCT_specs_totalWD
+                Case SpecCong.enSC_TotalWD
                     CalcResActual = CalcRes_h_hd(tReq, tLens)
             End Select
         End If
@@ -234,7 +234,7 @@ Module Calcs
         sSensorMax = tSysToEval.sHdSensorMax
 
         'focus error roomier for macro lens models to reduce overlap
-        If (tSysToEval.tLens.n_LensFamily = LensFamilyNames.enFamMacroStd) Then
+        If (tSysToEval.tLens.n_LensFamily = CyneTiaLensType.enLT_CCDMacroFixed) Then
             sSensorMin = sSensorMin * 0.99F
             sSensorMax = sSensorMax * 1.01F
         End If
@@ -282,7 +282,7 @@ Module Calcs
         CalcRes_l_h_hd_theory.sImgDia = Requirements.ReqsGetSpecSizeImgVal
 
         'to start: sObjSize can be other than spec
-        If (nObjType = Requirements.enSOT_ObjectSize) Then
+        If (nObjType = SpecObjType.enSOT_size) Then
             CalcRes_l_h_hd_theory.sObjDia = Requirements.ReqsGetSpecObjSizeVal
             CalcRes_l_h_hd_theory.sMag = -CalcRes_l_h_hd_theory.sImgDia / CalcRes_l_h_hd_theory.sObjDia
         Else
@@ -353,7 +353,7 @@ Err_CalcRes:
         CalcRes_h_hd.sImgDia = Requirements.ReqsGetSpecSizeImgVal
 
         'to start: sObjSize can be other than spec
-        If (nObjType = Requirements.enSOT_ObjectSize) Then
+        If (nObjType = SpecObjType.enSOT_size) Then
             CalcRes_h_hd.sObjDia = Requirements.ReqsGetSpecObjSizeVal
             CalcRes_h_hd.sMag = -CalcRes_h_hd.sImgDia / CalcRes_h_hd.sObjDia
         Else                'mag
@@ -412,7 +412,7 @@ Err_CalcRes:
 
         'target vals
         CalcResTotalWDtheory.sImgDia = Requirements.ReqsGetSpecSizeImgVal
-        If (nObjType = Requirements.enSOT_ObjectSize) Then
+        If (nObjType = SpecObjType.enSOT_size) Then
             CalcResTotalWDtheory.sObjDia = Requirements.ReqsGetSpecObjSizeVal
             CalcResTotalWDtheory.sMag = -CalcResTotalWDtheory.sImgDia / CalcResTotalWDtheory.sObjDia
         Else                'mag

@@ -164,14 +164,14 @@ Friend Class Camera
     End Function
 
     ''' <summary>
-    ''' A dimension type not listed here leaves the result at 0. DIM_SENSDIA returns the half
+    ''' A dimension type not listed here leaves the result at 0. enSOS_dia returns the half
     ''' diagonal.
     ''' </summary>
     Friend Function ImageDimHalf(ByVal nDimType As ValteLixConsts.SpecObjSizeDim) As Single
         Select Case nDimType
-            Case ValteLixConsts.SpecObjSizeDim.DIM_OBJHALFH : ImageDimHalf = SensorHalfHeight
-            Case ValteLixConsts.SpecObjSizeDim.DIM_OBJHALFW : ImageDimHalf = SensorHalfWidth
-            Case ValteLixConsts.SpecObjSizeDim.DIM_SENSDIA : ImageDimHalf = SensorHalfDia
+            Case ValteLixConsts.SpecObjSizeDim.enSOS_height : ImageDimHalf = SensorHalfHeight
+            Case ValteLixConsts.SpecObjSizeDim.enSOS_width : ImageDimHalf = SensorHalfWidth
+            Case ValteLixConsts.SpecObjSizeDim.enSOS_dia : ImageDimHalf = SensorHalfDia
         End Select
     End Function
 

@@ -300,10 +300,10 @@ Module Customisation
             CustCanUseFocusType = True
             Exit Function
         Else
-            ' InvalidType and DIY always return true whatever the file says. A value not listed
+            ' NotNeeded and DIY always return true whatever the file says. A value not listed
             ' here returns false.
             Select Case nFocusType
-                Case ValteLixConsts.CyneTiaFocusType.enFT_InvalidType
+                Case ValteLixConsts.CyneTiaFocusType.enFT_NotNeeded
                     CustCanUseFocusType = True
                 Case ValteLixConsts.CyneTiaFocusType.enFT_ModularFocus, ValteLixConsts.CyneTiaFocusType.enFT_SmartFocus, _
                     ValteLixConsts.CyneTiaFocusType.enFT_FocusAdapter, ValteLixConsts.CyneTiaFocusType.enFT_FocusUnit, _

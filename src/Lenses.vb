@@ -61,7 +61,7 @@ Module Lenses
 
 
     ''' <summary>
-    ''' The arrays stay Nothing until InitialiseSpecials, which runs only for enLT_Special
+    ''' The arrays stay Nothing until InitialiseSpecials, which runs only for enLT_Specials
     ''' lenses.
     ''' </summary>
     Public Structure LensDataSpecial
@@ -1153,8 +1153,8 @@ set_fail:
         tLensData.bAfocal = False
         tLensData.tSpecial.bCustomCAA = False
         Select Case tLensData.n_LensFamily
-            Case ValteLixConsts.CyneTiaLensType.enLT_Special
-                ' Only enLT_Special lenses get the tSpecial arrays. For every other family
+            Case ValteLixConsts.CyneTiaLensType.enLT_Specials
+                ' Only enLT_Specials lenses get the tSpecial arrays. For every other family
                 ' they stay Nothing.
                 InitialiseSpecials(tLensData)
 
@@ -1370,10 +1370,10 @@ set_fail:
         Dim szPart2 As String
         Dim szSector As String
 
-        ' enLT_Special, enLT_MAGX and enLT_Mivanex return True before any name or part number
+        ' enLT_Specials, enLT_MAGX and enLT_Mivanex return True before any name or part number
         ' test.
         Select Case nLensFamily
-            Case ValteLixConsts.CyneTiaLensType.enLT_Special, ValteLixConsts.CyneTiaLensType.enLT_MAGX
+            Case ValteLixConsts.CyneTiaLensType.enLT_Specials, ValteLixConsts.CyneTiaLensType.enLT_MAGX
                 Return True ' OK
             Case ValteLixConsts.CyneTiaLensType.enLT_Mivanex
                 Return True ' OK
@@ -1521,14 +1521,14 @@ invalid_lens:
 
         With tLensData
             Select Case .n_LensFamily
-                ' These families get no range whatever their MOD. enLT_Special gets one only
+                ' These families get no range whatever their MOD. enLT_Specials gets one only
                 ' when sMOD is non-zero, and then falls through to the calculation below.
                 Case ValteLixConsts.CyneTiaLensType.enLT_POA_MODULE_3D_InspecL_1_5xZoom,
                      ValteLixConsts.CyneTiaLensType.enLT_Azimuth,
                      ValteLixConsts.CyneTiaLensType.enLT_MAGX
                     .sHdRange = 0
                     Return
-                Case ValteLixConsts.CyneTiaLensType.enLT_Special
+                Case ValteLixConsts.CyneTiaLensType.enLT_Specials
                     If .sMOD = 0 Then
                         .sHdRange = 0
                         Return

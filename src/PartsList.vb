@@ -112,9 +112,9 @@ Module PartsList
         Try
             With mtPartList(nPartNos)
                 Select Case Models3DSingle.ModelType3D
-                    Case Models3DSingle.MODEL_TYPES.enMT_STEP
+                    Case Models3DSingle.Model3DType.enM3D_Step
                         Return .sz3DModelStep
-                    Case Models3DSingle.MODEL_TYPES.enMT_PARASOLID
+                    Case Models3DSingle.Model3DType.enM3D_Parasolid
                         Return .sz3DModelPara
                     Case Else
                         Return ""
@@ -135,9 +135,9 @@ Module PartsList
         Try
             With mtPartList(nPartNos)
                 Select Case Models3DSingle.ModelType3DMagX
-                    Case Models3DSingle.MODEL_TYPES.enMT_STEP
+                    Case Models3DSingle.Model3DType.enM3D_Step
                         Return .sz3DModelStep
-                    Case Models3DSingle.MODEL_TYPES.enMT_PARASOLID
+                    Case Models3DSingle.Model3DType.enM3D_Parasolid
                         Return .sz3DModelPara
                     Case Else
                         Return ""

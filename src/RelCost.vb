@@ -494,6 +494,27 @@ NoFile:
         szDesc = ""
     End Sub
 
+    ''' <summary>
+    ''' Adds a grid row's model to mt3DModels, the list the download dialog offers, once per model
+    ''' file: mcol3DModels keys the files already listed by name. A row without a model adds
+    ''' nothing. mt3DModels starts as one empty element, which the first model fills. szFile is the
+    ''' name kept in the row's Tag, so Model3DGetStandardSingle finds it from the clicked cell.
+    ''' </summary>
+    Private Sub Model3DInfoToDict(ByVal szPartNos As String, ByVal szDesc As String, ByVal sz3DModel As String)
+        Dim nItem As Integer
+
+        sz3DModel = Trim(sz3DModel)
+        If sz3DModel = "" Then Exit Sub
+        If mcol3DModels.Contains(sz3DModel) Then Exit Sub
+
+        nItem = mcol3DModels.Count
+        If nItem > 0 Then
+            ReDim Preserve mt3DModels(nItem)
+        End If
+        mt3DModels(nItem) = New Models3DMultiple.Model3DInfo(szPartNos, szDesc, sz3DModel, "")
+        mcol3DModels.Add(nItem, sz3DModel)
+    End Sub
+
     Public Function Model3DGetStandardAll() As Models3DMultiple.Model3DInfo()
         Model3DGetStandardAll = mt3DModels
     End Function

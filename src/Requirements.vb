@@ -61,7 +61,7 @@ Module Requirements
 	End Structure
 
 	''' <summary>
-	''' Rows are read by SensorSizeType value and columns by SpecObjSizeDim value. Row 0 is never
+	''' Rows are read by SpecImgSize value and columns by SpecObjSizeDim value. Row 0 is never
 	''' filled and reads as 0.
 	''' </summary>
 	Private msImgDims(13, 2) As Single
@@ -94,13 +94,13 @@ Module Requirements
 
 	Public Sub ReqsDefault()
 		mtReqs.Initialize()
-		mtReqs.nSpecCongType = ConjugateType.enCTU_mm
+		mtReqs.nSpecCongType = ValteLixConsts.SpecCong.enSC_FrontWD
 		mtReqs.sSpecCongVal = 500.0#
-		mtReqs.nSpecObjType = ObjectType.enOT_UM
+		mtReqs.nSpecObjType = ValteLixConsts.SpecObjType.enSOT_size
 		mtReqs.nSpecObjSizeDim = ValteLixConsts.SpecObjSizeDim.enSOS_height
 		mtReqs.sSpecObjSizeVal = 10.0#
 		mtReqs.sSpecObjSize_Mag = -0.2
-		mtReqs.nSpecImgSizeType = SensorSizeType.enSIT_54mm
+		mtReqs.nSpecImgSizeType = ValteLixConsts.SpecImgSize.enSIS_f_1_0
 		' This must follow the object size dimension set above, because the lookup uses it.
 		' SetupImgFormats must already have filled the table, or the result is 0.
 		mtReqs.sSpecImgSizeVal = GetSpecImgSize(mtReqs.nSpecImgSizeType)
@@ -109,11 +109,11 @@ Module Requirements
 		mtReqs.sImgDimWidthCust = 10.0#
 		' The diagonal is computed from height and width, sqrt(10^2 + 10^2), about 14.14.
 		mtReqs.sImgDimDiaCust = CSng(Math.Sqrt((mtReqs.sImgDimHeightCust ^ 2) + (mtReqs.sImgDimWidthCust ^ 2)))
-		mtReqs.nLINOCameraAdapter = CameraAdapters.enCA_11mmFix
+		mtReqs.nLINOCameraAdapter = ValteLixConsts.CyneTiaCameraAdapt.enCA_CMount
 		mtReqs.sSpecCircOfConf = ValteLixConsts.CofCPresetValue(ValteLixConsts.CofCValueDefItem())
-		mtReqs.nResOptDoFFn = ResOptDoFFn.enRoFFn_Overall
-		mtReqs.nResOptVary = ResOptVary.enROV_ObjSizeConj
-		mtReqs.nResOptEFL = ResOptEFL.enROEFL_LargestFirst
+		mtReqs.nResOptDoFFn = ValteLixConsts.DOF_FN_DEFAULT
+		mtReqs.nResOptVary = ResOptVary.enRO_vary_h
+		mtReqs.nResOptEFL = ResOptEFL.enROE_10
 		mtReqs.nResOptNosSolnExtra = 5
 		mtReqs.szNotes = ""
 		mtReqs.bCD_UsingSpecificCameraData = False
@@ -152,7 +152,7 @@ Module Requirements
 		  ByVal nReqsGetSpecObjSizeDim As Short) As Single
 
 		Dim ntReqs As Reqs
-		If nSensorType <> SensorSizeType.enSIT_User Then
+		If nSensorType <> ValteLixConsts.SpecImgSize.enSIS_a_Cust Then
 			' Standard sensors come from the table. A user sensor that is not a line sensor
 			' returns 0 for a dimension outside the three cases.
 			GetSensorSizeStandard = msImgDims(nSensorType, nReqsGetSpecObjSizeDim)
@@ -184,7 +184,7 @@ Module Requirements
 		  ByVal tReqs As Reqs) As Single
 
 		If Not bReqsGetCD_UseCameraData Then
-			If nSensorType <> SensorSizeType.enSIT_User Then
+			If nSensorType <> ValteLixConsts.SpecImgSize.enSIS_a_Cust Then
 				GetSpecImgSize = msImgDims(nSensorType, nReqsGetSpecObjSizeDim)
 			Else
 				If Not bLineSensor Then
@@ -261,10 +261,10 @@ Module Requirements
 	End Function
 	Public Function IsCustomSensor() As Boolean
 		' When camera data options are active this returns False, even though
-		' ReqsGetSpecImgSizeType would then report enSIT_User.
+		' ReqsGetSpecImgSizeType would then report enSIS_a_Cust.
 		If Not ReqsGetCD_ActivateCameraDataOptions() Then	 'NB! Important before call ReqsGetSpecImgSizeType. considers this variable
 			'ReqsGetCD_UseCameraData must be false
-			If (ReqsGetSpecImgSizeType() = SensorSizeType.enSIT_User) Then Return True Else Return False
+			If (ReqsGetSpecImgSizeType() = ValteLixConsts.SpecImgSize.enSIS_a_Cust) Then Return True Else Return False
 		Else
 			Return False
 		End If
@@ -337,7 +337,7 @@ Module Requirements
 	Private Function ReqsGetCD_ImgSizeType() As Short
 		' Camera data always counts as a user sensor, so sizes come from the camera instead of the
 		' table.
-		ReqsGetCD_ImgSizeType = SensorSizeType.enSIT_User
+		ReqsGetCD_ImgSizeType = ValteLixConsts.SpecImgSize.enSIS_a_Cust
 	End Function
 	Public Function ReqsGetSpecSizeImgVal() As Single
 		' This is computed on each call and does not read the cached sSpecImgSizeVal.
@@ -491,7 +491,7 @@ Module Requirements
 		Select Case nLINOCameraAdapter
 			' Only these three adapters skip the custom camera body length. Every other adapter
 			' uses it.
-			Case CameraAdapters.enCA_11mmFix, CameraAdapters.enCA_5mmFix, CameraAdapters.enCA_SaracamBase
+			Case ValteLixConsts.CyneTiaCameraAdapt.enCA_CMount, ValteLixConsts.CyneTiaCameraAdapt.enCA_FMount, ValteLixConsts.CyneTiaCameraAdapt.enCA_SMount
 				Return False
 			Case Else
 				Return True
@@ -501,24 +501,24 @@ Module Requirements
 	Public Function ReqsUseLINOLensAdapt(ByRef nLensFamily As Short, _
 	  ByRef nFocusType As Short, ByRef szLensName As String, ByVal szPartNos As String, ByVal bRetro As Boolean) As Boolean
 
-		' The PS, PSI, PSII, SQ and RD families never need a lens adapter. The focus type is
-		' checked only for other families.
+		' The CCDFocusing, CCDMacroFixed, Specials, MagX and Mivanex families never need a lens
+		' adapter. The focus type is checked only for other families.
 		Select Case nLensFamily
-			Case ValteLixConsts.ZenvarelLensType.enLT_PS
+			Case ValteLixConsts.CyneTiaLensType.enLT_CCDFocusing
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_PSI
+			Case ValteLixConsts.CyneTiaLensType.enLT_CCDMacroFixed
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_PSII
+			Case ValteLixConsts.CyneTiaLensType.enLT_Specials
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_SQ
+			Case ValteLixConsts.CyneTiaLensType.enLT_MagX
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_RD
+			Case ValteLixConsts.CyneTiaLensType.enLT_Mivanex
 				'    OK no adapter
 				Return False
 			Case Else
 				Select Case nFocusType
-					Case ValteLixConsts.LinoModif.enLMF_ModifiedFocusing
-						' For modified focusing, the V-groove check wins first. Then this one part
+					Case ValteLixConsts.CyneTiaFocusType.enFT_ModularFocus
+						' For modular focus, the V-groove check wins first. Then this one part
 						' number is excluded, and otherwise any non-Inspec lens needs an adapter.
 						If ValteLixConsts.IsLensUseVGrooveAdaptorforModFocus(szPartNos, bRetro) Then
 							Return True
@@ -535,17 +535,17 @@ Module Requirements
 								End If
 							End If
 						End If
-					Case ValteLixConsts.LinoModif.enLMF_CounterRing
+					Case ValteLixConsts.CyneTiaFocusType.enFT_FocusAdapter
 						If Not ValteLixConsts.IsLensInspec(szLensName) Then
 							Return True
 						Else
 							Return False
 						End If
-					Case ValteLixConsts.LinoModif.enLMF_VGrooveMount
+					Case ValteLixConsts.CyneTiaFocusType.enFT_SmartFocus
 						Return False
-					Case ValteLixConsts.LinoModif.enLMF_RoundMount
+					Case ValteLixConsts.CyneTiaFocusType.enFT_FocusUnit
 						Return False
-					Case ValteLixConsts.LinoModif.enLMF_Retro
+					Case ValteLixConsts.CyneTiaFocusType.enFT_FocusTubeInspec
 						Return False
 					Case Else
 						Return False
@@ -556,26 +556,26 @@ Module Requirements
 
 	Public Function ReqsUseLINOFocuser(ByRef nLensFamily As Short, ByRef nFocusType As Short) As Boolean
 		Select Case nLensFamily
-			Case ValteLixConsts.ZenvarelLensType.enLT_PS
+			Case ValteLixConsts.CyneTiaLensType.enLT_CCDFocusing
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_PSI
+			Case ValteLixConsts.CyneTiaLensType.enLT_CCDMacroFixed
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_PSII
+			Case ValteLixConsts.CyneTiaLensType.enLT_Specials
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_SQ
+			Case ValteLixConsts.CyneTiaLensType.enLT_MagX
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_RD
+			Case ValteLixConsts.CyneTiaLensType.enLT_Mivanex
 				'    OK no adapter
 				Return False
 			Case Else
 				' For families other than those listed, the focuser and the counter ring are
-				' exclusive: the counter ring type gets only the ring, and the four mount types
+				' exclusive: the focus adapter gets only the ring, and the other four focus types
 				' only the focuser.
 				Select Case nFocusType
-					Case ValteLixConsts.LinoModif.enLMF_ModifiedFocusing, ValteLixConsts.LinoModif.enLMF_VGrooveMount, _
-							ValteLixConsts.LinoModif.enLMF_RoundMount, ValteLixConsts.LinoModif.enLMF_Retro
+					Case ValteLixConsts.CyneTiaFocusType.enFT_ModularFocus, ValteLixConsts.CyneTiaFocusType.enFT_SmartFocus, _
+							ValteLixConsts.CyneTiaFocusType.enFT_FocusUnit, ValteLixConsts.CyneTiaFocusType.enFT_FocusTubeInspec
 						Return True
-					Case ValteLixConsts.LinoModif.enLMF_CounterRing
+					Case ValteLixConsts.CyneTiaFocusType.enFT_FocusAdapter
 						Return False
 					Case Else
 						Return False
@@ -585,23 +585,23 @@ Module Requirements
 	End Function
 	Public Function ReqsUseLINOCounterRing(ByRef nLensFamily As Short, ByRef nFocusType As Short) As Boolean
 		Select Case nLensFamily
-			Case ValteLixConsts.ZenvarelLensType.enLT_PS
+			Case ValteLixConsts.CyneTiaLensType.enLT_CCDFocusing
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_PSI
+			Case ValteLixConsts.CyneTiaLensType.enLT_CCDMacroFixed
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_PSII
+			Case ValteLixConsts.CyneTiaLensType.enLT_Specials
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_SQ
+			Case ValteLixConsts.CyneTiaLensType.enLT_MagX
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_RD
+			Case ValteLixConsts.CyneTiaLensType.enLT_Mivanex
 				'    OK no adapter
 				Return False
 			Case Else
 				Select Case nFocusType
-					Case ValteLixConsts.LinoModif.enLMF_CounterRing
+					Case ValteLixConsts.CyneTiaFocusType.enFT_FocusAdapter
 						Return True
-					Case ValteLixConsts.LinoModif.enLMF_ModifiedFocusing, ValteLixConsts.LinoModif.enLMF_VGrooveMount, _
-							ValteLixConsts.LinoModif.enLMF_RoundMount, ValteLixConsts.LinoModif.enLMF_Retro
+					Case ValteLixConsts.CyneTiaFocusType.enFT_ModularFocus, ValteLixConsts.CyneTiaFocusType.enFT_SmartFocus, _
+							ValteLixConsts.CyneTiaFocusType.enFT_FocusUnit, ValteLixConsts.CyneTiaFocusType.enFT_FocusTubeInspec
 						Return False
 					Case Else
 						Return False
@@ -614,47 +614,47 @@ Module Requirements
 	  ByRef nCameraAdapter As Short) As Boolean
 
 		Select Case nLensFamily
-			Case ValteLixConsts.ZenvarelLensType.enLT_PS
+			Case ValteLixConsts.CyneTiaLensType.enLT_CCDFocusing
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_PSI
+			Case ValteLixConsts.CyneTiaLensType.enLT_CCDMacroFixed
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_PSII
+			Case ValteLixConsts.CyneTiaLensType.enLT_Specials
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_SQ
-				' SQ and RD need a camera adapter only when unmodified and fitted with one of the
+			Case ValteLixConsts.CyneTiaLensType.enLT_MagX
+				' MagX and Mivanex need a camera adapter only with no focus type and one of the
 				' listed adapters.
-				If nFocusType = ValteLixConsts.LinoModif.enLMF_NoModif Then
+				If nFocusType = ValteLixConsts.CyneTiaFocusType.enFT_NotNeeded Then
 					Select Case nCameraAdapter
-						Case CameraAdapters.enCA_1p4_Aperture, CameraAdapters.enCA_32mm, _
-								CameraAdapters.enCA_XenicinCore35
+						Case ValteLixConsts.CyneTiaCameraAdapt.enCA_M58, ValteLixConsts.CyneTiaCameraAdapt.enCA_M42, _
+								ValteLixConsts.CyneTiaCameraAdapt.enCA_M95
 							Return True
-						Case CameraAdapters.enCA_5mmFix, CameraAdapters.enCA_11mmFix, _
-							CameraAdapters.enCA_SarCam2_M72
+						Case ValteLixConsts.CyneTiaCameraAdapt.enCA_FMount, ValteLixConsts.CyneTiaCameraAdapt.enCA_CMount, _
+							ValteLixConsts.CyneTiaCameraAdapt.enCA_M72
 							Return True
 					End Select
 				End If
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_RD
-				If nFocusType = ValteLixConsts.LinoModif.enLMF_NoModif Then
+			Case ValteLixConsts.CyneTiaLensType.enLT_Mivanex
+				If nFocusType = ValteLixConsts.CyneTiaFocusType.enFT_NotNeeded Then
 					Select Case nCameraAdapter
-						Case CameraAdapters.enCA_11mmFix, CameraAdapters.enCA_5mmFix
+						Case ValteLixConsts.CyneTiaCameraAdapt.enCA_CMount, ValteLixConsts.CyneTiaCameraAdapt.enCA_FMount
 							Return True
 					End Select
 				End If
 				Return False
 			Case Else
 				Select Case nFocusType
-					Case ValteLixConsts.LinoModif.enLMF_ModifiedFocusing, ValteLixConsts.LinoModif.enLMF_VGrooveMount
+					Case ValteLixConsts.CyneTiaFocusType.enFT_ModularFocus, ValteLixConsts.CyneTiaFocusType.enFT_SmartFocus
 						Return True
-					Case ValteLixConsts.LinoModif.enLMF_CounterRing
-						' With a counter ring, every adapter except the 32mm needs a camera
+					Case ValteLixConsts.CyneTiaFocusType.enFT_FocusAdapter
+						' With the focus adapter, every adapter except M42 needs a camera
 						' adapter.
-						If nCameraAdapter <> CameraAdapters.enCA_32mm Then
+						If nCameraAdapter <> ValteLixConsts.CyneTiaCameraAdapt.enCA_M42 Then
 							Return True
 						Else
 							Return False
 						End If
-					Case ValteLixConsts.LinoModif.enLMF_RoundMount, ValteLixConsts.LinoModif.enLMF_Retro
+					Case ValteLixConsts.CyneTiaFocusType.enFT_FocusUnit, ValteLixConsts.CyneTiaFocusType.enFT_FocusTubeInspec
 						Return False
 					Case Else
 						Return False
@@ -667,14 +667,14 @@ Module Requirements
 	  ByRef nCameraAdapter As Short, ByRef nFocusType As Short) As Boolean
 
 		Select Case nLensFamily
-			Case ValteLixConsts.ZenvarelLensType.enLT_PS
+			Case ValteLixConsts.CyneTiaLensType.enLT_CCDFocusing
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_PSI
+			Case ValteLixConsts.CyneTiaLensType.enLT_CCDMacroFixed
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_PSII
-				' PSII needs an adapter-adapter only when unmodified and a custom adapter is
+			Case ValteLixConsts.CyneTiaLensType.enLT_Specials
+				' Specials need an adapter-adapter only with no focus type and a custom adapter
 				' requested.
-				If nFocusType = ValteLixConsts.LinoModif.enLMF_NoModif Then
+				If nFocusType = ValteLixConsts.CyneTiaFocusType.enFT_NotNeeded Then
 					If bCustomCAA Then
 						Return True
 					Else
@@ -683,17 +683,17 @@ Module Requirements
 				Else
 					Return False
 				End If
-			Case ValteLixConsts.ZenvarelLensType.enLT_SQ
+			Case ValteLixConsts.CyneTiaLensType.enLT_MagX
 				Return False
-			Case ValteLixConsts.ZenvarelLensType.enLT_RD
+			Case ValteLixConsts.CyneTiaLensType.enLT_Mivanex
 				Return False
 			Case Else
-				' With a counter ring, 11mm fixed and 32mm need no adapter-adapter. With 32mm,
+				' With the focus adapter, C-Mount and M42 need no adapter-adapter. With M42,
 				' ReqsUseLINOCameraAdapt is also False, so no camera adapter part is needed at
 				' all.
-				If nFocusType = ValteLixConsts.LinoModif.enLMF_CounterRing Then
+				If nFocusType = ValteLixConsts.CyneTiaFocusType.enFT_FocusAdapter Then
 					Select Case nCameraAdapter
-						Case CameraAdapters.enCA_11mmFix, CameraAdapters.enCA_32mm
+						Case ValteLixConsts.CyneTiaCameraAdapt.enCA_CMount, ValteLixConsts.CyneTiaCameraAdapt.enCA_M42
 							Return False
 						Case Else
 							Return True

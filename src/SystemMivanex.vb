@@ -1288,7 +1288,7 @@ Module SystemMivanex
 
         szReturn = ""
         If bCurrentSensor Then
-            If Requirements.ReqsGetSpecImgSizeType() <> ValteLixConsts.ReqsSpecImgSizeType.enRSS_SENSOR_SIZE_CAMERA Then
+            If Requirements.ReqsGetSpecImgSizeType() <> ValteLixConsts.SpecImgSize.enSIS_a_Cust Then
                 'this assumes data input with drop down boxes
                 szReturn = "FOV: " & ValteLixConsts.GetNameSpecImgSize(Requirements.ReqsGetSpecImgSizeType()) & vbNewLine
                 If Not Requirements.ReqsGetSpecImgIsLineScan() Then
@@ -2336,9 +2336,9 @@ Module SystemMivanex
         tLensData = Lenses.LensGet(nLens)
         Select Case CameraAdapterGet
             Case MIVANEX_SETUP_CAM_ADAPTERS.CA1_C_MOUNT
-                nCamType = ValteLixConsts.CameraType.enCT_C_Mount
+                nCamType = ValteLixConsts.CyneTiaCameraAdapt.enCA_CMount
             Case MIVANEX_SETUP_CAM_ADAPTERS.CA2_F_MOUNT
-                nCamType = ValteLixConsts.CameraType.enCT_F_Mount
+                nCamType = ValteLixConsts.CyneTiaCameraAdapt.enCA_FMount
             Case Else
                 Exit Sub
         End Select

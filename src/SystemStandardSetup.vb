@@ -808,7 +808,7 @@ Friend Module SystemStandardSetup 'begin 6 Jan 06
 
         sTemp = (Math.Abs(sMagNegMagValShown) - Math.Abs(sMagNegLeastShown)) / nPoints 'distance between the points
         ' this must allow for constant centre intercept magnifications
-        If tLens.n_LensFamily = CyneTiaLensType.MACRO Then
+        If tLens.n_LensFamily = CyneTiaLensType.enLT_CCDMacroFixed Then
             sMagNeg = (sMagNegMost + sMagNegLeast) / 2
         End If
         'put last value in for safety
@@ -857,7 +857,7 @@ Friend Module SystemStandardSetup 'begin 6 Jan 06
         Call MagMaxMinModifiedStandard(MAG_SCALE_FACTOR, sMagNegLeast, sMagNegMost, bIsReversed, sMagNegLeastShown, sMagNegMagValShown)
 
         ' Macro lenses ignore the entered mag and always take the centre of the shown range.
-        If tLens.n_LensFamily = CyneTiaLensType.MACRO Then
+        If tLens.n_LensFamily = CyneTiaLensType.enLT_CCDMacroFixed Then
             sValMag = (sMagNegLeastShown + sMagNegMagValShown) / 2
         End If
 
@@ -868,7 +868,7 @@ Friend Module SystemStandardSetup 'begin 6 Jan 06
         End If
 
         'NEGs are passed along 
-        If tLens.n_LensFamily = CyneTiaLensType.MACRO Then
+        If tLens.n_LensFamily = CyneTiaLensType.enLT_CCDMacroFixed Then
             SLS_MagSet(sValMag)
             SLS_CalcFWDFromMag()
             Return True
@@ -1004,7 +1004,7 @@ SLSCheckMagWasInRange_InRangeNeg:
     ''' Camera data always counts as a custom image size.
     ''' </summary>
     Private Function ReqsGetCD_ImgSizeTypeSLS() As Short
-        Return ReqsImgSizeType.enRIS_Custom_img_size
+        Return SpecImgSize.enSIS_a_Cust
     End Function
 
     Function ReqsGetSpecSizeImgValSLS() As Single
@@ -1112,7 +1112,7 @@ SLSCheckMagWasInRange_InRangeNeg:
         With mtReqs
             ' set default values. This is overridden by the ini check percentage
 
-            .nSpecImgSizeType = ReqsImgSizeType.enRIS_SensorWidth
+            .nSpecImgSizeType = SpecImgSize.enSIS_f_1_0
             .sSpecImgSizeVal = Requirements.GetSpecImgSize(.nSpecImgSizeType, bUseCameraData, bIsLineScan, nObjSpecSizeDim, mtReqs)
 
             .bSpecImgIsLineScan = False
@@ -1220,24 +1220,24 @@ SLSCheckMagWasInRange_InRangeNeg:
         Dim bIsLineScan As Boolean = ReqsGetSpecImgSizeLineSensorSLS()
         Dim bUseCameraData As Boolean = ReqsGetCD_UseCameraDataSLS()
 
-        If nImgSizeType <> ReqsImgSizeType.enRIS_Custom_img_size Then
+        If nImgSizeType <> SpecImgSize.enSIS_a_Cust Then
             sDim = Requirements.GetSpecImgSizeStandardForDisplay(nImgSizeType, 0)
             sDim2 = Requirements.GetSpecImgSizeStandardForDisplay(nImgSizeType, 1)
         Else
             If SLS_UseCurrSensorMainFormGet() = True Then
                 If bIsLineScan = False Then
-                    sDim = Requirements.GetSpecImgSizeCustForDisplay(Requirements.SidesForDims.enSFD_Height)
-                    sDim2 = Requirements.GetSpecImgSizeCustForDisplay(Requirements.SidesForDims.enSFD_Width)
+                    sDim = Requirements.GetSpecImgSizeCustForDisplay(SpecObjSizeDim.enSOS_height)
+                    sDim2 = Requirements.GetSpecImgSizeCustForDisplay(SpecObjSizeDim.enSOS_width)
                 Else
-                    sDim = Requirements.GetSpecImgSizeCustForDisplay(Requirements.SidesForDims.enSFD_Width)
+                    sDim = Requirements.GetSpecImgSizeCustForDisplay(SpecObjSizeDim.enSOS_width)
                     sDim2 = 0.0#
                 End If
             Else
                 If bIsLineScan = False Then
-                    sDim = Requirements.GetSpecImgSizeCustForDisplay(Requirements.SidesForDims.enSFD_Height, bUseCameraData, mtReqs)
-                    sDim2 = Requirements.GetSpecImgSizeCustForDisplay(Requirements.SidesForDims.enSFD_Width, bUseCameraData, mtReqs)
+                    sDim = Requirements.GetSpecImgSizeCustForDisplay(SpecObjSizeDim.enSOS_height, bUseCameraData, mtReqs)
+                    sDim2 = Requirements.GetSpecImgSizeCustForDisplay(SpecObjSizeDim.enSOS_width, bUseCameraData, mtReqs)
                 Else
-                    sDim = Requirements.GetSpecImgSizeCustForDisplay(Requirements.SidesForDims.enSFD_Width, bUseCameraData, mtReqs)
+                    sDim = Requirements.GetSpecImgSizeCustForDisplay(SpecObjSizeDim.enSOS_width, bUseCameraData, mtReqs)
                     sDim2 = 0.0#
                 End If
             End If
@@ -1618,10 +1618,10 @@ SLSCheckMagWasInRange_InRangeNeg:
                 Requirements.ReqsSetSpecImgSizeTypeVal(ReqsGetSpecImgSizeTypeSLS)
                 If ReqsGetCD_UseCameraDataSLS() = False Then
                     ' if not using camera data then use the user entered values = and check it was the custom entry option selected
-                    If ReqsGetSpecImgSizeTypeSLS() = ReqsImgSizeType.enRIS_Custom_img_size Then
+                    If ReqsGetSpecImgSizeTypeSLS() = SpecImgSize.enSIS_a_Cust Then
                         Requirements.ReqsSetSpecImgSizeLineSensor(ReqsGetSpecImgSizeLineSensorSLS())
-                        Requirements.ReqsSetSpecImgSizeCustHeight(GetSpecImgSizeCustForDisplaySLS(Requirements.SidesForDims.enSFD_Height))
-                        Requirements.ReqsSetSpecImgSizeCustWidth(GetSpecImgSizeCustForDisplaySLS(Requirements.SidesForDims.enSFD_Width))
+                        Requirements.ReqsSetSpecImgSizeCustHeight(GetSpecImgSizeCustForDisplaySLS(SpecObjSizeDim.enSOS_height))
+                        Requirements.ReqsSetSpecImgSizeCustWidth(GetSpecImgSizeCustForDisplaySLS(SpecObjSizeDim.enSOS_width))
                     End If
                 End If
             End If

@@ -122,7 +122,7 @@ Module Systems
         nTotal = TotalSystemsGood()
         For i = 1 To nTotal
             j = FindSystemForItem(CInt(i))
-            If GetSysDataLensFamily(j) = ValteLixConsts.CyneTiaLensType.linlen_MagX Then Return True
+            If GetSysDataLensFamily(j) = ValteLixConsts.CyneTiaLensType.enLT_MagX Then Return True
         Next i
         Return False
     End Function
@@ -135,7 +135,7 @@ Module Systems
         nTotal = TotalSystemsGood()
         For i = 1 To nTotal
             j = FindSystemForItem(CInt(i))
-            If GetSysDataLensFamily(j) = ValteLixConsts.CyneTiaLensType.linlen_Mivanex Then Return True
+            If GetSysDataLensFamily(j) = ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then Return True
         Next i
         Return False
     End Function
@@ -346,29 +346,29 @@ Module Systems
     End Sub
     ''' <summary>
     ''' Callers must initialise both outputs. They are left as passed when no focuser part is used
-    ''' and for linfocus_Special.
+    ''' and for enFT_DIY.
     ''' </summary>
     Public Sub SysCaptionFocuserPartNos(ByRef lSystem As Integer, ByRef nLensType As Short, ByRef nFocusType As Short, ByRef szFocusType As String, ByRef szPartNos As String)
         Dim lSystemNos As Integer
         lSystemNos = lSystem
         If Requirements.ReqsUseLINOFocuser(nLensType, nFocusType) Then
             Select Case nFocusType
-                Case ValteLixConsts.CyneTiaFocusType.linfocus_FocussingModule
+                Case ValteLixConsts.CyneTiaFocusType.enFT_ModularFocus
                     szFocusType = "Modular Focus"
                     szPartNos = ValteLixConsts.GetFocuserPartNos(nLensType, mtSystems(lSystemNos).nSys1CameraAdapt, nFocusType, mtSystems(lSystemNos).nFocusUnitNos, mtSystems(lSystemNos).tLens.szPartNos, mtSystems(lSystemNos).bIsLensReversed)
-                Case ValteLixConsts.CyneTiaFocusType.linfocus_SmartFocus
+                Case ValteLixConsts.CyneTiaFocusType.enFT_SmartFocus
                     szFocusType = "Smart Focus"
                     szPartNos = ValteLixConsts.GetFocuserPartNos(nLensType, mtSystems(lSystemNos).nSys1CameraAdapt, nFocusType, mtSystems(lSystemNos).nFocusUnitNos, mtSystems(lSystemNos).tLens.szPartNos, mtSystems(lSystemNos).bIsLensReversed)
-                Case ValteLixConsts.CyneTiaFocusType.linfocus_FixedLen
+                Case ValteLixConsts.CyneTiaFocusType.enFT_FocusAdapter
                     szFocusType = ""
                     szPartNos = ""
-                Case ValteLixConsts.CyneTiaFocusType.linfocus_FocusUnit
+                Case ValteLixConsts.CyneTiaFocusType.enFT_FocusUnit
                     szFocusType = "Focus Unit"
                     szPartNos = ValteLixConsts.GetFocuserPartNos(nLensType, mtSystems(lSystemNos).nSys1CameraAdapt, nFocusType, mtSystems(lSystemNos).nFocusUnitNos, mtSystems(lSystemNos).tLens.szPartNos, mtSystems(lSystemNos).bIsLensReversed)
-                Case ValteLixConsts.CyneTiaFocusType.linfocus_InspecFocuser
+                Case ValteLixConsts.CyneTiaFocusType.enFT_FocusTubeInspec
                     szFocusType = "Focus Tube"
                     szPartNos = ValteLixConsts.GetFocuserPartNos(nLensType, mtSystems(lSystemNos).nSys1CameraAdapt, nFocusType, mtSystems(lSystemNos).nFocusUnitNos, mtSystems(lSystemNos).tLens.szPartNos, mtSystems(lSystemNos).bIsLensReversed)
-                Case ValteLixConsts.CyneTiaFocusType.linfocus_Special
+                Case ValteLixConsts.CyneTiaFocusType.enFT_DIY
             End Select
         End If
     End Sub
@@ -393,18 +393,18 @@ Module Systems
         Dim bIsM72 As Boolean = False
         Dim nCameraAdapter As Short = Requirements.ReqsGetLINOCameraAdapter()
         Select Case nFocusType
-            Case ValteLixConsts.CyneTiaFocusType.linfocus_FocussingModule, ValteLixConsts.CyneTiaFocusType.linfocus_SmartFocus
-                If nCameraAdapter = ValteLixConsts.CyneTiaCamAdapt.linadapt_m72 Or _
-                    nCameraAdapter = ValteLixConsts.CyneTiaCamAdapt.linadapt_m90 Or _
-                    nCameraAdapter = ValteLixConsts.CyneTiaCamAdapt.linadapt_m95 Then bIsM72 = True
+            Case ValteLixConsts.CyneTiaFocusType.enFT_ModularFocus, ValteLixConsts.CyneTiaFocusType.enFT_SmartFocus
+                If nCameraAdapter = ValteLixConsts.CyneTiaCameraAdapt.enCA_M72 Or _
+                    nCameraAdapter = ValteLixConsts.CyneTiaCameraAdapt.enCA_M90 Or _
+                    nCameraAdapter = ValteLixConsts.CyneTiaCameraAdapt.enCA_M95 Then bIsM72 = True
         End Select
         Return bIsM72
     End Function
     ''' <summary>
-    ''' Only linlen_SpecialFLO lenses in that adapter and focus case use the M72 drawing order.
+    ''' Only enLT_CCDLargeFormat lenses in that adapter and focus case use the M72 drawing order.
     ''' </summary>
     Public Function IsStandardOrder(ByRef nLensFamily As Short, ByRef nFocusType As Short) As Boolean
-        If nLensFamily <> ValteLixConsts.CyneTiaLensType.linlen_SpecialFLO Then
+        If nLensFamily <> ValteLixConsts.CyneTiaLensType.enLT_CCDLargeFormat Then
             Return True
         Else
             Return Not IsM72M90M95ForModularSmartFocus(nFocusType)
@@ -492,7 +492,7 @@ Module Systems
     Private Const SYSDRG_KEY_ADAPT_CAMERA_MAGX_M72 = "adapter_camera_magx_m72"
     Private Const SYSDRG_KEY_ADAPT_CAMERA_MAGX_M95 = "adapter_camera_magx_m95"
     ''' <summary>
-    ''' The c-mount, f-mount and m58 adapters for linlen_MagX share one generic drawing.
+    ''' The c-mount, f-mount and m58 adapters for enLT_MagX share one generic drawing.
     ''' </summary>
     Private Const SYSDRG_KEY_ADAPT_CAMERA_MAGX_CMOUNT = "adapter_camera_magx_generic"
     Private Const SYSDRG_KEY_ADAPT_CAMERA_MAGX_FMOUNT = "adapter_camera_magx_generic"
@@ -624,7 +624,7 @@ Module Systems
 
             SystemConfigDrgs.MX_DrawText(szHead, objGraphicsSch, objFontHead, objBrush, X_MID, 30, StringAlignment.Center)
 
-            If tSys.tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.linlen_Mivanex Then
+            If tSys.tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then
                 sz2 = "Total Working Distance - Configuration Dependent [Optems]!"
             Else
                 sz2 = "Total Working Distance: " & Format(tSys.tRes.sTrack, "0.0mm")
@@ -1042,15 +1042,15 @@ Module Systems
         ' Resource key for the lens drawing, chosen by family and then by caption or part number.
         ' An unmatched standard lens gets the ME_VIS_C key, and any other unmatched lens the
         ' LFORMAT key.
-        If nLensType = ValteLixConsts.CyneTiaLensType.linlen_MacroCCD Then
-            ' A linlen_MacroCCD lens with a maximum magnitude above 1.5x uses the high-mag
+        If nLensType = ValteLixConsts.CyneTiaLensType.enLT_CCDMacroFixed Then
+            ' An enLT_CCDMacroFixed lens with a maximum magnitude above 1.5x uses the high-mag
             ' drawing.
             If Math.Abs(sMagMax) > 1.5 Then
                 szKey = SYSDRG_KEY_MACRO_CCD_2x_8x
             Else
                 szKey = SYSDRG_KEY_MACRO_CCD_p14x_1x
             End If
-        ElseIf nLensType = ValteLixConsts.CyneTiaLensType.linlen_SpecialInsp Then
+        ElseIf nLensType = ValteLixConsts.CyneTiaLensType.enLT_Specials Then
             sz1 = szPartNos
             If sz1 = "0703-114-000-20" Then
                 'float version:
@@ -1060,9 +1060,9 @@ Module Systems
             Else
                 szKey = SYSDRG_KEY_SPECIAL_FLO_X
             End If
-        ElseIf nLensType = ValteLixConsts.CyneTiaLensType.linlen_MagX Then
+        ElseIf nLensType = ValteLixConsts.CyneTiaLensType.enLT_MagX Then
             sz3 = szPartNos
-            ' linlen_MagX drawings are picked by the exact part-number pair. An unlisted pair
+            ' enLT_MagX drawings are picked by the exact part-number pair. An unlisted pair
             ' falls back to the 2x drawing.
             If sz3 = "G192-011-000/G192-031-000" Then
                 szKey = SYSDRG_KEY_MAGX_2x
@@ -1085,9 +1085,9 @@ Module Systems
             Else
                 szKey = SYSDRG_KEY_MAGX_2x
             End If
-        ElseIf nLensType = ValteLixConsts.CyneTiaLensType.linlen_Mivanex Then
+        ElseIf nLensType = ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then
             szKey = SYSDRG_KEY_MIVANEX
-        ElseIf nLensType = ValteLixConsts.CyneTiaLensType.linlen_Standard Then
+        ElseIf nLensType = ValteLixConsts.CyneTiaLensType.enLT_CCDFocusing Then
             If ValteLixConsts.IsLensInspec(szCaption) Then
                 ' These caption tests use the upper-cased caption. The "105 ..." tests further
                 ' down are case-sensitive on the caption as given.
@@ -1161,7 +1161,7 @@ Module Systems
 
             ' Fixed-length focus uses the FAS adapter drawing; other focus types use the V-groove
             ' or plain drawing depending on the lens.
-            If nFocusType = ValteLixConsts.CyneTiaFocusType.linfocus_FixedLen Then
+            If nFocusType = ValteLixConsts.CyneTiaFocusType.enFT_FocusAdapter Then
                 szDrgKey = SYSDRG_KEY_FAS_ADAPT_LENS
             Else
                 If ValteLixConsts.IsLensUseVGrooveAdaptorforModFocus(mtSystems(lSystemNos).tLens.szPartNos, mtSystems(lSystemNos).bIsLensReversed) Then
@@ -1296,26 +1296,26 @@ Module Systems
         sCost = RelCost.GetCost(szPartNos)
         If Not Requirements.ReqsUseLINOFocuser(nLensType, nFocusType) Then Exit Sub
         Select Case nFocusType
-            Case ValteLixConsts.CyneTiaFocusType.linfocus_FocussingModule
+            Case ValteLixConsts.CyneTiaFocusType.enFT_ModularFocus
                 szDrgKey = SYSDRG_KEY_FOCUS_MODULAR
                 DrawEleGraphic(szDrgKey, szCaption, szPartNos, "", sCost, nItem, lXCuml, lXOffset, lYMid, _
                             objGraphicsPartsDrg, objBrush, objFont, False)
-            Case ValteLixConsts.CyneTiaFocusType.linfocus_SmartFocus
+            Case ValteLixConsts.CyneTiaFocusType.enFT_SmartFocus
                 szDrgKey = SYSDRG_KEY_FOCUS_SMART
                 DrawEleGraphic(szDrgKey, szCaption, szPartNos, "", sCost, nItem, lXCuml, lXOffset, lYMid, _
                             objGraphicsPartsDrg, objBrush, objFont, False)
-            Case ValteLixConsts.CyneTiaFocusType.linfocus_FixedLen
-            Case ValteLixConsts.CyneTiaFocusType.linfocus_FocusUnit
+            Case ValteLixConsts.CyneTiaFocusType.enFT_FocusAdapter
+            Case ValteLixConsts.CyneTiaFocusType.enFT_FocusUnit
                 szDrgKey = SYSDRG_KEY_FOCUS_FUNIT
                 DrawEleGraphic(szDrgKey, szCaption, szPartNos, "", sCost, nItem, lXCuml, lXOffset, lYMid, _
                             objGraphicsPartsDrg, objBrush, objFont, False)
-            Case ValteLixConsts.CyneTiaFocusType.linfocus_InspecFocuser
+            Case ValteLixConsts.CyneTiaFocusType.enFT_FocusTubeInspec
                 szDrgKey = SYSDRG_KEY_FOCUS_TUBE_INSPEC56
                 ' The focus tube's part numbers go into the mid-image text rather than the
                 ' part-number line.
                 DrawEleGraphic(szDrgKey, szCaption, "", szPartNos, sCost, nItem, lXCuml, lXOffset, lYMid, _
                             objGraphicsPartsDrg, objBrush, objFont, False)
-            Case ValteLixConsts.CyneTiaFocusType.linfocus_Special
+            Case ValteLixConsts.CyneTiaFocusType.enFT_DIY
                 'case special adds nothing: defalt action on that..
         End Select
     End Sub
@@ -1336,7 +1336,7 @@ Module Systems
         nFocusType = mtSystems(lSystemNos).nSys2FocusType
         nCameraAdapt = mtSystems(lSystemNos).nSys1CameraAdapt
         bCustomCAA = mtSystems(lSystemNos).tLens.tSpecial.bCustomCAA And _
-            (nLensType = ValteLixConsts.CyneTiaLensType.linlen_MagX Or nLensType = ValteLixConsts.CyneTiaLensType.linlen_Mivanex)
+            (nLensType = ValteLixConsts.CyneTiaLensType.enLT_MagX Or nLensType = ValteLixConsts.CyneTiaLensType.enLT_Mivanex)
         If Requirements.ReqsUseLINOCameraAdapt(nLensType, nFocusType, nCameraAdapt) Then
 
             szCaption = "Camera Adapter"
@@ -1345,43 +1345,43 @@ Module Systems
             ' system's own nSys1CameraAdapt.
             szPartNos = ValteLixConsts.GetCameraAdapterPartNos(nLensType, nCamSysCameraAdapter, nFocusType)
             sCost = RelCost.GetCost(szPartNos)
-            If nLensType = ValteLixConsts.CyneTiaLensType.linlen_MagX Then
+            If nLensType = ValteLixConsts.CyneTiaLensType.enLT_MagX Then
                 Select Case nCameraAdapt
-                    Case ValteLixConsts.CyneTiaCamAdapt.linadapt_SLR_M42
+                    Case ValteLixConsts.CyneTiaCameraAdapt.enCA_M42
                         szDrgKey = SYSDRG_KEY_ADAPT_CAMERA_MAGX_M42
-                    Case ValteLixConsts.CyneTiaCamAdapt.linadapt_m72
+                    Case ValteLixConsts.CyneTiaCameraAdapt.enCA_M72
                         szDrgKey = SYSDRG_KEY_ADAPT_CAMERA_MAGX_M72
-                    Case ValteLixConsts.CyneTiaCamAdapt.linadapt_m95
+                    Case ValteLixConsts.CyneTiaCameraAdapt.enCA_M95
                         szDrgKey = SYSDRG_KEY_ADAPT_CAMERA_MAGX_M95
-                    Case ValteLixConsts.CyneTiaCamAdapt.linadapt_c_mount
+                    Case ValteLixConsts.CyneTiaCameraAdapt.enCA_CMount
                         szDrgKey = SYSDRG_KEY_ADAPT_CAMERA_MAGX_CMOUNT
-                    Case ValteLixConsts.CyneTiaCamAdapt.linadapt_f_mount
+                    Case ValteLixConsts.CyneTiaCameraAdapt.enCA_FMount
                         szDrgKey = SYSDRG_KEY_ADAPT_CAMERA_MAGX_FMOUNT
-                    Case ValteLixConsts.CyneTiaCamAdapt.linadapt_m58
+                    Case ValteLixConsts.CyneTiaCameraAdapt.enCA_M58
                         szDrgKey = SYSDRG_KEY_ADAPT_CAMERA_MAGX_M58
                 End Select
-            ElseIf nLensType = ValteLixConsts.CyneTiaLensType.linlen_Mivanex Then
-                ' linlen_Mivanex lenses always show the linlen_MagX M42 adapter drawing.
+            ElseIf nLensType = ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then
+                ' enLT_Mivanex lenses always show the enLT_MagX M42 adapter drawing.
                 szDrgKey = SYSDRG_KEY_ADAPT_CAMERA_MAGX_M42
             Else
                 ' Fixed-length focus with camera adapter 0 uses the FAS c-mount drawing.
-                If nFocusType = ValteLixConsts.CyneTiaFocusType.linfocus_FixedLen And nCameraAdapt = 0 Then
+                If nFocusType = ValteLixConsts.CyneTiaFocusType.enFT_FocusAdapter And nCameraAdapt = 0 Then
                     szDrgKey = SYSDRG_KEY_FAS_ADAPT_CAMERA_CMOUNT
                 Else
                     Select Case nCameraAdapt
-                        Case ValteLixConsts.CyneTiaCamAdapt.linadapt_c_mount
+                        Case ValteLixConsts.CyneTiaCameraAdapt.enCA_CMount
                             szDrgKey = SYSDRG_KEY_ADAPT_CAMERA_CMOUNT
-                        Case ValteLixConsts.CyneTiaCamAdapt.linadapt_f_mount
+                        Case ValteLixConsts.CyneTiaCameraAdapt.enCA_FMount
                             szDrgKey = SYSDRG_KEY_ADAPT_CAMERA_FMOUNT
-                        Case ValteLixConsts.CyneTiaCamAdapt.linadapt_SLR_M42
+                        Case ValteLixConsts.CyneTiaCameraAdapt.enCA_M42
                             szDrgKey = SYSDRG_KEY_ADAPT_CAMERA_SLR_M42
-                        Case ValteLixConsts.CyneTiaCamAdapt.linadapt_m72
+                        Case ValteLixConsts.CyneTiaCameraAdapt.enCA_M72
                             szDrgKey = SYSDRG_KEY_ADAPT_CAMERA_M72
-                        Case ValteLixConsts.CyneTiaCamAdapt.linadapt_m58
+                        Case ValteLixConsts.CyneTiaCameraAdapt.enCA_M58
                             szDrgKey = SYSDRG_KEY_ADAPT_CAMERA_M58
-                        Case ValteLixConsts.CyneTiaCamAdapt.linadapt_m90
+                        Case ValteLixConsts.CyneTiaCameraAdapt.enCA_M90
                             szDrgKey = SYSDRG_KEY_ADAPT_CAMERA_M90
-                        Case ValteLixConsts.CyneTiaCamAdapt.linadapt_m95
+                        Case ValteLixConsts.CyneTiaCameraAdapt.enCA_M95
                             szDrgKey = SYSDRG_KEY_ADAPT_CAMERA_M95
                     End Select
                 End If
@@ -1421,9 +1421,9 @@ Module Systems
                 szVariableLenForDrawing = Format(mtSystems(lSystemNos).sCustomCAALen, "0.0#") & "mm"
                 sCost = 0.0 'cost is deemed included in lens ocst (could add if demanded to..)
                 Select Case nLensType
-                    Case ValteLixConsts.CyneTiaLensType.linlen_SpecialInsp
+                    Case ValteLixConsts.CyneTiaLensType.enLT_Specials
                         szDrgKey = SYSDRG_KEY_CUSTOM_ADAPT_ADAPTER_VAR
-                    Case ValteLixConsts.CyneTiaLensType.linlen_MagX, ValteLixConsts.CyneTiaLensType.linlen_Mivanex
+                    Case ValteLixConsts.CyneTiaLensType.enLT_MagX, ValteLixConsts.CyneTiaLensType.enLT_Mivanex
                         szDrgKey = SYSDRG_KEY_CUSTOM_ADAPT_ADAPTER
                 End Select
 
@@ -1719,11 +1719,11 @@ Module Systems
 
         bffd = False
         Select Case tSys.tLens.n_LensFamily
-            Case ValteLixConsts.CyneTiaLensType.linlen_SpecialFLO, ValteLixConsts.CyneTiaLensType.linlen_MacroCCD, ValteLixConsts.CyneTiaLensType.linlen_MagX
+            Case ValteLixConsts.CyneTiaLensType.enLT_CCDLargeFormat, ValteLixConsts.CyneTiaLensType.enLT_CCDMacroFixed, ValteLixConsts.CyneTiaLensType.enLT_MagX
                 bffd = False
-            Case ValteLixConsts.CyneTiaLensType.linlen_Standard
+            Case ValteLixConsts.CyneTiaLensType.enLT_CCDFocusing
                 bffd = True
-            Case ValteLixConsts.CyneTiaLensType.linlen_SpecialInsp
+            Case ValteLixConsts.CyneTiaLensType.enLT_Specials
                 bffd = Not bCustomCAA
         End Select
 
@@ -2009,9 +2009,9 @@ Module Systems
         sAfter = ""
         sTemp1 = mtSystems(lSystem).tLens.szPartNos
         Select Case mtSystems(lSystem).tLens.n_LensFamily
-            Case ValteLixConsts.CyneTiaLensType.linlen_Mivanex, ValteLixConsts.CyneTiaLensType.linlen_MagX
+            Case ValteLixConsts.CyneTiaLensType.enLT_Mivanex, ValteLixConsts.CyneTiaLensType.enLT_MagX
                 Dim sArray() As String
-                ' linlen_Mivanex and linlen_MagX part numbers are two codes joined by "/". Each half
+                ' enLT_Mivanex and enLT_MagX part numbers are two codes joined by "/". Each half
                 ' is localised separately and then rejoined. The part number must contain a "/",
                 ' or sArray(1) does not exist.
                 sArray = sTemp1.Split("/"c)
@@ -2320,11 +2320,11 @@ Module Systems
             ' Depth limit: a branch is extended only while its tube count is below 15, or below 8
             ' for standard lenses. This bounds the recursion.
             nConstraintWACorrectionsNosMax = 15
-            If tSys.tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.linlen_Standard Then nConstraintWACorrectionsNosMax = 8
+            If tSys.tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.enLT_CCDFocusing Then nConstraintWACorrectionsNosMax = 8
             If nSysCode < nConstraintWACorrectionsNosMax Then    'WAC corrections only
                 ' A system classed as too long is still stored above, but no more tubes are added
                 ' to it.
-                If tSys.tRes.nResClass <> ValteLixConsts.enResTrack_TooLong Then ' only carry on with ext tubes etc if it can fit
+                If tSys.tRes.nResClass <> Calcs.ResClass.enRC_ImgLTRange Then ' only carry on with ext tubes etc if it can fit
                     'bool is for case of metLens - limit nos of ext tubes on WAC corrected lens.
                     If bMeVisC Then
                         ' When bMeVisC is set, a branch holding two tubes of the linext_MeVisC and
@@ -2510,7 +2510,7 @@ Module Systems
         Dim sBasicHdEquivContrib As Single
 
         nLensFamily = tSystem.tLens.n_LensFamily
-        If nLensFamily = ValteLixConsts.CyneTiaLensType.linlen_Standard Then
+        If nLensFamily = ValteLixConsts.CyneTiaLensType.enLT_CCDFocusing Then
             sImgDistContrib = tSystem.tRes.sImgDist
             sBasicHdEquivContrib = tSystem.sHdSensorMin
             sHd_Del = sImgDistContrib - sBasicHdEquivContrib
@@ -2556,24 +2556,24 @@ Module Systems
 
                 Else
                     'all OK: add at end...
-                    If mtSystems(lSystemCurr).tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.linlen_Standard Then
+                    If mtSystems(lSystemCurr).tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.enLT_CCDFocusing Then
                         nResClass = mtSystems(lSystemCurr).tRes.nResClass
                         'can only add to All coz is queried by mag, and don't need filtered!
-                        If nResClass = ValteLixConsts.enResTrack_WACGood Then
+                        If nResClass = Calcs.ResClass.enRC_ImgInRange Then
                             SystemsColAddGood(i, mtSystems(lSystemCurr).tRes.sMeritFn, mtSystems(lSystemCurr).tLens.szName, mcolResGoodAll)
                         Else
                             'case best lens but not best mag range:
                         End If 'resclass
                     Else
                         Select Case mtSystems(lSystemCurr).tRes.nResClass
-                            Case ValteLixConsts.enResMag_Good
+                            Case Calcs.ResClass.enRC_ImgInRange
                                 ' For other families the name passed on for the system code has
                                 ' the focus type appended.
                                 szNameAddCode = mtSystems(lSystemCurr).tLens.szName & CStr(mtSystems(lSystemCurr).nSys2FocusType)
                                 SystemsColAddGood(i, mtSystems(lSystemCurr).tRes.sMeritFn, szNameAddCode, mcolResGoodAll)
-                            Case ValteLixConsts.enResTrack_Excess
+                            Case Calcs.ResClass.enRC_ImgGTRange
                                 'case best lens but not best mag range:
-                            Case ValteLixConsts.enResTrack_TooLong
+                            Case Calcs.ResClass.enRC_ImgLTRange
                         End Select 'resclass
 
                     End If
@@ -2597,7 +2597,7 @@ Module Systems
 
     ''' <summary>
     ''' Caps the number of afocal systems at nMax by removing the worst-ranked ones. With the
-    ''' optems-only setting, only linlen_Mivanex entries are removed, at most their count minus nMax.
+    ''' optems-only setting, only enLT_Mivanex entries are removed, at most their count minus nMax.
     ''' </summary>
     Private Function SystemsAfocalLimitNos(ByRef colResGoodAll As Collection) As Collection
         Dim i As Integer
@@ -2626,7 +2626,7 @@ Module Systems
                 lSystem = colResGoodAll(i)
                 If mtSystems(lSystem).tLens.bAfocal Then
                     nTot = nTot + 1
-                    If mtSystems(lSystem).tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.linlen_Mivanex Then nRemoveMivanex = nRemoveMivanex + 1
+                    If mtSystems(lSystem).tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then nRemoveMivanex = nRemoveMivanex + 1
                     ' nRemove lists the positions of afocal entries in rank order, best first.
                     ReDim Preserve nRemove(nTot)
                     nRemove(nTot) = i
@@ -2645,7 +2645,7 @@ Module Systems
                     Next i 'to delete
                 End If
             Else
-                ' k is the number of linlen_Mivanex entries that must go.
+                ' k is the number of enLT_Mivanex entries that must go.
                 k = nRemoveMivanex - nMax
                 If nRemoveMivanex > nMax Then
                     ' Same descending walk as above. The system at position j is read before that
@@ -2653,7 +2653,7 @@ Module Systems
                     For i = nTot To nMax + 1 Step -1
                         j = nRemove(i)
                         lSystem = colResGoodAll(j)
-                        If mtSystems(lSystem).tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.linlen_Mivanex Then
+                        If mtSystems(lSystem).tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then
                             nRemove2 = nRemove2 + 1
                             colResGoodAll.Remove(CInt(j))
                             If nRemove2 = k Then Exit For
@@ -2672,7 +2672,7 @@ Module Systems
     ''' the scaled range.
     ''' </summary>
     Private Function IsSysInGoodMODMagRange(ByRef lSystem As Integer, ByVal nLensFamily As Integer) As Boolean
-        If mtSystems(lSystem).tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.linlen_Standard Then
+        If mtSystems(lSystem).tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.enLT_CCDFocusing Then
             If mtSystems(lSystem).nExtTubesTotal = 0 Then
                 If mtSystems(lSystem).tRes.sFreeWDist < mtSystems(lSystem).tLens.sMOD Then Return False
             Else
@@ -3304,7 +3304,7 @@ not_in_coll:
                 End If
 
             Case SysResCols.enSR_TotalWD
-                If tSystem.tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.linlen_Mivanex Then
+                If tSystem.tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then
                     Return ""
                 Else
                     Return Format(tSystem.tRes.sTrack, "0.00mm")
@@ -3368,7 +3368,7 @@ not_in_coll:
                 End If
             Case SysResCols.enSR_TotOptoMechLen
                 If Not bTheory Then
-                    If tSystem.tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.linlen_Mivanex Then
+                    If tSystem.tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then
                         Return ""
                     Else
                         ' Lens-to-camera length is the total working distance less the free
@@ -3380,7 +3380,7 @@ not_in_coll:
                 End If
 
             Case SysResCols.enSR_FlangeChip
-                If tSystem.tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.linlen_Mivanex Then
+                If tSystem.tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then
                     Return ""
                 Else
                     ' Flange focal distance is the image distance (FFD for afocal lenses) minus Hd
@@ -3443,7 +3443,7 @@ not_in_coll:
                 If Not bTheory Then
                     If tSystem.tLens.bAfocal Then
                         'case variable DOF
-                        If tSystem.tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.linlen_MagX Then
+                        If tSystem.tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.enLT_MagX Then
                             Return CalcsDOF.DOFFormat(tSystem.tLens.tAfocal.sDOF_magX, True)
                         Else
                             Return CalcsDOF.DOFFormat(tSystem.tLens.tAfocalMivanex.sDOF, True)

@@ -1196,6 +1196,14 @@ Module ValteLixConsts
     End Sub
 
     ''' <summary>
+    ''' The highest focus type that SystemsSetup loops over from enFT_NotNeeded, the same upper end
+    ''' GetFocusTypesForLens fills.
+    ''' </summary>
+    Public Function GetFocusTypeHigh() As Short
+        Return CyneTiaFocusType.enFT_DIY
+    End Function
+
+    ''' <summary>
     ''' Names exist only for CCDLargeFormat. Other families and enFT_NotNeeded get an empty string.
     ''' </summary>
     Public Function GetFocusTypeName(ByRef nLensType As Short, ByRef nFocusType As Short) As String
@@ -2426,6 +2434,23 @@ Module ValteLixConsts
         enLT_Specials = 3
         enLT_MagX = 4
         enLT_Mivanex = 5
+        ' No lens data file uses the families below (they hold 0 to 5), so the cases naming them
+        ' in Lenses.CalcHdRange and RelCost.CostGridFill never match.
+        enLT_POA_MODULE_3D_InspecL_1_5xZoom = 6
+        enLT_Azimuth = 7
+        Liq = 8
+        Phase = 9
+        Mini = 10
+    End Enum
+
+    ''' <summary>
+    ''' Tube type slots, counted from 1 as GetExtTubePartNos fills them, for a MeVisC lens: slot 1
+    ''' is the 0.5mm and slot 2 the 1mm Pentax tube. SystemsSetupOneLensBranch stops a branch at two
+    ''' of these thin tubes, as IsExcessThinPentaxExTubes allows no more than two.
+    ''' </summary>
+    Public Enum CyneTiaExtTubeType
+        linext_MeVisC = 1
+        linext_Total = 2
     End Enum
 
     Public Enum PDFPreview

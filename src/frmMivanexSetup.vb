@@ -219,7 +219,7 @@ Public Class frmMivanexSetup
         'if area detector then show list
         If Not ReqsGetSpecImgIsLineScan() Then
             bShowList = True
-            lstObjSizeDim.SelectedIndex = ObjSizeDimTypeGet()
+            lstObjSizeDim.SelectedIndex = SystemMivanex.ObjSizeDimTypeGet()
         Else
             bShowList = False
         End If

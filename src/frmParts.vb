@@ -6,6 +6,15 @@ Friend Class frmParts
     Private mnState As Integer = 0
     Private mchildFrmPreviewPDF As frmPDFPreview
 
+    ''' <summary>
+    ''' Busy guard for the handlers, as in the other forms' SMMivanexSet: 1 is busy (wait cursor),
+    ''' 0 is ready, which is also the state mnState starts in.
+    ''' </summary>
+    Private Enum eState As Short
+        enSTATE_READY = 0
+        enSTATE_STATIC = 1
+    End Enum
+
     Private Function SMMivanexGet() As Short
         SMMivanexGet = mnState
     End Function
@@ -83,7 +92,7 @@ Friend Class frmParts
 
                 ' Only parts of the listed type (any type when all are listed) that have a model
                 ' file name are added.
-                bHasFile = bInclude And (.szFile <> CSMiscAndEnums.szZERO_LENGTH_STRING)
+                bHasFile = bInclude And (.szFile <> String.Empty)
                 If (bHasFile) Then
                     nNumberOfFiles = nNumberOfFiles + 1
                     ' The first hit allocates the array and later hits grow it by one, keeping
@@ -118,7 +127,7 @@ Friend Class frmParts
 
         Call PartInfo(nPart, szPartCode, szPartDesc, partListType)
         ' This fills the leaf name and remote path by reference. A leaf equal to
-        ' szZERO_LENGTH_STRING means the part has no model and is skipped by the callers.
+        ' String.Empty means the part has no model and is skipped by the callers.
         Call PartsList.Parts3DModelFile(nPart, nCol, partListType, sz3DFileLeafName, szPathSrcRemote)
 
         With PrepForDownLoad
@@ -307,7 +316,7 @@ Friend Class frmParts
                     'j394 after moving to VS08 began to fail adding dimensions
                     ' insert into array and take ubound rather than dimensions
                     aModel3DInfo(0) = PrepForDownLoad(nPart, nCol, nPartListTypeU, szPathSrcRemote, nFSource)
-                    If aModel3DInfo(0).szFile <> CSMiscAndEnums.szZERO_LENGTH_STRING Then
+                    If aModel3DInfo(0).szFile <> String.Empty Then
                         Models3DMultiple.Model3DDownloadDialog(szPathSrcRemote, szPathDestLocalBase, nFSource, "", aModel3DInfo, "for selected part")
                     End If
                     ' A click in a 3D column only downloads and never updates the preview.

@@ -145,7 +145,7 @@ Public Class frmStandardSetup
 
         If Not ReqsGetCD_ActivateCameraDataOptionsSLS() Then
             cmbSpecImgSize.Enabled = True
-            If ReqsGetSpecImgSizeTypeSLS() = eLensSpecImgSize.SPECIMGSIZE_USER Then
+            If ReqsGetSpecImgSizeTypeSLS() = SpecImgSize.enSIS_a_Cust Then
                 bEnableCustomSize = True
             Else
                 bEnableCustomSize = False
@@ -164,7 +164,7 @@ Public Class frmStandardSetup
         chkSpecImgSizeLineSensor.Enabled = bEnableCustomSize
 
         If Not ReqsGetCD_ActivateCameraDataOptionsSLS() Then
-            If ReqsGetSpecImgSizeTypeSLS() = eLensSpecImgSize.SPECIMGSIZE_USER Then
+            If ReqsGetSpecImgSizeTypeSLS() = SpecImgSize.enSIS_a_Cust Then
                 chkSpecImgSizeLineSensor.Visible = True
             Else
                 chkSpecImgSizeLineSensor.Visible = ValteLixConsts.IsStandardSensorLinear(ReqsGetSpecImgSizeTypeSLS)
@@ -214,7 +214,7 @@ Public Class frmStandardSetup
             sngHalfHeight = GetSpecImgSizeCustForDisplaySLS(0)
             .Text = Format(CnvHalfHeightToDispSize(sngHalfHeight), "0.0#mm")
 
-            If ReqsGetSpecImgSizeTypeSLS() <> eLensSpecImgSize.SPECIMGSIZE_USER Then
+            If ReqsGetSpecImgSizeTypeSLS() <> SpecImgSize.enSIS_a_Cust Then
                 sngHalfHeight = Requirements.GetSpecImgSizeStandardForDisplay(ReqsGetSpecImgSizeTypeSLS, 0)
                 .Text = Format(CnvHalfHeightToDispSize(sngHalfHeight), "0.0#mm")
             End If
@@ -232,7 +232,7 @@ Public Class frmStandardSetup
             sngHalfHeight = GetSpecImgSizeCustForDisplaySLS(1)
             .Text = Format(CnvHalfHeightToDispSize(sngHalfHeight), "0.0#mm")
 
-            If ReqsGetSpecImgSizeTypeSLS() <> eLensSpecImgSize.SPECIMGSIZE_USER Then
+            If ReqsGetSpecImgSizeTypeSLS() <> SpecImgSize.enSIS_a_Cust Then
                 sngHalfHeight = Requirements.GetSpecImgSizeStandardForDisplay(ReqsGetSpecImgSizeTypeSLS, 1)
                 .Text = Format(CnvHalfHeightToDispSize(sngHalfHeight), "0.0#mm")
             End If
@@ -291,7 +291,7 @@ Public Class frmStandardSetup
             nDisplayItem = ValteLixConsts.SensorDisplayOrderToSensorItem(nComboIndex)
             Call ReqsSetSpecImgSizeTypeValSLS(nDisplayItem)
             bIsLinear = ValteLixConsts.IsStandardSensorLinear(nDisplayItem)
-            If nDisplayItem <> eLensSpecImgSize.SPECIMGSIZE_USER Then
+            If nDisplayItem <> SpecImgSize.enSIS_a_Cust Then
                 Call ReqsSetSpecImgSizeLineSensorSLS(bIsLinear)
             End If
         End With
@@ -684,7 +684,7 @@ Public Class frmStandardSetup
 
         nResv = lstObjSizeDim.SelectedIndex
 
-        Call ObjSizeDimTypeSet(nResv)
+        Call SystemStandardSetup.ObjSizeDimTypeSet(nResv)
         Call UpdateGraphics()
         Call SMSLSSet(0)
     End Sub
@@ -772,7 +772,7 @@ Public Class frmStandardSetup
         If Not ReqsGetSpecImgSizeLineSensorSLS() Then
             bVisible = True
             With lstObjSizeDim
-                .SelectedIndex = ObjSizeDimTypeGet()
+                .SelectedIndex = SystemStandardSetup.ObjSizeDimTypeGet()
             End With
         Else
             bVisible = False

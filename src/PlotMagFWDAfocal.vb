@@ -803,6 +803,70 @@ NoAfocalSystemsEscape:
 
     End Sub
 
+    ''' <summary>
+    ''' Order matters: the sub-window and the scales are set before any cnvX/cnvY call, the limits
+    ''' fill the sub-window first so the cursor, the grid and the systems are drawn over it, and the
+    ''' scale buttons are laid out last, outside the sub-window, where PlotHitCheckButtons looks
+    ''' for them.
+    ''' </summary>
+    Private Sub Plot01Draw(ByVal picDrawing As PictureBox, ByVal objGraphicsAfocalLims As Graphics, _
+            ByVal objFont As Font, ByVal objFontSmall As Font, ByVal objPen As Pen, ByVal objBrush As Brush, _
+            ByRef rectPict As Rectangle, ByRef rectSubWin As Rectangle, ByRef tDrawScales As DrawScales, _
+            ByVal sMagTarg As Single, ByVal sFWDTarg As Single, ByVal tAfocalLims As AfocalConstraints)
+
+        Dim sizeOfString As SizeF
+        Dim sizeOfLabel As SizeF
+        Dim nGapLeft As Integer
+        Dim nGapRight As Integer
+        Dim nGapTop As Integer
+        Dim nGapBottom As Integer
+        Dim sPlotXMin As Single, sPlotXMax As Single, sPlotYMin As Single, sPlotYMax As Single
+
+        objGraphicsAfocalLims.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
+        ' "1000x" is a sample caption whose height sets the text bands round the grid. The widest
+        ' magnification label, the one at the full y maximum, sets the room left of the grid.
+        sizeOfString = objGraphicsAfocalLims.MeasureString("1000x", objFont)
+        sizeOfLabel = objGraphicsAfocalLims.MeasureString(Math.Pow(10, PLOT_FULL_Y_MAX) & "x", objFontSmall)
+        rectPict = New Rectangle(0, 0, picDrawing.ClientRectangle.Width, picDrawing.ClientRectangle.Height)
+        ' Left: the vertical Mag caption and the labels. Bottom: the FWD labels, then the FWD
+        ' caption with the scale buttons at its ends, a little over two lines. Top: half a line
+        ' for the top label, centred on the top grid line.
+        nGapLeft = CInt(1.5 * sizeOfString.Height + sizeOfLabel.Width)
+        nGapRight = CInt(0.5 * sizeOfString.Height)
+        nGapTop = CInt(0.5 * sizeOfString.Height)
+        nGapBottom = CInt(2.2 * sizeOfString.Height)
+        rectSubWin = New Rectangle(rectPict.Left + nGapLeft, rectPict.Top + nGapTop, _
+                        rectPict.Width - nGapLeft - nGapRight, rectPict.Height - nGapTop - nGapBottom)
+        ' Clicks on systems are looked for only inside this rectangle, and clicks on the buttons
+        ' only outside it.
+        mRectSubWinHitChk = rectSubWin
+
+        ' Scales: x is the free working distance, y the log10 of the magnification. The offsets
+        ' are the pixels of the current minimums, the bottom left corner of the sub-window.
+        sPlotXMin = PlotScaleLim(PlotOptions.PO_X_MIN)
+        sPlotXMax = PlotScaleLim(PlotOptions.PO_X_MAX)
+        sPlotYMin = PlotScaleLim(PlotOptions.PO_Y_MIN)
+        sPlotYMax = PlotScaleLim(PlotOptions.PO_Y_MAX)
+        tDrawScales.nOffsetXX = rectSubWin.Left
+        tDrawScales.nOffsetYY = rectSubWin.Bottom
+        tDrawScales.sSFXX = CSng(rectSubWin.Width / (sPlotXMax - sPlotXMin))
+        tDrawScales.sSFYY = CSng(rectSubWin.Height / (sPlotYMax - sPlotYMin))
+
+        Plot02aFWDMagLimits(objGraphicsAfocalLims, objFontSmall, objPen, objBrush, rectSubWin, _
+                        sMagTarg, sFWDTarg, tAfocalLims, sPlotXMin, sPlotXMax, sPlotYMin, sPlotYMax)
+        Plot02bCursor(objGraphicsAfocalLims, objFontSmall, objPen, objBrush, sMagTarg, sFWDTarg, _
+                        sPlotXMin, sPlotXMax, sPlotYMin, sPlotYMax)
+        Plot03GridMag(objGraphicsAfocalLims, objFont, objFontSmall, objPen, objBrush, rectPict, rectSubWin, _
+                        sizeOfString, sPlotXMin, sPlotXMax, sPlotYMin, sPlotYMax, sMagTarg)
+        Plot03GridFWD(objGraphicsAfocalLims, objFont, objFontSmall, objPen, objBrush, rectPict, rectSubWin, _
+                        sizeOfString, sPlotXMin, sPlotXMax, sPlotYMin, sPlotYMax, sFWDTarg)
+        Plot04aLenses(objGraphicsAfocalLims, objPen, objBrush, sPlotXMin, sPlotXMax, sPlotYMin, sPlotYMax)
+        Plot04bSymbols(objGraphicsAfocalLims, objFont, objPen, objBrush, rectSubWin)
+
+        Plot05ScaleLimButtons(objGraphicsAfocalLims, objFontSmall, objPen, objBrush, rectPict, rectSubWin, sizeOfString)
+
+    End Sub
+
     Private Sub Plot02aFWDMagLimits(ByVal objGraphicsAfocalLims As Graphics, ByVal objFontSmall As Font, _
             ByVal objPen As Pen, ByVal objBrush As Brush, ByVal tRectSubWin As Rectangle, _
             ByVal sMagTarg As Single, ByVal sFWDTarg As Single, ByVal tAfocalLims As AfocalConstraints, _
@@ -1172,6 +1236,47 @@ NoAfocalSystemsEscape:
         If nLens <> PLOT_NO_LENS Then
             mtPlotAfocals(nLens).rectPlotPosn = rectSpare
         End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Lays out and draws the scale buttons outside the sub-window: the x buttons under the two
+    ''' ends of the FWD axis, the y buttons left of the two ends of the magnification axis, and
+    ''' reset in the bottom left corner. The pen is left black, so the caller's frame is black.
+    ''' </summary>
+    Private Sub Plot05ScaleLimButtons(ByVal objGraphicsAfocalLims As Graphics, ByVal objFontSmall As Font, _
+            ByVal objPen As Pen, ByVal objBrush As Brush, ByVal tRectPict As Rectangle, _
+            ByVal tRectSubWin As Rectangle, ByVal sizeOfString As SizeF)
+
+        Dim nButton As PlotOptions
+        Dim sizeOfButton As SizeF
+        Dim nButtonWidth As Integer
+        Dim nXCol As Integer
+        Dim nYRow As Integer
+        Dim stringFormat As New StringFormat
+
+        ' Buttons are square, 1.2 times the larger side of "+".
+        sizeOfButton = objGraphicsAfocalLims.MeasureString("+", objFontSmall)
+        nButtonWidth = CInt(Math.Max(sizeOfButton.Width, sizeOfButton.Height) * 1.2F)
+        ' The row is the FWD caption line, below the FWD labels. The column is the left edge,
+        ' beside the vertical Mag caption.
+        nYRow = CInt(tRectSubWin.Bottom + 0.95 * sizeOfString.Height)
+        nXCol = tRectPict.Left + 2
+        mrectScaleLimButtons(PlotOptions.PO_X_MIN) = New Rectangle(tRectSubWin.Left, nYRow, nButtonWidth, nButtonWidth)
+        mrectScaleLimButtons(PlotOptions.PO_X_MAX) = New Rectangle(tRectSubWin.Right - nButtonWidth, nYRow, nButtonWidth, nButtonWidth)
+        mrectScaleLimButtons(PlotOptions.PO_Y_MIN) = New Rectangle(nXCol, tRectSubWin.Bottom - nButtonWidth, nButtonWidth, nButtonWidth)
+        mrectScaleLimButtons(PlotOptions.PO_Y_MAX) = New Rectangle(nXCol, tRectSubWin.Top, nButtonWidth, nButtonWidth)
+        mrectScaleLimButtons(PlotOptions.PO_RESET) = New Rectangle(nXCol, nYRow, nButtonWidth, nButtonWidth)
+
+        stringFormat.Alignment = StringAlignment.Center
+        stringFormat.LineAlignment = StringAlignment.Center
+        objPen.Color = Color.Black
+        For nButton = PlotOptions.PO_X_MIN To PlotOptions.PO_RESET
+            objGraphicsAfocalLims.FillRectangle(Brushes.White, PlotScaleLimButtonRect(nButton))
+            objGraphicsAfocalLims.DrawRectangle(objPen, PlotScaleLimButtonRect(nButton))
+            objGraphicsAfocalLims.DrawString(PlotScaleLimButtonText(nButton), objFontSmall, _
+                            objBrush, PlotScaleLimButtonRect(nButton), stringFormat)
+        Next nButton
 
     End Sub
 

@@ -378,6 +378,61 @@ Private Sub Plot00SetupGraphicsObjects(ByVal picDrawing As PictureBox, ByRef bit
    ' clear screen so clicks do not redraw
 End Sub
 
+''' <summary>
+''' Order matters: the sub-window and the scales are set before any cnvX/cnvY call, the grid and
+''' the selected lenses go under the target cursor and the current lens, and the scale buttons are
+''' laid out last, outside the sub-window, where PlotHitCheckButtons looks for them.
+''' </summary>
+Private Sub Plot01Draw(ByVal picDrawing As PictureBox, ByVal objGraphics As Graphics, ByVal objFont As Font _
+      , ByVal objFontSmall As Font, ByVal objPen As Pen, ByVal objBrush As Brush _
+      , ByRef rectPict As Rectangle, ByRef rectSubWin As Rectangle, ByRef tDrawScales As DrawScales _
+      , ByVal sMagTarg As Single, ByVal sFWDTarg As Single, ByVal tAfocalLims As PlotMagFWDAfocal.AfocalConstraints)
+   '----------------------------------------------------------------------
+   Dim sizeOfString As SizeF, sizeOfLabel As SizeF
+   Dim nGapLeft As Integer, nGapRight As Integer, nGapTop As Integer, nGapBottom As Integer
+   Dim sPlotXMin As Single, sPlotXMax As Single, sPlotYMin As Single, sPlotYMax As Single
+   '----------------------------------------
+   objGraphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
+   ' "1000x" is a sample caption whose height sets the text bands round the grid. The widest
+   ' magnification label, the one at the full Y minimum, sets the room left of the grid.
+   sizeOfString = objGraphics.MeasureString("1000x", objFont)
+   sizeOfLabel = objGraphics.MeasureString("-" & Pow(10, PLOT_FULL_Y_MIN) & "x", objFontSmall)
+   rectPict = New Rectangle(0, 0, picDrawing.ClientRectangle.Width, picDrawing.ClientRectangle.Height)
+   ' Left: the vertical Mag caption and the labels. Bottom: the FWD labels, then the FWD caption
+   ' with the scale buttons at its ends, a little over two lines. Top: half a line for the top
+   ' label, which is centred on the top grid line.
+   nGapLeft = CInt(1.5 * sizeOfString.Height + sizeOfLabel.Width)
+   nGapRight = CInt(0.5 * sizeOfString.Height)
+   nGapTop = CInt(0.5 * sizeOfString.Height)
+   nGapBottom = CInt(2.2 * sizeOfString.Height)
+   rectSubWin = New Rectangle(rectPict.Left + nGapLeft, rectPict.Top + nGapTop _
+         , rectPict.Width - nGapLeft - nGapRight, rectPict.Height - nGapTop - nGapBottom)
+   mRectSubWinHitChk = rectSubWin
+   '----------------------------------------
+   ' SCALES: X is the free working distance, Y the log10 of the magnification. The offsets are
+   ' the pixels of the current minimums, the bottom left corner of the sub-window.
+   sPlotXMin = PlotScaleLim(PlotButOptions.PO_X_MIN_P) : sPlotXMax = PlotScaleLim(PlotButOptions.PO_X_MAX_M)
+   sPlotYMin = PlotScaleLim(PlotButOptions.PO_Y_MIN_P) : sPlotYMax = PlotScaleLim(PlotButOptions.PO_Y_MAX_M)
+   tDrawScales.nOffsetXX = rectSubWin.Left
+   tDrawScales.nOffsetYY = rectSubWin.Bottom
+   tDrawScales.sSFXX = CSng(rectSubWin.Width / (sPlotXMax - sPlotXMin))
+   tDrawScales.sSFYY = CSng(rectSubWin.Height / (sPlotYMax - sPlotYMin))
+   '----------------------------------------
+   Plot02aFWDMagLimits(objGraphics, objFontSmall, objPen, objBrush, rectSubWin, sMagTarg, sFWDTarg, tAfocalLims _
+         , sPlotXMin, sPlotXMax, sPlotYMin, sPlotYMax)
+   Plot03GridMag(objGraphics, objFont, objFontSmall, objPen, objBrush, rectPict, rectSubWin, sizeOfString _
+         , sPlotXMin, sPlotXMax, sPlotYMin, sPlotYMax, sMagTarg)
+   Plot03GridFWD(objGraphics, objFont, objFontSmall, objPen, objBrush, rectPict, rectSubWin, sizeOfString _
+         , sPlotXMin, sPlotXMax, sPlotYMin, sPlotYMax, sFWDTarg)
+   Plot03cLensesSel(objGraphics, objFontSmall, objPen, objBrush, rectSubWin, sPlotXMin, sPlotXMax, sPlotYMin, sPlotYMax)
+   Plot03dCursor(objGraphics, objFontSmall, objPen, objBrush, sMagTarg, sFWDTarg, sPlotXMin, sPlotXMax, sPlotYMin, sPlotYMax)
+   Plot04LensCurr(objGraphics, objPen, objBrush, rectSubWin, sPlotXMin, sPlotXMax, sPlotYMin, sPlotYMax)
+   Plot04bSymbols(objGraphics, objFont, objPen, objBrush, rectSubWin)
+   '----------------------------------------
+   Plot05ScaleLimButtons(objGraphics, objFontSmall, objPen, objBrush, rectPict, rectSubWin, sizeOfString)
+   '=================================
+End Sub
+
 Private Sub Plot02aFWDMagLimits(ByVal objGraphics As Graphics, ByVal objFontSmall As Font _
          , ByVal objPen As Pen, ByVal objBrush As Brush, ByVal tRectSubWin As Rectangle _
          , ByVal sMagTarg As Single, ByVal sFWDTarg As Single, ByVal tAfocalLims As PlotMagFWDAfocal.AfocalConstraints _
@@ -696,6 +751,50 @@ End Function
 Private Sub Plot04bSymbols(ByVal objGraphicsAfocalLims As Graphics, ByVal objFont As Font _
          , ByVal objPen As Pen, ByVal objBrush As Brush, ByVal tRectSubWin As Rectangle)
    '----------------------------------------------------------------------
+   '=================================
+End Sub
+
+''' <summary>
+''' Lays out and draws the scale buttons outside the sub-window: the X pairs under the two ends of
+''' the FWD axis, the Y pairs left of the two ends of the magnification axis, and reset in the
+''' bottom left corner. The pen is left black, so the caller's frame is drawn in black.
+''' </summary>
+Private Sub Plot05ScaleLimButtons(ByVal objGraphics As Graphics, ByVal objFontSmall As Font _
+         , ByVal objPen As Pen, ByVal objBrush As Brush, ByVal tRectPict As Rectangle, ByVal tRectSubWin As Rectangle _
+         , ByVal sizeOfString As SizeF)
+   '----------------------------------------------------------------------
+   Dim btnOption As PlotButOptions
+   Dim sizeOfButton As SizeF
+   Dim nButtonWidth As Integer
+   Dim nXCol As Integer, nYRow As Integer
+   Dim objStringFormat As StringFormat
+   '----------------------------------------
+   ' Buttons are square, 1.2 times the larger side of "+".
+   sizeOfButton = objGraphics.MeasureString("+", objFontSmall)
+   nButtonWidth = CInt(Max(sizeOfButton.Width, sizeOfButton.Height) * 1.2!)
+   ' The row is the FWD caption line, below the FWD labels. The column is the left edge, beside
+   ' the vertical Mag caption.
+   nYRow = CInt(tRectSubWin.Bottom + 0.95 * sizeOfString.Height)
+   nXCol = tRectPict.Left + 2
+   mrectScaleLimButtons(PlotButOptions.PO_X_MIN_m) = New Rectangle(tRectSubWin.Left, nYRow, nButtonWidth, nButtonWidth)
+   mrectScaleLimButtons(PlotButOptions.PO_X_MIN_P) = New Rectangle(tRectSubWin.Left + nButtonWidth, nYRow, nButtonWidth, nButtonWidth)
+   mrectScaleLimButtons(PlotButOptions.PO_X_MAX_M) = New Rectangle(tRectSubWin.Right - 2 * nButtonWidth, nYRow, nButtonWidth, nButtonWidth)
+   mrectScaleLimButtons(PlotButOptions.PO_X_MAX_p) = New Rectangle(tRectSubWin.Right - nButtonWidth, nYRow, nButtonWidth, nButtonWidth)
+   mrectScaleLimButtons(PlotButOptions.PO_Y_MIN_m) = New Rectangle(nXCol, tRectSubWin.Bottom - nButtonWidth, nButtonWidth, nButtonWidth)
+   mrectScaleLimButtons(PlotButOptions.PO_Y_MIN_P) = New Rectangle(nXCol, tRectSubWin.Bottom - 2 * nButtonWidth, nButtonWidth, nButtonWidth)
+   mrectScaleLimButtons(PlotButOptions.PO_Y_MAX_M) = New Rectangle(nXCol, tRectSubWin.Top + nButtonWidth, nButtonWidth, nButtonWidth)
+   mrectScaleLimButtons(PlotButOptions.PO_Y_MAX_p) = New Rectangle(nXCol, tRectSubWin.Top, nButtonWidth, nButtonWidth)
+   mrectScaleLimButtons(PlotButOptions.PO_Z_RESET) = New Rectangle(nXCol, nYRow, nButtonWidth, nButtonWidth)
+   '----------------------------------------
+   objStringFormat = New StringFormat()
+   objStringFormat.Alignment = System.Drawing.StringAlignment.Center
+   objStringFormat.LineAlignment = System.Drawing.StringAlignment.Center
+   objPen.Color = Color.Black
+   For btnOption = PlotButOptions.PO_X_MIN_m To PlotButOptions.PO_Z_RESET
+      objGraphics.FillRectangle(Brushes.White, PlotScaleLimButtonRect(btnOption))
+      objGraphics.DrawRectangle(objPen, PlotScaleLimButtonRect(btnOption))
+      objGraphics.DrawString(PlotScaleLimButtonText(btnOption), objFontSmall, objBrush, PlotScaleLimButtonRect(btnOption), objStringFormat)
+   Next
    '=================================
 End Sub
 

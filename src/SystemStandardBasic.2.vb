@@ -214,7 +214,7 @@ Partial Module SystemStandardBasic
 		ValteLixConsts.MagMaxMinModifiedStandard(sLensesMagRangeSF, tLens.sMagMin, tLens.sMagMax, False,
 												 tMagInfo(i).sMin_NNN, tMagInfo(i).sMax_NNN)
 		If bTL1 Then
-			i = LensMagRange.enLMV_2IN_NOM
+			i = LensMagRange.enLMV_2IN_RANGE_REV
 			' Range 2 is the reversed lens at scale 1; range 3 is the reversed lens with the
 			' user's scale.
 			ValteLixConsts.MagMaxMinModifiedStandard(1, tLens.sMagMin, tLens.sMagMax, True,

@@ -217,20 +217,20 @@ Partial Module SystemStandardBasic
                     ' overrides what differs.
                     SensorsGridColDefaults(nColTot, szFormat, nWidth, nAlignment, bFloatPoint, bVisible, szFontName, nFontsize, nFontStyle)
                     Select Case nColTot
-                        Case VBFixedGrid.smClItemNo
+                        Case CameraDataCols.enCDC_SysNos
                             bVisible = False
-                        Case VBFixedGrid.smClCamMake
+                        Case CameraDataCols.enCDC_Maker
                             nAlignment = DataGridViewContentAlignment.MiddleLeft
                             ' The maker column is hidden when all cameras share one maker.
                             bVisible = Not (CameraData.CameraMakerIsUnique)
-                        Case VBFixedGrid.smClSensor
+                        Case CameraDataCols.enCDC_CameraName
                             nAlignment = DataGridViewContentAlignment.MiddleCenter
                             nFontStyle = (FontStyle.Bold)
-                        Case VBFixedGrid.smClItemType
+                        Case CameraDataCols.enCDC_Select
                             bVisible = False
-                        Case VBFixedGrid.smClSensorSize
+                        Case CameraDataCols.enCDC_PartCode
                             nAlignment = DataGridViewContentAlignment.MiddleLeft
-                        Case VBFixedGrid.smClSensorCA
+                        Case CameraDataCols.enCDC_CameraAdaptor
                             ' The CA column is shown only for CA type -1, which is the INI
                             ' default.
                             If BLS_SensorOptions_CAType = -1 Then
@@ -238,11 +238,11 @@ Partial Module SystemStandardBasic
                             Else
                                 bVisible = False
                             End If
-                        Case VBFixedGrid.smClResObject
+                        Case CameraDataCols.enCDC_LineScan
                             bVisible = False
-                        Case VBFixedGrid.smClResSensor
+                        Case CameraDataCols.enCDC_CBD
                             bVisible = False
-                        Case VBFixedGrid.smClSensorWith
+                        Case CameraDataCols.enCDC_SensorWidth
                             szFormat = "0.00mm"
                             bFloatPoint = True
                             ' For area sensors, the dimension chosen as object size is bold and
@@ -255,7 +255,7 @@ Partial Module SystemStandardBasic
                                     nFontsize = 7
                                 End If
                             End If
-                        Case VBFixedGrid.smClSensorHeightFullSize
+                        Case CameraDataCols.enCDC_SensorHeight
                             szFormat = "0.00mm"
                             bFloatPoint = True
                             ' Height and diameter columns are hidden for line sensors.
@@ -267,7 +267,7 @@ Partial Module SystemStandardBasic
                                     nFontsize = 7
                                 End If
                             End If
-                        Case VBFixedGrid.smClSensorDiaFullSize
+                        Case CameraDataCols.enCDC_SensorDiag
                             szFormat = "0.00mm"
                             bFloatPoint = True
                             bVisible = Not (BLS_KeyParamLineSensor)
@@ -278,17 +278,17 @@ Partial Module SystemStandardBasic
                                     nFontsize = 7
                                 End If
                             End If
-                        Case VBFixedGrid.smClSensorRes
+                        Case CameraDataCols.enCDC_PixelWidth
                             szFormat = "0.00um"
                             bFloatPoint = True
                             If BLS_KeyParamLineSensor = False Then nFontStyle = FontStyle.Bold
-                        Case VBFixedGrid.smClSensorViewingF
+                        Case CameraDataCols.enCDC_Price
                             bVisible = False
                     End Select
 
                     ' The item type column is created as a button column. Every other column is a
                     ' formatted text column.
-                    If nColTot = VBFixedGrid.smClItemType Then
+                    If nColTot = CameraDataCols.enCDC_Select Then
                         'the buttons currently will be only the code--items off
                         .Add(DataGridViewRoutines.DGV_CreateColButton(CameraData.CameraGridHeader(nColTot, szDummy), nWidth, bVisible))
                     Else
@@ -314,13 +314,13 @@ Partial Module SystemStandardBasic
                     For nCont = 0 To 12
                         nCol = nCont
                         Select Case nCont
-                            ' This range depends on the VBFixedGrid order: every column from
-                            ' smClResSensor to smClSensorRes gets a numeric value, so the float
+                            ' This range depends on the CameraDataCols order: every column from
+                            ' enCDC_CBD to enCDC_PixelWidth gets a numeric value, so the float
                             ' formats apply. Reordering the enum moves columns between numeric and
                             ' text content.
-                            Case VBFixedGrid.smClResSensor To VBFixedGrid.smClSensorRes
+                            Case CameraDataCols.enCDC_CBD To CameraDataCols.enCDC_PixelWidth
                                 tObjCell(nCol) = CameraData.CameraGridContentNum(lPtr, nCont)
-                            Case VBFixedGrid.smClSensorCA
+                            Case CameraDataCols.enCDC_CameraAdaptor
                                 ' A fixed suffix is stripped from the CA text before display.
                                 tObjCell(nCol) = CameraData.CameraGridContent(nRow, lPtr, nCont).Replace("/Nikon", "")
                             Case Else
@@ -337,9 +337,9 @@ Partial Module SystemStandardBasic
             ' Only the first six columns are fitted. The sensor column includes its header in the
             ' fit, and the others ignore the header.
             For nCol = 0 To 5
-                If nCol < VBFixedGrid.smClSensor Then
+                If nCol < CameraDataCols.enCDC_CameraName Then
                     .AutoResizeColumn(nCol, DataGridViewAutoSizeColumnMode.DisplayedCellsExceptHeader)
-                ElseIf nCol > VBFixedGrid.smClSensor Then
+                ElseIf nCol > CameraDataCols.enCDC_CameraName Then
                     .AutoResizeColumn(nCol, DataGridViewAutoSizeColumnMode.DisplayedCellsExceptHeader)
                 Else
                     .AutoResizeColumn(nCol, DataGridViewAutoSizeColumnMode.DisplayedCells)
@@ -347,12 +347,13 @@ Partial Module SystemStandardBasic
             Next nCol
 
             If BLS_KeyParamLineSensor = False Then
-                For nCol = VBFixedGrid.smClSensorHeightFullSize To VBFixedGrid.smClSensorDiaFullSize
-                    ' This compares the object-size type with a column index. It relies on the
-                    ' SpecObjSizeDim values equalling the VBFixedGrid column numbers. The column
-                    ' that matches the chosen dimension keeps its fixed width, and the others are
-                    ' fitted and widened by 4 pixels.
-                    If BLS_KeyParamObjSizeDimType <> nCol Then
+                For nCol = CameraDataCols.enCDC_SensorHeight To CameraDataCols.enCDC_SensorDiag
+                    ' This compares the object-size type with the column's offset from the
+                    ' height column: SpecObjSizeDim height, width, diameter (0 to 2) follow the
+                    ' same order as these three columns. The column that matches the chosen
+                    ' dimension keeps its fixed width, and the others are fitted and widened by 4
+                    ' pixels.
+                    If BLS_KeyParamObjSizeDimType <> nCol - CameraDataCols.enCDC_SensorHeight Then
                         .AutoResizeColumn(nCol, DataGridViewAutoSizeColumnMode.DisplayedCellsExceptHeader)
                         .Columns(nCol).Width += 4
                     End If
@@ -385,31 +386,31 @@ Partial Module SystemStandardBasic
     ''' </summary>
     Private Function SensorsGridColWidth(ByRef nItem As Short) As Short
         Select Case nItem
-            Case VBFixedGrid.smClItemNo
+            Case CameraDataCols.enCDC_SysNos
                 Return 20
-            Case VBFixedGrid.smClCamMake
+            Case CameraDataCols.enCDC_Maker
                 Return 60
-            Case VBFixedGrid.smClSensor
+            Case CameraDataCols.enCDC_CameraName
                 Return 130
-            Case VBFixedGrid.smClItemType
+            Case CameraDataCols.enCDC_Select
                 Return 50
-            Case VBFixedGrid.smClSensorSize
+            Case CameraDataCols.enCDC_PartCode
                 Return 50
-            Case VBFixedGrid.smClSensorCA
+            Case CameraDataCols.enCDC_CameraAdaptor
                 Return 25
-            Case VBFixedGrid.smClResObject
+            Case CameraDataCols.enCDC_LineScan
                 Return 25
-            Case VBFixedGrid.smClResSensor
+            Case CameraDataCols.enCDC_CBD
                 Return 20
-            Case VBFixedGrid.smClSensorHeightFullSize
+            Case CameraDataCols.enCDC_SensorHeight
                 Return 60
-            Case VBFixedGrid.smClSensorWith
+            Case CameraDataCols.enCDC_SensorWidth
                 Return 60
-            Case VBFixedGrid.smClSensorDiaFullSize
+            Case CameraDataCols.enCDC_SensorDiag
                 Return 60
-            Case VBFixedGrid.smClSensorRes
+            Case CameraDataCols.enCDC_PixelWidth
                 Return 60
-            Case VBFixedGrid.smClSensorViewingF
+            Case CameraDataCols.enCDC_Price
                 Return 50
             Case Else
                 Return 50
@@ -468,7 +469,7 @@ Partial Module SystemStandardBasic
         szIdent = "STDBASKeyParamResCnvFac"
         mnResConvFactorSensorType = CType(CType(INICode.ReadFromINIString(szDummy, szIdent, CStr(0)), Integer), BLS_ResConversionFactorSensor)
 
-        For nPlot = PlotType.DIMENSIONS To PlotType.FORCES
+        For nPlot = PlotType.DIMENSIONS To PlotType.DISTANCES
             ' The per-plot keys reuse the "STDBASKeyParamObjSizeTypeDim" prefix with the plot
             ' number appended. They hold the primary axis location, while the key without a suffix
             ' holds the size dimension type. Renaming either key makes existing INI files fall
@@ -521,7 +522,7 @@ Partial Module SystemStandardBasic
         INICode.WriteToINIString(szDummy, szIdent, CStr(mnResConvFactorSensorType))
 
 
-        For nPlot = PlotType.DIMENSIONS To PlotType.FORCES
+        For nPlot = PlotType.DIMENSIONS To PlotType.DISTANCES
             szIdent = "STDBASKeyParamObjSizeTypeDim" & CStr(nPlot)
             INICode.WriteToINIString(szDummy, szIdent, CStr(CType(BLS_KeyParamPrimary(nPlot), Integer)))
             INI_SavePlotScales(szDummy, nPlot)

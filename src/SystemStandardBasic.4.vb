@@ -222,7 +222,7 @@ Partial Module SystemStandardBasic
                     ' Width w gives height 3w/4. For example, 4 gives 3.
                     Call Requirements.ReqsSetSpecImgSizeCustHeight(sVal / (4.0F / 3.0F))
                     Call Requirements.ReqsSetSpecImgSizeCustWidth(sVal)
-                Case ValteLixConsts.SpecObjSizeDim.enSOS_diag
+                Case ValteLixConsts.SpecObjSizeDim.enSOS_dia
                     ' A diagonal d is split as a 3-4-5 triangle. For example, 5 gives height 3 and
                     ' width 4. Any other dimension type writes nothing.
                     Call Requirements.ReqsSetSpecImgSizeCustHeight(sVal * TICK_SF_MAJOR)

@@ -21,7 +21,7 @@ Partial Module SystemStandardBasic
         If BLS_MultiLensNos() = 0 Then BLS_LensListHeight = 0 : lstLenses.Visible = False : Exit Sub
         nLensNos = BLS_MultiLensNos()
 
-        nSpacing = lstLenses.ItemHeight + 1 : sTEMP = "" : nPlotNo = PlotType.enPLT_02_CURVE_SYSO
+        nSpacing = lstLenses.ItemHeight + 1 : sTEMP = "" : nPlotNo = PlotType.DISTANCES
 
         nBottom = mtPlotData(nPlotNo).tOutlineRect.Bottom : nRight = mtPlotData(nPlotNo).tOutlineRect.Right
         sTempObjDia = BLS_KeyParamValMagAbs : sTempSensor = BLS_KeyParamValDimSensor : sTempObj = BLS_KeyParamValDimObj
@@ -53,7 +53,7 @@ Partial Module SystemStandardBasic
                     sTEMP = tLens.szName & " ["
 
                     Select Case tLensMagStatus
-                        Case LensMagRange.enLMV_2WITHIN_RANGE_REV, LensMagRange.enLMV_3APPROACH_RANGE_REV : sTEMP = sTEMP & "r"
+                        Case LensMagRange.enLMV_2IN_RANGE_REV, LensMagRange.enLMV_3IN_RANGE_REV_EXTENDED : sTEMP = sTEMP & "r"
                     End Select
 
                     'MAG RANGE FITS?
@@ -94,7 +94,7 @@ Partial Module SystemStandardBasic
         Dim nItem As Short, nWidth As Integer, nAlignment As Integer
         Dim bVisible As Boolean, bFloatPoint As Boolean, bCreateButton As Boolean
         Dim szFormat As String, szColHeaderPost As String, nFontsize As Integer, szFontName As String, nFontStyle As FontStyle
-        ' Slots 0 to 12 are indexed by column enum value up to enLDC_Select, so the bound must
+        ' Slots 0 to 12 are indexed by column enum value up to enLDC_Select_Last, so the bound must
         ' stay at least that value. SetValues fills cells in array order.
         Dim sValues(12) As Object, sValue As Single, sValue2 As Single, Row As DataGridViewRow
         Dim nLens As Integer, nLensMarker As Integer
@@ -119,19 +119,19 @@ Partial Module SystemStandardBasic
                     LensesGridColDefaults(i, szFormat, nWidth, nAlignment, bFloatPoint, bVisible, szFontName, nFontsize, nFontStyle)
                     Select Case i
                         Case BSD_LensDataCols.enLDC_SysNos : bVisible = True
-                        Case BSD_LensDataCols.enLDC_SysName : nAlignment = DataGridViewContentAlignment.MiddleCenter : nFontStyle = FontStyle.Bold
+                        Case BSD_LensDataCols.enLDC_LensName : nAlignment = DataGridViewContentAlignment.MiddleCenter : nFontStyle = FontStyle.Bold
                         Case BSD_LensDataCols.enLDC_Orientation : nAlignment = DataGridViewContentAlignment.MiddleLeft
-                        Case BSD_LensDataCols.enLDC_EFLActual : szFormat = "0.##mm" : bFloatPoint = True
-                        Case BSD_LensDataCols.enLDC_FWDActual : szFormat = "0.0mm" : bFloatPoint = True
+                        Case BSD_LensDataCols.enLDC_EFL : szFormat = "0.##mm" : bFloatPoint = True
+                        Case BSD_LensDataCols.enLDC_FWD : szFormat = "0.0mm" : bFloatPoint = True
                         Case BSD_LensDataCols.enLDC_ObjCirc : szFormat = "0.##mm" : bFloatPoint = True
                         Case BSD_LensDataCols.enLDC_ImageCirc : szFormat = "0.##mm" : bFloatPoint = True
                         ' Minimum object distance is hidden for line sensors.
-                        Case BSD_LensDataCols.enLDC_MinObjDist : szFormat = "0.00mm" : bFloatPoint = True : bVisible = Not (BLS_KeyParamLineSensor)
+                        Case BSD_LensDataCols.enLDC_MOD : szFormat = "0.00mm" : bFloatPoint = True : bVisible = Not (BLS_KeyParamLineSensor)
                         Case BSD_LensDataCols.enLDC_Mag
                             ' The Mag column is hidden but still filled.
                             bVisible = False
                         Case BSD_LensDataCols.enLDC_MagRange : bVisible = True
-                        Case BSD_LensDataCols.enLDC_Cost : bVisible = HasCosts()
+                        Case BSD_LensDataCols.enLDC_Price : bVisible = HasCosts()
                     End Select
                     ' The last column is a button column. All earlier columns are text columns.
                     If i = BSD_LensDataCols.enLDC_Select_Last Then
@@ -161,11 +161,11 @@ Partial Module SystemStandardBasic
                     nItem = j - 1
                     .Item(nItem).HeaderCell.Value = CStr(j)
 
-                    For i = BSD_LensDataCols.enLDC_SysNos To BSD_LensDataCols.enLDC_Select
+                    For i = BSD_LensDataCols.enLDC_SysNos To BSD_LensDataCols.enLDC_Select_Last
                         k = i
                         Select Case i
                             Case BSD_LensDataCols.enLDC_ObjCirc, BSD_LensDataCols.enLDC_ImageCirc, _
-                                BSD_LensDataCols.enLDC_EFLActual, BSD_LensDataCols.enLDC_FWDActual, BSD_LensDataCols.enLDC_MinObjDist, _
+                                BSD_LensDataCols.enLDC_EFL, BSD_LensDataCols.enLDC_FWD, BSD_LensDataCols.enLDC_MOD, _
                                 BSD_LensDataCols.enLDC_Mag
                                 ' Numeric columns get Single values, so the column format strings
                                 ' such as "0.##mm" apply.
@@ -180,7 +180,7 @@ Partial Module SystemStandardBasic
 
             ' The loop stops at enLDC_Cost, so the button column keeps its set width. Lens name,
             ' orientation and every column after orientation are sized without their headers.
-            For i = BSD_LensDataCols.enLDC_SysNos To BSD_LensDataCols.enLDC_Cost
+            For i = BSD_LensDataCols.enLDC_SysNos To BSD_LensDataCols.enLDC_Price
                 Select Case i
                     Case BSD_LensDataCols.enLDC_LensName, BSD_LensDataCols.enLDC_Orientation : .AutoResizeColumn(i, DataGridViewAutoSizeColumnMode.DisplayedCellsExceptHeader)
                     Case Is > BSD_LensDataCols.enLDC_Orientation : .AutoResizeColumn(i, DataGridViewAutoSizeColumnMode.DisplayedCellsExceptHeader)
@@ -204,11 +204,11 @@ Partial Module SystemStandardBasic
                 '13
                 i = BSD_LensDataCols.enLDC_MagRange
                 Select Case tMagStatus
-                    ' Min-limit and reversed-within statuses show green. Max-limit and
-                    ' reversed-approach statuses show yellow. Every other status, including out of
-                    ' range, shows red.
-                    Case LensMagRange.enLMV_0ON_MIN_LIMIT, LensMagRange.enLMV_2WITHIN_RANGE_REV : Row.Cells(i).Style.BackColor = Color.Chartreuse
-                    Case LensMagRange.enLMV_1ON_MAX_LIMIT, LensMagRange.enLMV_3APPROACH_RANGE_REV : Row.Cells(i).Style.BackColor = Color.Yellow
+                    ' In-range statuses, forward or reversed, show green, as on the plot. Extended
+                    ' range statuses show yellow. Every other status, including out of range,
+                    ' shows red.
+                    Case LensMagRange.enLMV_0IN_RANGE, LensMagRange.enLMV_2IN_RANGE_REV : Row.Cells(i).Style.BackColor = Color.Chartreuse
+                    Case LensMagRange.enLMV_1IN_RANGE_EXTENDED, LensMagRange.enLMV_3IN_RANGE_REV_EXTENDED : Row.Cells(i).Style.BackColor = Color.Yellow
                     Case Else : Row.Cells(i).Style.BackColor = Color.Red
                 End Select
 
@@ -241,7 +241,7 @@ Partial Module SystemStandardBasic
         Select Case nItem
             ' nLens here is the 1-based list position, not a lens pointer.
             Case BSD_LensDataCols.enLDC_SysNos : Return Format$(nLens, "0")
-            Case BSD_LensDataCols.enLDC_SysName : Return tLens.szName
+            Case BSD_LensDataCols.enLDC_LensName : Return tLens.szName
             Case BSD_LensDataCols.enLDC_Orientation
 
                 ' Lenses that cannot be reversed always show "Standard", whatever their mag
@@ -249,11 +249,11 @@ Partial Module SystemStandardBasic
                 If IsLensReversible(tLens) = False Then Return "Standard "
 
                 Select Case nMagRangeStatus
-                    Case LensMagRange.enLMV_2WITHIN_RANGE_REV, LensMagRange.enLMV_3APPROACH_RANGE_REV : Return "Reverse "
+                    Case LensMagRange.enLMV_2IN_RANGE_REV, LensMagRange.enLMV_3IN_RANGE_REV_EXTENDED : Return "Reverse "
                     Case Else : Return "Forward "
                 End Select
 
-            Case BSD_LensDataCols.enLDC_Iris : Return "F/" & Format$(tLens.sFNosInfin, "0.#")
+            Case BSD_LensDataCols.enLDC_FNos : Return "F/" & Format$(tLens.sFNosInfin, "0.#")
             Case BSD_LensDataCols.enLDC_MagRange
 
                 Dim sResOptScale As Single, sTolLower As Single, sTolUpper As Single, sTolLowerABS As Single, sTolUpperABS As Single
@@ -266,7 +266,7 @@ Partial Module SystemStandardBasic
                     bAllowanceForLensReverse = False
                 Else
                     Select Case nMagRangeStatus
-                        Case LensMagRange.enLMV_2WITHIN_RANGE_REV, LensMagRange.enLMV_3APPROACH_RANGE_REV : bAllowanceForLensReverse = True
+                        Case LensMagRange.enLMV_2IN_RANGE_REV, LensMagRange.enLMV_3IN_RANGE_REV_EXTENDED : bAllowanceForLensReverse = True
                         Case Else : bAllowanceForLensReverse = False
                     End Select
                 End If
@@ -287,7 +287,7 @@ Partial Module SystemStandardBasic
                     End If
                 End If
 
-            Case BSD_LensDataCols.enLDC_Cost
+            Case BSD_LensDataCols.enLDC_Price
                 ' Format "0.##" drops trailing zeros, so 12.50 shows as "12.5" and 12 shows as
                 ' "12", followed by the currency symbol.
                 Return Format$(tLens.sCost, "0.##") & GetCurrSymb()
@@ -305,8 +305,8 @@ Partial Module SystemStandardBasic
 
         ' Columns without a case return 0, the default for Single.
         Select Case nItem
-            Case BSD_LensDataCols.enLDC_EFLActual : Return getOMLensEFL(tLens, sMag)
-            Case BSD_LensDataCols.enLDC_FWDActual
+            Case BSD_LensDataCols.enLDC_EFL : Return getOMLensEFL(tLens, sMag)
+            Case BSD_LensDataCols.enLDC_FWD
                 Dim bPrismType As Boolean, sPrismLen As Single
                 ' bPrismType is always False here. Only the prism module length depends on the
                 ' lens.
@@ -316,7 +316,7 @@ Partial Module SystemStandardBasic
             ' The object circle follows from magnification and design image size alone.
             Case BSD_LensDataCols.enLDC_ObjCirc : Return LensObjSizeMaxCalc(sMag, tLens.sImgSizeDesign)  'No margin!
             Case BSD_LensDataCols.enLDC_ImageCirc : Return tLens.sImgSizeDesign
-            Case BSD_LensDataCols.enLDC_MinObjDist : Return tLens.sMOD
+            Case BSD_LensDataCols.enLDC_MOD : Return tLens.sMOD
 
         End Select
 
@@ -337,17 +337,17 @@ Partial Module SystemStandardBasic
 
         Select Case nItem
             Case BSD_LensDataCols.enLDC_SysNos : Return 20
-            Case BSD_LensDataCols.enLDC_SysName : Return 130
+            Case BSD_LensDataCols.enLDC_LensName : Return 130
             Case BSD_LensDataCols.enLDC_Orientation : Return 70
-            Case BSD_LensDataCols.enLDC_Iris : Return 35
+            Case BSD_LensDataCols.enLDC_FNos : Return 35
             Case BSD_LensDataCols.enLDC_ObjCirc : Return 45 'FIELD COVERAGE
             Case BSD_LensDataCols.enLDC_ImageCirc : Return 45 'SENSOR COVERAGE
-            Case BSD_LensDataCols.enLDC_EFLActual : Return 50
-            Case BSD_LensDataCols.enLDC_FWDActual : Return 50
+            Case BSD_LensDataCols.enLDC_EFL : Return 50
+            Case BSD_LensDataCols.enLDC_FWD : Return 50
             Case BSD_LensDataCols.enLDC_Mag : Return 60
-            Case BSD_LensDataCols.enLDC_MinObjDist : Return 60  'MOD
+            Case BSD_LensDataCols.enLDC_MOD : Return 60  'MOD
             Case BSD_LensDataCols.enLDC_MagRange : Return 60
-            Case BSD_LensDataCols.enLDC_Cost : Return 50
+            Case BSD_LensDataCols.enLDC_Price : Return 50
             Case Else : Return 50
         End Select
 
@@ -358,20 +358,20 @@ Partial Module SystemStandardBasic
 
         Select Case nItem
             Case BSD_LensDataCols.enLDC_SysNos : Return "#" & szPostFix
-            Case BSD_LensDataCols.enLDC_SysName : Return "Lens Name" & szPostFix
+            Case BSD_LensDataCols.enLDC_LensName : Return "Lens Name" & szPostFix
             Case BSD_LensDataCols.enLDC_Orientation : Return "Orientation" & szPostFix
             Case BSD_LensDataCols.enLDC_ObjCirc : Return "Max object dia" & szPostFix
             Case BSD_LensDataCols.enLDC_ImageCirc : Return "Max image dia" & szPostFix
-            Case BSD_LensDataCols.enLDC_EFLActual : Return "EFL real" & szPostFix
-            Case BSD_LensDataCols.enLDC_FWDActual : Return "FWD real" & szPostFix
-            Case BSD_LensDataCols.enLDC_Iris : Return "F/Nos" & szPostFix
-            Case BSD_LensDataCols.enLDC_MinObjDist : Return "Min object dist" & szPostFix
+            Case BSD_LensDataCols.enLDC_EFL : Return "EFL real" & szPostFix
+            Case BSD_LensDataCols.enLDC_FWD : Return "FWD real" & szPostFix
+            Case BSD_LensDataCols.enLDC_FNos : Return "F/Nos" & szPostFix
+            Case BSD_LensDataCols.enLDC_MOD : Return "Min object dist" & szPostFix
             Case BSD_LensDataCols.enLDC_Mag : Return "Mag" & szPostFix
             ' The scale is shown only above 1. In format "0x]", "x" and "]" are literal, so 2.4
             ' becomes " [scaled: 2x]" and 2.6 becomes " [scaled: 3x]".
             Case BSD_LensDataCols.enLDC_MagRange : Return "Mag range" & _
                                     If(Requirements.ReqsGetResOptMagScale() > 1.0F, " [scaled: " & Format$(Requirements.ReqsGetResOptMagScale(), "0x]"), "") & szPostFix
-            Case BSD_LensDataCols.enLDC_Cost : Return "Price" & szPostFix
+            Case BSD_LensDataCols.enLDC_Price : Return "Price" & szPostFix
             Case Else : Return szPostFix
         End Select
 
@@ -416,7 +416,7 @@ Partial Module SystemStandardBasic
         'SCAN THROUGH LENSES
         nLensNo = 1 : j = mnLensesSTD : sTempObjDia = BLS_KeyParamValMagAbs
 
-        tPDAX = mtPlotData(nPlot).tPlotDataAxis(PlotAxisNo.PRIMARY_RHS)
+        tPDAX = mtPlotData(nPlot).tPlotDataAxis(AxisTypeLocation.RIGHT)
 
         'DEBUG MODE DISPLAYS ACTUAL SENSOR POSITIONS IN BLACK OUTLINE BOXES TO THE RIGHT OF THE PLOT AREA
         nDimHeight = CInt(TEMPsizeObj.Height / 2.0F)
@@ -604,7 +604,7 @@ Partial Module SystemStandardBasic
         ' Graphics object belongs to the caller.
         objGraphics.SetClip(LensesPlot_05xPrepClipRegion(nPlot), Drawing2D.CombineMode.Replace)
 
-        With mtPlotData(nPlot).tPlotDataAxis(PlotAxisNo.PRIMARY_RHS) : End With
+        With mtPlotData(nPlot).tPlotDataAxis(AxisTypeLocation.RIGHT) : End With
 
         nBoxLast = mtLensMarkerBoxes.nBoxes - 1
 

@@ -519,14 +519,14 @@ Partial Module SystemStandardBasic
                         ' Any other sensor result falls through to the lens and scale-button
                         ' checks.
                         Select Case sensorHitChkOptions
-                            Case BasicHitChkOptions.SENSOR_NAME_CLICK
+                            Case BasicHitChkOptions.SENSOR_NAMES_SENSOR
                                 mnSensorPlotClicked = nPlotType
                                 SensorSelPrepData(nYTmp)
                                 Return sensorHitChkOptions
-                            Case BasicHitChkOptions.SENSOR_BLUE_DATUM_CLICK
+                            Case BasicHitChkOptions.SENSOR_NAMES_MARKER
                                 mnSensorPlotClicked = nPlotType
                                 Return sensorHitChkOptions
-                            Case BasicHitChkOptions.SENSOR_BLUE_DATUM_TOGGLE_CLICK
+                            Case BasicHitChkOptions.SENSOR_NAMES_BOX
                                 mnSensorPlotClicked = nPlotType
                                 Return sensorHitChkOptions
                         End Select
@@ -562,9 +562,9 @@ Partial Module SystemStandardBasic
             For nPlotType = PlotType.DIMENSIONS To PlotType.DISTANCES
                 For nAxisIndex = AxisTypeLocation.LEFT To AxisTypeLocation.RIGHT
 
-                    ' Walks PlotButOptions from PO_Y_MIN_m to PO_Y_DATUM, so the buttons must be
+                    ' Walks PlotButOptions from PO_Y_MIN_m to PO_Z_RESET, so the buttons must be
                     ' contiguous in that enum.
-                    For nPlotButOptions = PlotButOptions.PO_Y_MIN_m To PlotButOptions.PO_Y_DATUM
+                    For nPlotButOptions = PlotButOptions.PO_Y_MIN_m To PlotButOptions.PO_Z_RESET
                         bHitMouseOverAxis = mrectScaleLimButtons(nPlotType, nAxisIndex, nPlotButOptions).Contains(CInt(nX), CInt(nY))
                         If bHitMouseOverAxis Then
                             nPlot = nPlotType
@@ -587,7 +587,7 @@ Partial Module SystemStandardBasic
                                     PlotScaleLimMaxDecr(mtPlotData(nHitPlot).tPlotDataAxis(nAxisIndex).sScaleLims, PlotButOptions.PO_Y_MIN_P, nYMinP, nYMin, PlotButOptions.PO_Y_MAX_M, nYMaxM, nYMax, nIntY)
                                 Case PlotButOptions.PO_Y_MAX_P
                                     PlotScaleLimMaxIncr(mtPlotData(nHitPlot).tPlotDataAxis(nAxisIndex).sScaleLims, PlotButOptions.PO_Y_MAX_M, nYMaxM, nYMax, nIntY)
-                                Case PlotButOptions.PO_Y_DATUM
+                                Case PlotButOptions.PO_Z_RESET
                                     PlotScaleLimsReset(nPlotType)
                             End Select
                             ' Only a RIGHT axis change is copied to the RIGHT_SENSORNAMES axis, so
@@ -660,7 +660,7 @@ Partial Module SystemStandardBasic
                 PlotScaleLimButtonText = "↓"
             Case PlotButOptions.PO_Y_MAX_P
                 PlotScaleLimButtonText = "↑"
-            Case PlotButOptions.PO_Y_DATUM
+            Case PlotButOptions.PO_Z_RESET
                 PlotScaleLimButtonText = "r"
             ' Unknown options get an empty caption.
             Case Else

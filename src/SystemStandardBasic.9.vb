@@ -111,7 +111,7 @@ Partial Module SystemStandardBasic
 
     ''' <summary>
     ''' Holds the primary axis value fixed and derives the secondary one from a magnification. Only
-    ''' combos c1 and c5 (DIMENSIONS plot) and c7 and c8 (RESOLUTIONS plot) are handled; all others
+    ''' combos c1 and c2 (DIMENSIONS plot) and c3 and c4 (RESOLUTIONS plot) are handled; all others
     ''' return without change.
     ''' </summary>
     Private Sub PlotKeyParamValsSetFromMag(ByVal sValMag As Single)
@@ -128,9 +128,9 @@ Partial Module SystemStandardBasic
         Dim sRes_I As Single
 
         Select Case BLS_KeyParamCombo
-            Case SystemStandardBasic.KeyParamCombo.c1_DIM_OBJECT_SENSOR_RES_OBJECT_FWD, SystemStandardBasic.KeyParamCombo.c5_DIM_OBJECT_SENSOR_RES_SENSOR_WD
+            Case SystemStandardBasic.KeyParamCombo.c1_DIM_OBJECT_SENSOR_RES_OBJECT_FWD, SystemStandardBasic.KeyParamCombo.c2_DIM_OBJECT_SENSOR_RES_SENSOR_FWD
                 nPlot = PlotType.DIMENSIONS
-            Case SystemStandardBasic.KeyParamCombo.c7_DIM_OBJECT_RES_OBJECT_SENSOR_FWD, SystemStandardBasic.KeyParamCombo.c8_DIM_SENSOR_RES_OBJECT_SENSOR_WD
+            Case SystemStandardBasic.KeyParamCombo.c3_DIM_OBJECT_RES_OBJECT_SENSOR_FWD, SystemStandardBasic.KeyParamCombo.c4_DIM_SENSOR_RES_OBJECT_SENSOR_FWD
                 nPlot = PlotType.RESOLUTIONS
             Case Else
                 Exit Sub
@@ -149,14 +149,14 @@ Partial Module SystemStandardBasic
 
         Select Case nKPPrimary
             ' Given sValMag (which has can vary), we now want to calculate the dimension of the sensor
-            Case SystemStandardBasic.KeyParamType.KP_DIM_SENSOR
+            Case SystemStandardBasic.KeyParamType.t02_DIM_SENSOR
                 PlotKeyParamValSet(nPlot, nAxisSecondary, s * sValMag)
                 ' Given sValMag (which has can vary), we now want to calculate the dimension of the object
-            Case SystemStandardBasic.KeyParamType.KP_DIM_OBJECT
+            Case SystemStandardBasic.KeyParamType.t01_DIM_OBJECT
                 PlotKeyParamValSet(nPlot, nAxisSecondary, s / sValMag)
                 ' We know sValMag, resSensor and we wish to find the resolution of the object
                 ' sValMag = sResObjLpMM / sResSensorLpMM
-            Case SystemStandardBasic.KeyParamType.KP_RES_OBJECT_UM
+            Case SystemStandardBasic.KeyParamType.t03_RES_OBJECT
                 sRes = s
                 ' The factor 2 makes one line pair span two object features, so 20 um gives 1000 /
                 ' (2 * 20) = 25 lp/mm.
@@ -168,7 +168,7 @@ Partial Module SystemStandardBasic
                 PlotKeyParamValSet(nPlot, nAxisSecondary, sRes_I)
                 ' We know sValMag, resObject and we wish to find the resolution of the sensor
                 ' sValMag = sResObjLpMM / sResSensorLpMM
-            Case SystemStandardBasic.KeyParamType.KP_RES_SENSOR_UM
+            Case SystemStandardBasic.KeyParamType.t04_RES_SENSOR
                 sRes_I = s
                 sResLpmm_I = CalcResLpmmFromRes(ResConvFactorSensor, sRes_I)
                 ' Reverse of the case above: sensor lp/mm times magnification gives object lp/mm.
@@ -321,7 +321,7 @@ Partial Module SystemStandardBasic
 #Region " KeyParamVals CALC Combos "
 
     ''' <summary>
-    ''' Each combo fixes four inputs and derives the rest; any other combo is handled as c8. The
+    ''' Each combo fixes four inputs and derives the rest; any other combo is handled as c4. The
     ''' lens check runs last so it sees the updated values.
     ''' </summary>
     Private Sub CalcParamVals(ByRef tKPVals As SystemStandardBasic.KeyParamVals)
@@ -330,13 +330,13 @@ Partial Module SystemStandardBasic
             Case SystemStandardBasic.KeyParamCombo.c1_DIM_OBJECT_SENSOR_RES_OBJECT_FWD
                 ' Start in Plot 0
                 CalcParamVals_DimObjectSensorResObjectFWD(tKPVals)
-            Case SystemStandardBasic.KeyParamCombo.c5_DIM_OBJECT_SENSOR_RES_SENSOR_WD
+            Case SystemStandardBasic.KeyParamCombo.c2_DIM_OBJECT_SENSOR_RES_SENSOR_FWD
                 ' Start in Plot 0
                 CalcParamVals_DimObjectSensorResSensorWD(tKPVals)
-            Case SystemStandardBasic.KeyParamCombo.c7_DIM_OBJECT_RES_OBJECT_SENSOR_FWD
+            Case SystemStandardBasic.KeyParamCombo.c3_DIM_OBJECT_RES_OBJECT_SENSOR_FWD
                 ' Start in Plot 1
                 CalcParamVals_DimObjectResObjectSensorFWD(tKPVals)
-            Case SystemStandardBasic.KeyParamCombo.c8_DIM_SENSOR_RES_OBJECT_SENSOR_WD
+            Case SystemStandardBasic.KeyParamCombo.c4_DIM_SENSOR_RES_OBJECT_SENSOR_FWD
                 ' Start in Plot 1
                 CalcParamVals_DimSensorResObjectSensorWD(tKPVals)
             Case Else

@@ -171,8 +171,8 @@ Partial Module SystemStandardBasic
         nSensorItem = BLS_HitChkSensor
         ' The HEIGHT element of the camera's full size feeds the sensor dimension and the WIDTH
         ' element feeds the sensor resolution. Nothing is resynchronised afterwards.
-        BLS_KeyParamValDimSensor = mtSensorsCameras(nSensorItem).sSizeFullSize(ValteLixConsts.SpecObjSizeDim.HEIGHT)
-        BLS_KeyParamValResSensor = mtSensorsCameras(nSensorItem).sSizeFullSize(ValteLixConsts.SpecObjSizeDim.WIDTH)
+        BLS_KeyParamValDimSensor = mtSensorsCameras(nSensorItem).sSizeFullSize(ValteLixConsts.SpecObjSizeDim.enSOS_height)
+        BLS_KeyParamValResSensor = mtSensorsCameras(nSensorItem).sSizeFullSize(ValteLixConsts.SpecObjSizeDim.enSOS_width)
     End Sub
     Public Sub BLS_ApplyDataForSensor(ByVal nItem As Integer)
         'Called to apply the sensor data from current MultiSensor stuff
@@ -218,11 +218,11 @@ Partial Module SystemStandardBasic
             szObjSizeDim = "size" 'prevent disp object as a width 
         Else
             Select Case BLS_KeyParamObjSizeDimType
-                Case ValteLixConsts.SpecObjSizeDim.DIAG
+                Case ValteLixConsts.SpecObjSizeDim.enSOS_dia
                     szObjSizeDim = "diagonal"
-                Case ValteLixConsts.SpecObjSizeDim.HEIGHT
+                Case ValteLixConsts.SpecObjSizeDim.enSOS_height
                     szObjSizeDim = "height"
-                Case ValteLixConsts.SpecObjSizeDim.WIDTH
+                Case ValteLixConsts.SpecObjSizeDim.enSOS_width
                     szObjSizeDim = "width"
             End Select
         End If
@@ -314,11 +314,11 @@ Partial Module SystemStandardBasic
             szDWH = "" 'prevent disp object as a width 
         Else
             Select Case BLS_KeyParamObjSizeDimType
-                Case ValteLixConsts.SpecObjSizeDim.DIAG
+                Case ValteLixConsts.SpecObjSizeDim.enSOS_dia
                     szDWH = "d"
-                Case ValteLixConsts.SpecObjSizeDim.HEIGHT
+                Case ValteLixConsts.SpecObjSizeDim.enSOS_height
                     szDWH = "h"
-                Case ValteLixConsts.SpecObjSizeDim.WIDTH
+                Case ValteLixConsts.SpecObjSizeDim.enSOS_width
                     szDWH = "w"
             End Select
         End If
@@ -505,12 +505,12 @@ Partial Module SystemStandardBasic
         ' Make sensor axis independent - always for dims
         ' It should be set as such for moneyshot so sync shouldn't be changing anything
         Select Case BLS_KeyParamCombo
-            Case KeyParamCombo.c4_DIM_OBJECT_RES_OBJECT_DISTS_NA
+            Case KeyParamCombo.c1_DIM_OBJECT_SENSOR_RES_OBJECT_FWD
                 BLS_KeyParamComboSetBySensor(KeyParamCombo.c2_DIM_OBJECT_SENSOR_RES_SENSOR_FWD)
                 BLS_KeyParamPrimary(PlotType.RESOLUTIONS) = AxisTypeLocation.RIGHT
-            Case KeyParamCombo.c4_DIM_SENSOR_RES_OBJECT_DISTS_NA
+            Case KeyParamCombo.c2_DIM_OBJECT_SENSOR_RES_SENSOR_FWD
                 'nothing to do
-            Case KeyParamCombo.c4_DIM_OBJECT_RES_OBJECT_SENSOR_FWD
+            Case KeyParamCombo.c3_DIM_OBJECT_RES_OBJECT_SENSOR_FWD
                 BLS_KeyParamComboSetBySensor(KeyParamCombo.c4_DIM_SENSOR_RES_OBJECT_SENSOR_FWD)
                 BLS_KeyParamPrimary(PlotType.DIMENSIONS) = AxisTypeLocation.RIGHT
             Case KeyParamCombo.c4_DIM_SENSOR_RES_OBJECT_SENSOR_FWD
@@ -528,18 +528,18 @@ Partial Module SystemStandardBasic
         ' MID is only replaced where listed below; otherwise the current primary for that plot is
         ' kept. Combos not named here change only the distances plot.
         Select Case BLS_KeyParamCombo
-            Case KeyParamCombo.c4_DIM_OBJECT_RES_OBJECT_DISTS_NA
+            Case KeyParamCombo.c1_DIM_OBJECT_SENSOR_RES_OBJECT_FWD
                 If nAxisTypeCurrentDims = AxisTypeLocation.MID Then
                     BLS_KeyParamPrimary(PlotType.DIMENSIONS) = AxisTypeLocation.LEFT
                 End If
                 BLS_KeyParamPrimary(PlotType.RESOLUTIONS) = AxisTypeLocation.LEFT
-            Case KeyParamCombo.c4_DIM_SENSOR_RES_OBJECT_DISTS_NA
+            Case KeyParamCombo.c2_DIM_OBJECT_SENSOR_RES_SENSOR_FWD
                 If nAxisTypeCurrentDims = AxisTypeLocation.MID Then
                     BLS_KeyParamPrimary(PlotType.DIMENSIONS) = AxisTypeLocation.LEFT
                 End If
                 ' make sure if RES on mid (irrelevent) then left as prim then move to right
                 BLS_KeyParamPrimary(PlotType.RESOLUTIONS) = AxisTypeLocation.RIGHT
-            Case KeyParamCombo.c4_DIM_OBJECT_RES_OBJECT_SENSOR_FWD
+            Case KeyParamCombo.c3_DIM_OBJECT_RES_OBJECT_SENSOR_FWD
                 BLS_KeyParamPrimary(PlotType.DIMENSIONS) = AxisTypeLocation.LEFT
                 If nAxisTypeCurrentRes = AxisTypeLocation.MID Then
                     BLS_KeyParamPrimary(PlotType.RESOLUTIONS) = AxisTypeLocation.LEFT

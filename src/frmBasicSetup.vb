@@ -1373,21 +1373,21 @@ Public Class frmBasicSetup
         Dim nHitCode As SystemStandardBasic.BasicHitChkOptions
         nHitCode = SystemStandardBasic.PlotMouseUpHitChk(e.X, e.Y)
         Select Case nHitCode
-            Case SystemStandardBasic.BasicHitChkOptions.PRIMARY_AXIS_CURR_VALUE_DRAG_START
+            Case SystemStandardBasic.BasicHitChkOptions.PRIMARY_AXIS_CURR_VAL_CLICK
                 Call Me.DisplayRes()
-            Case SystemStandardBasic.BasicHitChkOptions.PRIMARY_AXIS_GRAPHICS_BOX
+            Case SystemStandardBasic.BasicHitChkOptions.SECONDARY_AXIS_TO_PRIMARY
                 Call Me.DisplayGraphics(True)
-            Case SystemStandardBasic.BasicHitChkOptions.PRIMARY_AXIS_SCALE_MENU
+            Case SystemStandardBasic.BasicHitChkOptions.SCALE_BUTTONS
                 Call Me.DisplayGraphics(True)
-            Case SystemStandardBasic.BasicHitChkOptions.SENSORS_SINGLE_GRAPHICS_BOX
+            Case SystemStandardBasic.BasicHitChkOptions.SENSOR_NAMES_SENSOR
                 Call Me.ChangeKeyParamsBySensorSelSingle()
-            Case SystemStandardBasic.BasicHitChkOptions.SENSORS_ALL_PLUS10_MORE_GRAPHICS_BOX
+            Case SystemStandardBasic.BasicHitChkOptions.SENSOR_NAMES_BOX
                 Me.ShowDialogforSensors(nHitCode)
-            Case SystemStandardBasic.BasicHitChkOptions.SENSORS_TOTAL_NO_OF
+            Case SystemStandardBasic.BasicHitChkOptions.SENSOR_NAMES_MARKER
                 Me.ShowDialogforSensors(nHitCode)
-            Case SystemStandardBasic.BasicHitChkOptions.LENSES_TOTAL_NO_OF_PLUS1, _
-                SystemStandardBasic.BasicHitChkOptions.LENSES_FIRST_NO_OF_PLUS1, _
-                SystemStandardBasic.BasicHitChkOptions.LENSES_LENS_TO_CONSIDER
+            Case SystemStandardBasic.BasicHitChkOptions.LENS_SUITABLE_EFLS, _
+                SystemStandardBasic.BasicHitChkOptions.LENS_NAMES_BOX, _
+                SystemStandardBasic.BasicHitChkOptions.LENS_NAMES_MARKER
                 ' A left click opens the lens dialog, and a right click shows the list inside the
                 ' plot.
                 If Not bRightClicInPlot Then
@@ -1395,7 +1395,7 @@ Public Class frmBasicSetup
                 Else
                     Me.ListForLensesShow()
                 End If
-            Case SystemStandardBasic.BasicHitChkOptions.LIST_LENSES_HIDE
+            Case SystemStandardBasic.BasicHitChkOptions.MISSED
                 Me.ListForLensesHide(True)
                 'we dont want to display lenses list
         End Select

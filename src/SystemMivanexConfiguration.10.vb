@@ -120,7 +120,7 @@ Partial Module SystemMivanexConfiguration
             Call MX_Model1Setup_PartAdd(nBranch, tListDrawItems, OPTM_ACCESSORY_MIRROR_CUBE_ADAPTER, "", tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
 
         End If
-        Call MX_Model1Setup_PartAdd(nBranch, tListDrawItems, get_LvlPartNosZ(0, nLevel), EnumDescMivanexLevel(nLevel), tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
+        Call MX_Model1Setup_PartAdd(nBranch, tListDrawItems, LvlPartNosZ(0, nLevel), EnumDescMivanexLevel(nLevel), tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
         If CurrLowerLensType() = MIVANEX_SETUP_TYPE_COL_LENS_LOWER.ObjectivesMicroscope Then
             'Lens Adapter for Objective lens
             Call MX_Model1Setup_PartAdd(nBranch, tListDrawItems, OPTM_GR5_LENS_ADAPTER, "", tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
@@ -129,11 +129,11 @@ Partial Module SystemMivanexConfiguration
         'LVL4_LOWER_MODULE
         '---------------
         'alL4LW accessories
-        listAccess = get_AccessoryList(0, MIVANEX_ACCESS_LIST.LVL4LW)
+        listAccess = AccessoryList(0, MIVANEX_ACCESS_LIST.LVL4LW)
         Call MX_Model1Setup_PartAddAccessories(0, tListDrawItems, listAccess, tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
         'Module
         nLevel = MIVANEX_LEVEL.LVL4_LOWER_MODULE
-        Call MX_Model1Setup_PartAdd(nBranch, tListDrawItems, get_LvlPartNosZ(0, nLevel), EnumDescMivanexLevel(nLevel), tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
+        Call MX_Model1Setup_PartAdd(nBranch, tListDrawItems, LvlPartNosZ(0, nLevel), EnumDescMivanexLevel(nLevel), tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
         ' OPTM_GR4_LFMOD_FLUOR_HOLDER_LOWER
         If ConfigTypeAnalysis = MIVANEX_CONFIG_TYPE_ANALYSIS.FLUORESCENSE Then
             Call MX_Model1Setup_PartAdd(nBranch, tListDrawItems, OPTM_GR4_LFMOD_FLUOR_HOLDER_LOWER, EnumDescMivanexLevel(nLevel), tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
@@ -149,7 +149,7 @@ Partial Module SystemMivanexConfiguration
         If ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM Then
             ' ONLY SHOW FOR OCT2_DUAL_IN_LVL3ZM SWITCH the type of Beam splitter
             'alL3ZM_SPL_BELOW accessories
-            listAccess = get_AccessoryList(0, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_BELOW)
+            listAccess = AccessoryList(0, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_BELOW)
             Call MX_Model1Setup_PartAddAccessories(0, tListDrawItems, listAccess, tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
             ' Mirror/Splitter Cubes on LHS when dual
             Call MX_Model1Setup_PartAddSplitterAndMirror(nBranch, tListDrawItems, tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem)
@@ -161,12 +161,12 @@ Partial Module SystemMivanexConfiguration
         ' nBranch 1 uses its own list.
         If (nBranch = 0) Or (nBranch = 1 And ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT) Then
             'alL3_SPL_ABOVE accessories
-            listAccess = get_AccessoryList(0, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE)
+            listAccess = AccessoryList(0, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE)
             Call MX_Model1Setup_PartAddAccessories(nBranch, tListDrawItems, listAccess, tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
 
         ElseIf nBranch = 1 And ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM Then
             'alL3_SPL_ABOVE accessories
-            listAccess = get_AccessoryList(nBranch, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE)
+            listAccess = AccessoryList(nBranch, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE)
             Call MX_Model1Setup_PartAddAccessories(nBranch, tListDrawItems, listAccess, tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
         End If
 
@@ -177,7 +177,7 @@ Partial Module SystemMivanexConfiguration
         ' The level 3 part number comes from BranchLvl3, not from nBranch. Levels 5 and 4 always
         ' use index 0, and levels 2 and 1 use nBranch.
         nBranchLvl3 = BranchLvl3(nBranch)
-        Call MX_Model1Setup_PartAdd(nBranch, tListDrawItems, get_LvlPartNosZ(nBranchLvl3, nLevel), EnumDescMivanexLevel(nLevel), tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
+        Call MX_Model1Setup_PartAdd(nBranch, tListDrawItems, LvlPartNosZ(nBranchLvl3, nLevel), EnumDescMivanexLevel(nLevel), tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
 
         '---------------------------------------------------------
         'LVL2_BEAMSPLIT_CAM_TUBE - (Upper one for single) OR (Upper for Dual CCT/CCD) OR (Lower for Single LF  / LOWER for Dual LF)
@@ -186,7 +186,7 @@ Partial Module SystemMivanexConfiguration
             ' ONLY SHOW FOR OCT1_DUAL_IN_LVL2CT across BOTH branches SWITCH the type of Beam splitter
             '  MX_Model1Setup_PartAddSplitterAndMirror when going into Dual LF 1:1 then 90 degrees into beam splitter below
             'alL2CT_SPL BELOW accessories
-            listAccess = get_AccessoryList(0, MIVANEX_ACCESS_LIST.LVL2CT_SPL_BELOW)
+            listAccess = AccessoryList(0, MIVANEX_ACCESS_LIST.LVL2CT_SPL_BELOW)
             Call MX_Model1Setup_PartAddAccessories(0, tListDrawItems, listAccess, tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
             ' Mirror/Splitter Cubes on LHS when dual
             Call MX_Model1Setup_PartAddSplitterAndMirror(nBranch, tListDrawItems, tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem)
@@ -197,11 +197,11 @@ Partial Module SystemMivanexConfiguration
         If nBranch = 0 Or _
             (nBranch = 1 And ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT) Or _
             (nBranch = 1 And ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM) Then
-            listAccess = get_AccessoryList(nBranch, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE)
+            listAccess = AccessoryList(nBranch, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE)
             Call MX_Model1Setup_PartAddAccessories(nBranch, tListDrawItems, listAccess, tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
         End If
         'MivanexOpticsModule_Core
-        If get_CameraTubeClamp(nBranch) Then
+        If CameraTubeClamp(nBranch) Then
             'Camera Tube Clamp (35-07-10-000)
             Call MX_Model1Setup_PartAdd(nBranch, tListDrawItems, OPTM_GR2_CAMTUBE_CLAMP, "", tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
         End If
@@ -210,14 +210,14 @@ Partial Module SystemMivanexConfiguration
         'LVL2_CAMERA_TUBE
         '---------------
         nLevel = MIVANEX_LEVEL.LVL2_CAMERA_TUBE
-        Call MX_Model1Setup_PartAdd(nBranch, tListDrawItems, get_LvlPartNosZ(nBranch, nLevel), EnumDescMivanexLevel(nLevel), tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
+        Call MX_Model1Setup_PartAdd(nBranch, tListDrawItems, LvlPartNosZ(nBranch, nLevel), EnumDescMivanexLevel(nLevel), tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
 
 
         '---------------
         'LVL1_CAMERA_ADAPTER
         '---------------
         nLevel = MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER
-        Call MX_Model1Setup_PartAdd(nBranch, tListDrawItems, get_LvlPartNosZ(nBranch, nLevel), EnumDescMivanexLevel(nLevel), tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
+        Call MX_Model1Setup_PartAdd(nBranch, tListDrawItems, LvlPartNosZ(nBranch, nLevel), EnumDescMivanexLevel(nLevel), tDirectionNext, tDimensions, tDrawMinMax, bShowPart, bFirstItem, COLOUR_BR1)
 
     End Sub
 

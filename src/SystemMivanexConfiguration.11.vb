@@ -88,7 +88,7 @@ Partial Module SystemMivanexConfiguration
         ' Vertical directions use the part's height along Y; the other directions lay the part
         ' sideways, so height and width swap.
         Select Case tPart.tDirnStart
-            Case DrawDirection.DD0, DrawDirection.DD2
+            Case DrawDirection.DD0_UP, DrawDirection.DD2_DOWN
                 MX_Model2Scale_MakeRect.Height = CInt(tPart.tDrgDim.lHeight * sSFY)
                 MX_Model2Scale_MakeRect.Width = CInt(tPart.tDrgDim.lWidth * sSFX)
             Case Else
@@ -104,15 +104,15 @@ Partial Module SystemMivanexConfiguration
         Select Case tPart.tDirnStart
             ' The rectangle is centred across the path by taking off half the width. For example,
             ' start X 100, lHalfWidth 20 and sSFX 0.5 give X 90.
-            Case DrawDirection.DD0
+            Case DrawDirection.DD0_UP
                 MX_Model2Scale_MakeRect.X = CInt(MX_Model2Scale_MakeRect.X + (0 - tPart.tDrgDim.lHalfWidth) * sSFX)
                 ' For DD0 the Y corner is moved a full scaled height from the start point.
                 MX_Model2Scale_MakeRect.Y = CInt(MX_Model2Scale_MakeRect.Y + tPart.tDrgDim.lHeight * sSFY)
-            Case DrawDirection.DD1
+            Case DrawDirection.DD1_RIGHT
                 MX_Model2Scale_MakeRect.Y = CInt(MX_Model2Scale_MakeRect.Y + tPart.tDrgDim.lHalfWidth * sSFY)
-            Case DrawDirection.DD2
+            Case DrawDirection.DD2_DOWN
                 MX_Model2Scale_MakeRect.X = CInt(MX_Model2Scale_MakeRect.X + (0 - tPart.tDrgDim.lHalfWidth) * sSFX)
-            Case DrawDirection.DD3
+            Case DrawDirection.DD3_LEFT
                 MX_Model2Scale_MakeRect.X = CInt(MX_Model2Scale_MakeRect.X + (0 - tPart.tDrgDim.lHeight) * sSFX)
                 MX_Model2Scale_MakeRect.Y = CInt(MX_Model2Scale_MakeRect.Y + tPart.tDrgDim.lHalfWidth * sSFY)
         End Select
@@ -139,19 +139,19 @@ Partial Module SystemMivanexConfiguration
 
         ' Only vertical directions get the vector gap here; DD1 and DD3 are left unchanged.
         Select Case tPart.tDirnStart
-            Case DrawDirection.DD0
+            Case DrawDirection.DD0_UP
                 tPointRef.Y += DrawRectVectGap()
-            Case DrawDirection.DD2
+            Case DrawDirection.DD2_DOWN
                 tPointRef.Y -= DrawRectVectGap()
-            Case DrawDirection.DD1
-            Case DrawDirection.DD3
+            Case DrawDirection.DD1_RIGHT
+            Case DrawDirection.DD3_LEFT
         End Select
 
         ' The part starts where the previous part ended, after any gap added above.
         tPart.tSCCoordStart = tPointRef
 
         Select Case tPart.tDirnStart
-            Case DrawDirection.DD0
+            Case DrawDirection.DD0_UP
                 ' The first DD0 item sits directly on the start point. Later ones are pushed
                 ' GAP_CUTTER_ROD model units further, and DD2 items always get the gap.
                 If Not (bFirstItem) Then
@@ -159,13 +159,13 @@ Partial Module SystemMivanexConfiguration
                 Else
                     bFirstItem = False
                 End If
-            Case DrawDirection.DD2
+            Case DrawDirection.DD2_DOWN
                 tPart.tSCCoordStart.Y = CInt(tPart.tSCCoordStart.Y - GAP_CUTTER_ROD * tScale.sSFYY)
-            Case DrawDirection.DD3
+            Case DrawDirection.DD3_LEFT
                 ' Sideways parts are offset by THREAD_OFFSET scaled in X. For example, sSFXX 0.5
                 ' gives 12.5, which CInt rounds to 12.
                 tPart.tSCCoordStart.X = CInt(tPart.tSCCoordStart.X - THREAD_OFFSET * tScale.sSFXX)
-            Case DrawDirection.DD1
+            Case DrawDirection.DD1_RIGHT
                 tPart.tSCCoordStart.X = CInt(tPart.tSCCoordStart.X + THREAD_OFFSET * tScale.sSFXX)
         End Select
 
@@ -212,28 +212,28 @@ Partial Module SystemMivanexConfiguration
 
         tDirnSaveStart = tPart.tDirnStart
         Select Case tPart.tDirnStart
-            Case DrawDirection.DD0
+            Case DrawDirection.DD0_UP
                 ' Unlike a straight part, a mirror cube gets the vector gap only when heading DD0.
                 tPointRef.Y += DrawRectVectGap()
-            Case DrawDirection.DD2
-            Case DrawDirection.DD1
-            Case DrawDirection.DD3
+            Case DrawDirection.DD2_DOWN
+            Case DrawDirection.DD1_RIGHT
+            Case DrawDirection.DD3_LEFT
         End Select
 
         tPart.tSCCoordStart = tPointRef
 
         Select Case tPart.tDirnStart
-            Case DrawDirection.DD0
+            Case DrawDirection.DD0_UP
                 If Not (bFirstItem) Then
                     tPart.tSCCoordStart.Y = CInt(tPart.tSCCoordStart.Y + GAP_CUTTER_ROD * tScale.sSFYY)
                 Else
                     bFirstItem = False
                 End If
-            Case DrawDirection.DD2
+            Case DrawDirection.DD2_DOWN
                 tPart.tSCCoordStart.Y = CInt(tPart.tSCCoordStart.Y - GAP_CUTTER_ROD * tScale.sSFYY)
-            Case DrawDirection.DD3
+            Case DrawDirection.DD3_LEFT
                 tPart.tSCCoordStart.X = CInt(tPart.tSCCoordStart.X - 25 * tScale.sSFYY)
-            Case DrawDirection.DD1
+            Case DrawDirection.DD1_RIGHT
                 tPart.tSCCoordStart.X = CInt(tPart.tSCCoordStart.X + 25 * tScale.sSFYY)
         End Select
 
@@ -247,7 +247,7 @@ Partial Module SystemMivanexConfiguration
         ' On vertical runs the sideways move scales by X and the run by Y; on horizontal runs the
         ' scales swap.
         Select Case tPart.tDirnStart
-            Case DrawDirection.DD0, DrawDirection.DD2
+            Case DrawDirection.DD0_UP, DrawDirection.DD2_DOWN
                 sVect = tPart.tDrgDim.lHalfHeight * tScale.sSFYY
                 sHeight = sHeight * tScale.sSFXX
             Case Else
@@ -362,9 +362,9 @@ Partial Module SystemMivanexConfiguration
             End If
 
 
-            ' The text is tried from FULL down to SHORT. The first length that fits anywhere is
+            ' The text is tried from FULL down to CODE_ONLY. The first length that fits anywhere is
             ' drawn; if none fits, no system text is drawn.
-            For eLen = SYS_TEXT_AMOUNT.FULL To SYS_TEXT_AMOUNT.SHORT
+            For eLen = SYS_TEXT_AMOUNT.FULL To SYS_TEXT_AMOUNT.CODE_ONLY
                 StrArray(0) = MX_SysTextPrepLightCtrlAll(eLen)
                 rectBoundary = MX_SysTextSize(objGraphicsPartsDrg, objFontSmall, StrArray(0), 5)
 
@@ -569,14 +569,14 @@ Partial Module SystemMivanexConfiguration
             ' Clockwise uses the opposite diagonal to anticlockwise.
             If tPart.nHand = MIVANEX_ACCESS_HANDEDNESS.ANTICLOCKWISE Then
                 Select Case tPart.tDirnStart
-                    Case DrawDirection.DD0, DrawDirection.DD2
+                    Case DrawDirection.DD0_UP, DrawDirection.DD2_DOWN
                         nMirrorDirn = DrawMirrorDirn.DMD1_LT_TO_RB
                     Case Else
                         nMirrorDirn = DrawMirrorDirn.DMD2_LB_TO_RT
                 End Select
             Else
                 Select Case tPart.tDirnStart
-                    Case DrawDirection.DD0, DrawDirection.DD2
+                    Case DrawDirection.DD0_UP, DrawDirection.DD2_DOWN
                         nMirrorDirn = DrawMirrorDirn.DMD2_LB_TO_RT
                     Case Else
                         nMirrorDirn = DrawMirrorDirn.DMD1_LT_TO_RB
@@ -667,35 +667,35 @@ Partial Module SystemMivanexConfiguration
                     Select Case nHand
                         Case MIVANEX_ACCESS_HANDEDNESS.CLOCKWISE
                             Select Case tDirn
-                                Case DrawDirection.DD0
+                                Case DrawDirection.DD0_UP
                                     eRotate = RotateFlipType.RotateNoneFlipNone
-                                Case DrawDirection.DD1
+                                Case DrawDirection.DD1_RIGHT
                                     eRotate = RotateFlipType.Rotate90FlipNone
-                                Case DrawDirection.DD2
+                                Case DrawDirection.DD2_DOWN
                                     eRotate = RotateFlipType.Rotate180FlipNone
-                                Case DrawDirection.DD3
+                                Case DrawDirection.DD3_LEFT
                                     eRotate = RotateFlipType.Rotate270FlipNone
                             End Select
                         Case MIVANEX_ACCESS_HANDEDNESS.ANTICLOCKWISE
                             Select Case tDirn
-                                Case DrawDirection.DD0
+                                Case DrawDirection.DD0_UP
                                     eRotate = RotateFlipType.Rotate270FlipNone
-                                Case DrawDirection.DD1
+                                Case DrawDirection.DD1_RIGHT
                                     eRotate = RotateFlipType.RotateNoneFlipNone
-                                Case DrawDirection.DD2
+                                Case DrawDirection.DD2_DOWN
                                     eRotate = RotateFlipType.Rotate90FlipNone
-                                Case DrawDirection.DD3
+                                Case DrawDirection.DD3_LEFT
                                     eRotate = RotateFlipType.Rotate180FlipNone
                             End Select
                         Case MIVANEX_ACCESS_HANDEDNESS.MIRROR
                             Select Case tDirn
-                                Case DrawDirection.DD0
+                                Case DrawDirection.DD0_UP
                                     eRotate = RotateFlipType.Rotate270FlipX
-                                Case DrawDirection.DD1
+                                Case DrawDirection.DD1_RIGHT
                                     eRotate = RotateFlipType.Rotate180FlipX
-                                Case DrawDirection.DD2
+                                Case DrawDirection.DD2_DOWN
                                     eRotate = RotateFlipType.Rotate90FlipX
-                                Case DrawDirection.DD3
+                                Case DrawDirection.DD3_LEFT
                                     eRotate = RotateFlipType.RotateNoneFlipX
                             End Select
                     End Select

@@ -37,8 +37,8 @@ Partial Module SystemMivanexConfiguration
 
     Public Function HasSysGotLightingCoax() As Boolean
         Select Case (SystemMivanexConfiguration.ConfigTypeLighting)
-            ' COAX_AND_RING_3 makes both this and HasSysGotLightingRing return true.
-            Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.COAX_1, SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.COAX_AND_RING_3
+            ' COAX_AND_RINGLIGHT makes both this and HasSysGotLightingRing return true.
+            Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.COAX, SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.COAX_AND_RINGLIGHT
                 Return True
         End Select
         Return False
@@ -46,7 +46,7 @@ Partial Module SystemMivanexConfiguration
 
     Public Function HasSysGotLightingRing() As Boolean
         Select Case (SystemMivanexConfiguration.ConfigTypeLighting)
-            Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.RING_2, SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.COAX_AND_RING_3
+            Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.RINGLIGHT, SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.COAX_AND_RINGLIGHT
                 Return True
         End Select
         Return False
@@ -393,13 +393,13 @@ Partial Module SystemMivanexConfiguration
     Private Function DrawChangeDir(ByVal dirnOld As DrawDirection, ByVal nHand As MIVANEX_ACCESS_HANDEDNESS) As DrawDirection
         Dim dirnRet As DrawDirection = dirnOld
         Select Case (nHand)
-            Case MIVANEX_ACCESS_HANDEDNESS.OAH2_LEFT_HANDED
+            Case MIVANEX_ACCESS_HANDEDNESS.ANTICLOCKWISE
                 If (dirnOld = DrawDirection.DD0_UP) Then
                     dirnRet = DrawDirection.DD3_LEFT
                 Else
                     dirnRet -= 1
                 End If
-            Case MIVANEX_ACCESS_HANDEDNESS.OAH1_RIGHT_HANDED
+            Case MIVANEX_ACCESS_HANDEDNESS.CLOCKWISE
                 If (dirnOld = DrawDirection.DD3_LEFT) Then
                     dirnRet = DrawDirection.DD0_UP
                 Else

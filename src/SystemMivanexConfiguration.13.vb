@@ -159,6 +159,7 @@ Partial Module SystemMivanexConfiguration
         NONE
         CLOCKWISE
         ANTICLOCKWISE
+        MIRROR      ' drawn mirrored (image flipped in MX_Model4Draw_Rect); added last so stored values keep their meaning
     End Enum
 
     Structure MivanexAccessory
@@ -171,6 +172,17 @@ Partial Module SystemMivanexConfiguration
             bOptimalFoLevel = ibOptimalFoLevel
         End Sub
     End Structure
+
+    ''' <summary>
+    ''' The camera adapter index held in the requirements (ReqsGetLINOCameraAdapter), which for a
+    ''' Mivanex system is the C-mount or F-mount index of CyneTiaCameraAdapt. CoolSnap cameras have
+    ''' no index there, so CATYPE_COOLSNAP takes the next free value and matches no adapter.
+    ''' </summary>
+    Enum MIVANEX_CAMERA_ADAPTER_TYPE
+        CATYPE_UNIVERSAL = CyneTiaCameraAdapt.enCA_CMount
+        CATYPE_SONY = CyneTiaCameraAdapt.enCA_FMount
+        CATYPE_COOLSNAP = CyneTiaCameraAdapt.enCA_M90 + 1
+    End Enum
 
     Enum MIVANEX_SYS_CTRL_UNIT
         INC_POWER

@@ -44,6 +44,26 @@ Partial Friend Module SystemMivanexConfiguration
         Public nSysCtrlPowerCoord As MIVANEX_SYS_CTRL_CORD
 
         Public bSysMisc95Stand As Boolean
+
+        ''' <summary>
+        ''' Sizes every array field: one branch (with its own sized arrays) for each branch index
+        ''' 0 to MIVANEX_MAX_BRANCHES, and one light entry for each MIVANEX_SYS_LIGHT (COAXIAL and
+        ''' RING), each with an empty standard parts list. All other fields keep their defaults.
+        ''' </summary>
+        Public Sub New(ByVal bDef As Boolean)
+            ReDim tBranch(MIVANEX_MAX_BRANCHES)
+            For nBranch As Integer = 0 To MIVANEX_MAX_BRANCHES
+                tBranch(nBranch) = New MivanexConfigBranch(bDef)
+            Next
+            ReDim nSysLightFormat(MIVANEX_SYS_LIGHT.RING)
+            ReDim tListSysLightPartsStandard(MIVANEX_SYS_LIGHT.RING)
+            ReDim bSysLightFiberIllum220V(MIVANEX_SYS_LIGHT.RING)
+            ReDim nSysLightFibreSource(MIVANEX_SYS_LIGHT.RING)
+            ReDim bSysLightUserSuppliedKit(MIVANEX_SYS_LIGHT.RING)
+            For nLight As MIVANEX_SYS_LIGHT = MIVANEX_SYS_LIGHT.COAXIAL To MIVANEX_SYS_LIGHT.RING
+                tListSysLightPartsStandard(nLight) = New List(Of String)
+            Next
+        End Sub
     End Structure
 
     ''' <summary>

@@ -25,14 +25,14 @@ Partial Module SystemMivanexConfiguration
             ' single. Any other value leaves both fields as they were.
             Select Case value
                 Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT 'prism above - mivanex code
-                    mtSysConfig.tBranch(BRANCH_0).szBeamSplitLvl2CT = OPTM_ACCESSORY_50_50_CUBE
-                    mtSysConfig.tBranch(BRANCH_0).szBeamSplitLvl3ZM = ""   'REMOVE
+                    mtSysConfig.tBranch(MIVANEX_BRANCH_1).szBeamSplitLvl2CT = OPTM_ACCESSORY_50_50_CUBE
+                    mtSysConfig.tBranch(MIVANEX_BRANCH_1).szBeamSplitLvl3ZM = ""   'REMOVE
                 Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM 'prism below
-                    mtSysConfig.tBranch(BRANCH_0).szBeamSplitLvl2CT = ""   'REMOVE
-                    mtSysConfig.tBranch(BRANCH_0).szBeamSplitLvl3ZM = OPTM_ACCESSORY_50_50_CUBE
+                    mtSysConfig.tBranch(MIVANEX_BRANCH_1).szBeamSplitLvl2CT = ""   'REMOVE
+                    mtSysConfig.tBranch(MIVANEX_BRANCH_1).szBeamSplitLvl3ZM = OPTM_ACCESSORY_50_50_CUBE
                 Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT0_SINGLE
-                    mtSysConfig.tBranch(BRANCH_0).szBeamSplitLvl2CT = ""   'REMOVE
-                    mtSysConfig.tBranch(BRANCH_0).szBeamSplitLvl3ZM = ""   'REMOVE
+                    mtSysConfig.tBranch(MIVANEX_BRANCH_1).szBeamSplitLvl2CT = ""   'REMOVE
+                    mtSysConfig.tBranch(MIVANEX_BRANCH_1).szBeamSplitLvl3ZM = ""   'REMOVE
             End Select
         End Set
     End Property
@@ -99,7 +99,7 @@ Partial Module SystemMivanexConfiguration
     Public Property MirrorCubeLvl5Tip() As Boolean
         Get
             If CurrLowerLensType() = SystemMivanex.MIVANEX_SETUP_TYPE_COL_LENS_LOWER.ObjectivesStandard Then
-                Dim szPartCode As String = LvlPartNosZ(ZLEV_0, MIVANEX_LEVEL.LVL5_LOWER_LENS)
+                Dim szPartCode As String = LvlPartNosZ(MIVANEX_BRANCH_1, MIVANEX_LEVEL.LVL5_LOWER_LENS)
                 If HasLowerLensWDForMirrorCube(szPartCode) = True Then Return mtSysConfig.bMirrorCubeBrLVL5Tip
             End If
             Return False
@@ -159,15 +159,15 @@ Partial Module SystemMivanexConfiguration
     End Property
 
     ''' <summary>
-    ''' Lighting type NONE overrides everything. A coaxial light is only active for COAX_ONLY or
-    ''' RINGLIGHT_PLUS_COAX, and any light other than COAXIAL is treated as the ringlight. Fiber is
+    ''' Lighting type NONE overrides everything. A coaxial light is only active for COAX or
+    ''' COAX_AND_RINGLIGHT, and any light other than COAXIAL is treated as the ringlight. Fiber is
     ''' chosen only for HALOGEN_FIBER; every other format maps to LED.
     ''' </summary>
     Public Function SysLightSubset(ByVal nLight As MIVANEX_SYS_LIGHT) As MIVANEX_SYS_LIGHT_SUBSET
         If ConfigTypeLighting = MIVANEX_CONFIG_TYPE_LIGHTING.NONE Then Return MIVANEX_SYS_LIGHT_SUBSET.NONE
         If nLight = MIVANEX_SYS_LIGHT.COAXIAL Then
             Select Case ConfigTypeLighting
-                Case MIVANEX_CONFIG_TYPE_LIGHTING.COAX_ONLY, MIVANEX_CONFIG_TYPE_LIGHTING.RINGLIGHT_PLUS_COAX
+                Case MIVANEX_CONFIG_TYPE_LIGHTING.COAX, MIVANEX_CONFIG_TYPE_LIGHTING.COAX_AND_RINGLIGHT
                     If SysLightFormat(nLight) = MIVANEX_SYS_LIGHT_SOURCE_FORMAT.HALOGEN_FIBER Then
                         Return MIVANEX_SYS_LIGHT_SUBSET.COAX_FIBER
                     Else
@@ -176,7 +176,7 @@ Partial Module SystemMivanexConfiguration
             End Select
         Else    'lvl4 ringlight 
             Select Case ConfigTypeLighting
-                Case MIVANEX_CONFIG_TYPE_LIGHTING.RINGLIGHT_ONLY, MIVANEX_CONFIG_TYPE_LIGHTING.RINGLIGHT_PLUS_COAX
+                Case MIVANEX_CONFIG_TYPE_LIGHTING.RINGLIGHT, MIVANEX_CONFIG_TYPE_LIGHTING.COAX_AND_RINGLIGHT
                     ' When the lower lens supports an objective ringlight, the fiber objective
                     ' ringlight is used whatever the source format.
                     If CurrLowerLensSupportsObjRingLight() = False Then
@@ -244,9 +244,9 @@ Partial Module SystemMivanexConfiguration
         Select Case SysLightSubset(nLight)
             Case MIVANEX_SYS_LIGHT_SUBSET.COAX_FIBER, MIVANEX_SYS_LIGHT_SUBSET.RINGLIGHT_FIBER, MIVANEX_SYS_LIGHT_SUBSET.RINGLIGHT_FIBER_OBJ
                 Select Case SysLightFiberSource(nLight)
-                    Case MIVANEX_SYS_FIBRE_SOURCE.HALOGEN_220V
+                    Case MIVANEX_SYS_FIBRE_SOURCE.HALOV220
                         tList.Add(MIVANEX_LIGHT_FIBRE_HALO_SOURCE_220V)
-                    Case MIVANEX_SYS_FIBRE_SOURCE.HALOGEN_110V
+                    Case MIVANEX_SYS_FIBRE_SOURCE.HALOV110
                         tList.Add(MIVANEX_LIGHT_FIBRE_HALO_SOURCE_110V)
                     ' Any fibre source other than the two halogen voltages gets the LED source
                     ' part.
@@ -318,10 +318,10 @@ Partial Module SystemMivanexConfiguration
             bHasSysCtrlFocus = HasSysGotCtrlFocus()
             If bHasSysCtrlFocus = True Then tListPartsAdapter.Add(MIVANEX_CONTROL_FOCUS_ADAPTER_BOARD)
             Select Case SysCtrlUnit
-                Case MIVANEX_SYS_CTRL_UNIT.POWER_UNIT
+                Case MIVANEX_SYS_CTRL_UNIT.INC_POWER
                     tListParts.Add(MIVANEX_CONTROL_POWER)
                     tListParts.Add(SysCtrlPowerCoordPart(SysCtrlPowerCoord))
-                Case MIVANEX_SYS_CTRL_UNIT.OEM_BOARD
+                Case MIVANEX_SYS_CTRL_UNIT.OEM
                     tListParts.Add(MIVANEX_CONTROL_OEM_BOARD)
             End Select
         End If
@@ -381,50 +381,50 @@ Partial Module SystemMivanexConfiguration
         Select Case ConfigTypeLayout
             Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT0_SINGLE     'single layout 
                 szBrName = "Single"
-                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_0, MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER), szBrName, "Camera Adapter"))
-                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_0, MIVANEX_LEVEL.LVL2_CAMERA_TUBE), szBrName, "Camera Tube"))
+                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_1, MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER), szBrName, "Camera Adapter"))
+                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_1, MIVANEX_LEVEL.LVL2_CAMERA_TUBE), szBrName, "Camera Tube"))
                 ' The clamp entry carries no branch or description label.
-                If CameraTubeClamp(ZLEV_0) = True Then tList.Add(New PrintData.MivanexPartPrint(OPTM_GR2_CAMTUBE_CLAMP))
-                SysOptoMechPartsGetAccess(AccessoryList(ZLEV_0, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE), tList)
-                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_0, MIVANEX_LEVEL.LVL3_ZOOM_MODULE), szBrName, "Zoom"))   'NO SPL/CUBE
-                SysOptoMechPartsGetAccess(AccessoryList(ZLEV_0, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE), tList)
+                If CameraTubeClamp(MIVANEX_BRANCH_1) = True Then tList.Add(New PrintData.MivanexPartPrint(OPTM_GR2_CAMTUBE_CLAMP))
+                SysOptoMechPartsGetAccess(AccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE), tList)
+                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_1, MIVANEX_LEVEL.LVL3_ZOOM_MODULE), szBrName, "Zoom"))   'NO SPL/CUBE
+                SysOptoMechPartsGetAccess(AccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE), tList)
 
             Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT     'dualBranch layout above 
-                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_0, MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER), "Branch 1", "Camera Adapter"))
-                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_0, MIVANEX_LEVEL.LVL2_CAMERA_TUBE), "Branch 1", "Camera Tube"))
-                If CameraTubeClamp(ZLEV_0) = True Then tList.Add(New PrintData.MivanexPartPrint(OPTM_GR2_CAMTUBE_CLAMP))
-                SysOptoMechPartsGetAccess(AccessoryList(ZLEV_0, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE), tList)
+                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_1, MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER), "Branch 1", "Camera Adapter"))
+                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_1, MIVANEX_LEVEL.LVL2_CAMERA_TUBE), "Branch 1", "Camera Tube"))
+                If CameraTubeClamp(MIVANEX_BRANCH_1) = True Then tList.Add(New PrintData.MivanexPartPrint(OPTM_GR2_CAMTUBE_CLAMP))
+                SysOptoMechPartsGetAccess(AccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE), tList)
                 tList.Add(New PrintData.MivanexPartPrint(OPTM_PRINT_EMPTY))
-                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_1, MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER), "Branch 2", "Camera Adapter"))
-                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_1, MIVANEX_LEVEL.LVL2_CAMERA_TUBE), "Branch 2", "Camera Tube"))
-                If CameraTubeClamp(ZLEV_1) = True Then tList.Add(New PrintData.MivanexPartPrint(OPTM_GR2_CAMTUBE_CLAMP))
-                SysOptoMechPartsGetAccess(AccessoryList(ZLEV_1, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE), tList)
+                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_2, MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER), "Branch 2", "Camera Adapter"))
+                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_2, MIVANEX_LEVEL.LVL2_CAMERA_TUBE), "Branch 2", "Camera Tube"))
+                If CameraTubeClamp(MIVANEX_BRANCH_2) = True Then tList.Add(New PrintData.MivanexPartPrint(OPTM_GR2_CAMTUBE_CLAMP))
+                SysOptoMechPartsGetAccess(AccessoryList(MIVANEX_BRANCH_2, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE), tList)
                 If MirrorCubeBr2LRCorrection = True Then tList.Add(New PrintData.MivanexPartPrint(OPTM_ACCESSORY_MIRROR_CUBE, "Branch 2", ""))
                 tList.Add(New PrintData.MivanexPartPrint(OPTM_PRINT_EMPTY))
                 tList.Add(New PrintData.MivanexPartPrint(OPTM_ACCESSORY_50_50_CUBE, "Path splitter", ""))
                 szBrName = "Main stem"
-                SysOptoMechPartsGetAccess(AccessoryList(ZLEV_0, MIVANEX_ACCESS_LIST.LVL2CT_SPL_BELOW), tList)
-                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_0, MIVANEX_LEVEL.LVL3_ZOOM_MODULE), szBrName, "Zoom"))
-                SysOptoMechPartsGetAccess(AccessoryList(ZLEV_0, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE), tList)
+                SysOptoMechPartsGetAccess(AccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL2CT_SPL_BELOW), tList)
+                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_1, MIVANEX_LEVEL.LVL3_ZOOM_MODULE), szBrName, "Zoom"))
+                SysOptoMechPartsGetAccess(AccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE), tList)
 
             Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM     '2=dualBranch layout below 
-                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_0, MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER), "Branch 1", "Camera Adapter"))
-                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_0, MIVANEX_LEVEL.LVL2_CAMERA_TUBE), "Branch 1", "Camera Tube"))
-                If CameraTubeClamp(ZLEV_0) = True Then tList.Add(New PrintData.MivanexPartPrint(OPTM_GR2_CAMTUBE_CLAMP))
-                SysOptoMechPartsGetAccess(AccessoryList(ZLEV_0, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE), tList)
-                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_0, MIVANEX_LEVEL.LVL3_ZOOM_MODULE), "Branch 1", "Zoom"))
-                SysOptoMechPartsGetAccess(AccessoryList(ZLEV_0, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE), tList)
+                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_1, MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER), "Branch 1", "Camera Adapter"))
+                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_1, MIVANEX_LEVEL.LVL2_CAMERA_TUBE), "Branch 1", "Camera Tube"))
+                If CameraTubeClamp(MIVANEX_BRANCH_1) = True Then tList.Add(New PrintData.MivanexPartPrint(OPTM_GR2_CAMTUBE_CLAMP))
+                SysOptoMechPartsGetAccess(AccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE), tList)
+                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_1, MIVANEX_LEVEL.LVL3_ZOOM_MODULE), "Branch 1", "Zoom"))
+                SysOptoMechPartsGetAccess(AccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE), tList)
                 tList.Add(New PrintData.MivanexPartPrint(OPTM_PRINT_EMPTY))
-                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_1, MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER), "Branch 2", "Camera Adapter"))
-                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_1, MIVANEX_LEVEL.LVL2_CAMERA_TUBE), "Branch 2", "Camera Tube"))
-                If CameraTubeClamp(ZLEV_1) = True Then tList.Add(New PrintData.MivanexPartPrint(OPTM_GR2_CAMTUBE_CLAMP))
-                SysOptoMechPartsGetAccess(AccessoryList(ZLEV_1, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE), tList)
-                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_1, MIVANEX_LEVEL.LVL3_ZOOM_MODULE), "Branch 2", "Zoom"))
-                SysOptoMechPartsGetAccess(AccessoryList(ZLEV_1, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE), tList)
+                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_2, MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER), "Branch 2", "Camera Adapter"))
+                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_2, MIVANEX_LEVEL.LVL2_CAMERA_TUBE), "Branch 2", "Camera Tube"))
+                If CameraTubeClamp(MIVANEX_BRANCH_2) = True Then tList.Add(New PrintData.MivanexPartPrint(OPTM_GR2_CAMTUBE_CLAMP))
+                SysOptoMechPartsGetAccess(AccessoryList(MIVANEX_BRANCH_2, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE), tList)
+                tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_2, MIVANEX_LEVEL.LVL3_ZOOM_MODULE), "Branch 2", "Zoom"))
+                SysOptoMechPartsGetAccess(AccessoryList(MIVANEX_BRANCH_2, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE), tList)
                 If MirrorCubeBr2LRCorrection = True Then tList.Add(New PrintData.MivanexPartPrint(OPTM_ACCESSORY_MIRROR_CUBE, "", ""))
                 tList.Add(New PrintData.MivanexPartPrint(OPTM_PRINT_EMPTY))
                 tList.Add(New PrintData.MivanexPartPrint(OPTM_ACCESSORY_50_50_CUBE, "Path splitter", ""))
-                SysOptoMechPartsGetAccess(AccessoryList(ZLEV_0, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_BELOW), tList)
+                SysOptoMechPartsGetAccess(AccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_BELOW), tList)
                 ' Set after the last use inside this case, so it only labels the lower module and
                 ' objective parts added below.
                 szBrName = "main stem"
@@ -433,11 +433,11 @@ Partial Module SystemMivanexConfiguration
 
         ' The tunable lens focus module is listed just before the lower module.
         If HasSysGotTunableLensFocusModule() = True Then tList.Add(New PrintData.MivanexPartPrint(OPTM_GR4_LFMOD_TUNABLE_LENS_FOCUS_MOD, "", "")) 'force even though it is not in print list directly will add to doc
-        tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_0, MIVANEX_LEVEL.LVL4_LOWER_MODULE), szBrName, "Lower Function"))
-        SysOptoMechPartsGetAccess(AccessoryList(ZLEV_0, MIVANEX_ACCESS_LIST.LVL4LW), tList)
+        tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_1, MIVANEX_LEVEL.LVL4_LOWER_MODULE), szBrName, "Lower Function"))
+        SysOptoMechPartsGetAccess(AccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL4LW), tList)
         ' Microscope objectives need the lens adapter, which is listed before the objective.
         If CurrLowerLensType() = SystemMivanex.MIVANEX_SETUP_TYPE_COL_LENS_LOWER.ObjectivesMicroscope Then tList.Add(New PrintData.MivanexPartPrint(OPTM_GR5_LENS_ADAPTER))
-        tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(ZLEV_0, MIVANEX_LEVEL.LVL5_LOWER_LENS), szBrName, "Objective"))
+        tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_1, MIVANEX_LEVEL.LVL5_LOWER_LENS), szBrName, "Objective"))
         ' Uses the filtered getter, so the adapter and cube print only when the current lens
         ' qualifies.
         If MirrorCubeLvl5Tip = True Then
@@ -468,21 +468,21 @@ Partial Module SystemMivanexConfiguration
     Public Function MirrorSurfacesCount(ByVal nBranch As Integer) As Integer
         Dim nCount As Integer = 0
         If MirrorCubeLvl5Tip = True Then nCount += 1
-        nCount += MirrorCubesInAccessoryList(ZLEV_0, MIVANEX_ACCESS_LIST.LVL4LW, nCount)
+        nCount += MirrorCubesInAccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL4LW, nCount)
         If ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM Then
-            nCount += MirrorCubesInAccessoryList(ZLEV_0, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_BELOW, nCount)
+            nCount += MirrorCubesInAccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_BELOW, nCount)
         End If
-        If nBranch = BRANCH_0 Or (nBranch = BRANCH_1 And ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT) Then
+        If nBranch = MIVANEX_BRANCH_1 Or (nBranch = MIVANEX_BRANCH_2 And ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT) Then
             nCount += MirrorCubesInAccessoryList(nBranch, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE, nCount)
         End If
         If ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT Then
-            nCount += MirrorCubesInAccessoryList(ZLEV_0, MIVANEX_ACCESS_LIST.LVL2CT_SPL_BELOW, nCount)
+            nCount += MirrorCubesInAccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL2CT_SPL_BELOW, nCount)
         End If
-        If nBranch = BRANCH_0 Or (nBranch = BRANCH_1 And ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT) Then
+        If nBranch = MIVANEX_BRANCH_1 Or (nBranch = MIVANEX_BRANCH_2 And ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT) Then
             nCount += MirrorCubesInAccessoryList(nBranch, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE, nCount)
         End If
         If ConfigTypeLayout <> MIVANEX_CONFIG_TYPE_LAYOUT.OCT0_SINGLE Then
-            If nBranch = BRANCH_1 Then
+            If nBranch = MIVANEX_BRANCH_2 Then
                 nCount += 1
                 If MirrorCubeBr2LRCorrection = True Then nCount += 1
             End If
@@ -524,7 +524,7 @@ Partial Module SystemMivanexConfiguration
     ''' </summary>
     Private Function CurrLowerLensSupportsObjRingLight() As Boolean
         If CurrLowerLensType() = SystemMivanex.MIVANEX_SETUP_TYPE_COL_LENS_LOWER.ObjectivesMicroscope Then Return True
-        Dim szPartCode As String = LvlPartNosZ(ZLEV_0, MIVANEX_LEVEL.LVL5_LOWER_LENS)
+        Dim szPartCode As String = LvlPartNosZ(MIVANEX_BRANCH_1, MIVANEX_LEVEL.LVL5_LOWER_LENS)
         Select Case szPartCode
             Case OPTM_GR5_LENS_4_0x
                 Return True

@@ -76,33 +76,33 @@ Partial Module SystemMivanexConfiguration
                 ' Combinations marked not valid keep only the base caption. An access list not
                 ' handled below returns an empty caption.
                 Select Case ConfigTypeLayout
-                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OWNLAYOUT_1_6
+                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT
                         szCaption = szCaption & vbNewLine & szBr & " above the beam splitter"
-                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OWNLAYOUT_3
+                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM
                         szCaption = szCaption & vbNewLine & szBr
                 End Select
             Case MIVANEX_ACCESS_LIST.LVL2CT_SPL_BELOW
                 szCaption = "Accessories between the camera tube and the zoom/mag module "
                 Select Case ConfigTypeLayout
-                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OWNLAYOUT_1_6
+                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT
                         szCaption = szCaption & vbNewLine & "Below the beam splitter"
-                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OWNLAYOUT_3
+                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM
                         'not valid
                 End Select
             Case MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE
                 szCaption = "Accessories between the zoom/mag module and the lower function module "
                 Select Case ConfigTypeLayout
-                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OWNLAYOUT_1_6
+                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT
                         'not valid
-                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OWNLAYOUT_3
+                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM
                         szCaption = szCaption & vbNewLine & szBr & " above the beam splitter"
                 End Select
             Case MIVANEX_ACCESS_LIST.LVL3ZM_SPL_BELOW
                 szCaption = "Accessories between the zoom/mag module and the lower function module "
                 Select Case ConfigTypeLayout
-                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OWNLAYOUT_1_6
+                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT
                         'not valid...
-                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OWNLAYOUT_3
+                    Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM
                         szCaption = szCaption & vbNewLine & " Below the beam splitter"
                 End Select
             Case MIVANEX_ACCESS_LIST.LVL4LW
@@ -151,13 +151,13 @@ Partial Module SystemMivanexConfiguration
         'Lens focus module
         tConfigTgt.bTunableLensFocusModule = tConfigSrc.bTunableLensFocusModule
 
-        'Light Control
-        tConfigTgt.nSysLightFormat = tConfigSrc.nSysLightFormat
+        'Light Control (arrays copied, so the clone does not share them with the source)
+        tConfigTgt.nSysLightFormat = tConfigSrc.nSysLightFormat.Clone()
         tConfigTgt.bSysLightCoaxLEDPrism90 = tConfigSrc.bSysLightCoaxLEDPrism90
         tConfigTgt.bSysLightCoaxFiberPolariser = tConfigSrc.bSysLightCoaxFiberPolariser
-        tConfigTgt.bSysLightFiberIllum220V = tConfigSrc.bSysLightFiberIllum220V
-        tConfigTgt.nSysLightFibreSource = tConfigSrc.nSysLightFibreSource
-        tConfigTgt.bSysLightUserSuppliedKit = tConfigSrc.bSysLightUserSuppliedKit
+        tConfigTgt.bSysLightFiberIllum220V = tConfigSrc.bSysLightFiberIllum220V.Clone()
+        tConfigTgt.nSysLightFibreSource = tConfigSrc.nSysLightFibreSource.Clone()
+        tConfigTgt.bSysLightUserSuppliedKit = tConfigSrc.bSysLightUserSuppliedKit.Clone()
 
         'Control Unit
         tConfigTgt.nSysCtrlUnit = tConfigSrc.nSysCtrlUnit
@@ -318,14 +318,14 @@ Partial Module SystemMivanexConfiguration
         ' The four branch 0 lists are always counted. Branch 1 lists and the below-splitter lists
         ' are added only for the two layouts named. Any other layout counts branch 0 alone.
         Select Case ConfigTypeLayout
-            Case MIVANEX_CONFIG_TYPE_LAYOUT.OWNLAYOUT_1_6
+            Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT
                 n = n + AccessoryCount(1, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE)
-                ' With layout 1_6 the below-splitter camera tube accessories are taken from branch
+                ' With layout OCT1 the below-splitter camera tube accessories are taken from branch
                 ' 0 only.
                 n = n + AccessoryCount(0, MIVANEX_ACCESS_LIST.LVL2CT_SPL_BELOW)
-            Case MIVANEX_CONFIG_TYPE_LAYOUT.OWNLAYOUT_3
+            Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM
                 n = n + AccessoryCount(1, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE)
-                ' With layout 3 the below-splitter zoom accessories are taken from branch 0 only.
+                ' With layout OCT2 the below-splitter zoom accessories are taken from branch 0 only.
                 n = n + AccessoryCount(0, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_BELOW)
                 n = n + AccessoryCount(1, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE)
         End Select
@@ -401,7 +401,7 @@ Partial Module SystemMivanexConfiguration
         Dim listLvl4LF As New List(Of MivanexAccessory)
         AccessoryListAdd(listLvl4LF, OPTM_ACCESSORY_MIRROR_CUBE, MIVANEX_ACCESS_HANDEDNESS.CLOCKWISE, True)
         AccessoryListAdd(listLvl4LF, OPTM_ACCESSORY_INLINE_MOUNT, MIVANEX_ACCESS_HANDEDNESS.NONE, True)
-        mListAccessLvl(MIVANEX_LEVEL.LVL4_LOWER_FUNCTION) = listLvl4LF
+        mListAccessLvl(MIVANEX_LEVEL.LVL4_LOWER_MODULE) = listLvl4LF
     End Sub
     Private Sub AccessoriesSetupListLvl5FF()
         Dim listLvl5FF As New List(Of MivanexAccessory)
@@ -491,11 +491,11 @@ Partial Module SystemMivanexConfiguration
             ' The zoom modules offered depend on the branch's zoom type. Any other type gets a
             ' single fixed part code.
             Select Case ConfigTypeZoom(nBranch)
-                Case MIVANEX_CONFIG_TYPE_ZOOM.SEVEN_TO_ONE
+                Case MIVANEX_CONFIG_TYPE_ZOOM.ZOOM7
                     ColItemAdd(col, OPTM_GR3_ZOOMMOD_7_1_MANUAL)
                     ColItemAdd(col, OPTM_GR3_ZOOMMOD_7_1_MANUAL_DETENT)
                     ColItemAdd(col, OPTM_GR3_ZOOMMOD_7_1_STEPPER)
-                Case MIVANEX_CONFIG_TYPE_ZOOM.TWELVE_TO_ONE
+                Case MIVANEX_CONFIG_TYPE_ZOOM.ZOOM12
                     ColItemAdd(col, OPTM_GR3_ZOOMMOD_12_1_MANUAL)
                     ColItemAdd(col, OPTM_GR3_ZOOMMOD_12_1_MANUAL_DETENT)
                     ColItemAdd(col, OPTM_GR3_ZOOMMOD_12_1_STEPPER)

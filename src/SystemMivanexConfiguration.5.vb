@@ -184,7 +184,7 @@ Partial Module SystemMivanexConfiguration
 
         ' The L branch always takes the tube from the system's lens data, overwriting any earlier
         ' choice. Other branches get the 0.4x tube only when they have none yet.
-        If nBranch = eOPTM_BRANCH.BRANCH_POSI_L Then
+        If nBranch = MIVANEX_BRANCH_1 Then
             LvlPartNosSet(nBranch, cnLvl, szCamTube)
         ElseIf LvlPartNosZ(nBranch, cnLvl) = "" Then
             LvlPartNosSet(nBranch, cnLvl, OPTM_GR2_CAMTUBE_0_4x)
@@ -207,14 +207,14 @@ Partial Module SystemMivanexConfiguration
             Case MIVANEX_CONFIG_TYPE_ZOOM.FIXED
                 szDef = "35-07-20-000"
 
-            Case MIVANEX_CONFIG_TYPE_ZOOM.ZOOM_7_1x
+            Case MIVANEX_CONFIG_TYPE_ZOOM.ZOOM7
                 If bIsMotorised Then
                     szDef = OPTM_GR3_ZOOMMOD_7_1_STEPPER
                 ElseIf Not (szPartCode = OPTM_GR3_ZOOMMOD_7_1_MANUAL Or szPartCode = OPTM_GR3_ZOOMMOD_7_1_MANUAL_DETENT) Then
                     szDef = OPTM_GR3_ZOOMMOD_7_1_MANUAL
                 End If
 
-            Case MIVANEX_CONFIG_TYPE_ZOOM.ZOOM_12_1x
+            Case MIVANEX_CONFIG_TYPE_ZOOM.ZOOM12
                 If bIsMotorised Then
                     szDef = OPTM_GR3_ZOOMMOD_12_1_STEPPER
                 ElseIf Not (szPartCode = OPTM_GR3_ZOOMMOD_12_1_MANUAL Or szPartCode = OPTM_GR3_ZOOMMOD_12_1_MANUAL_DETENT) Then
@@ -222,7 +222,7 @@ Partial Module SystemMivanexConfiguration
                 End If
         End Select
 
-        If nBranch = eOPTM_BRANCH.BRANCH_POSI_L Then
+        If nBranch = MIVANEX_BRANCH_1 Then
             colToUse = mcolPartsLvl3ZMBr1
         Else
             colToUse = mcolPartsLvl3ZMBr2
@@ -233,7 +233,7 @@ Partial Module SystemMivanexConfiguration
 
     Private Sub Lvl4LFPartNosSetDef()
         Const cnLvl As MIVANEX_LEVEL = MIVANEX_LEVEL.LVL4_LOWER_MODULE
-        Const nBranch As Integer = eOPTM_BRANCH.BRANCH_POSI_L
+        Const nBranch As Integer = MIVANEX_BRANCH_1
         Dim szPartCode As String = LvlPartNosZ(nBranch, cnLvl)
         Dim szDef As String = ""
         Dim bMotorised As Boolean
@@ -300,7 +300,7 @@ Partial Module SystemMivanexConfiguration
         If ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM Then
             Return nBranch
         Else
-            Return eOPTM_BRANCH.BRANCH_POSI_L
+            Return MIVANEX_BRANCH_1
         End If
     End Function
     '14/2/12: not used nor exposed. idea was that iam forced to choose a camera adapter due to universal may not work,
@@ -577,5 +577,53 @@ Partial Module SystemMivanexConfiguration
 
 
 #End Region
+
+
+    ''' <summary>
+    ''' Draws the two toggle buttons of the configuration drawing, component drawings and info box,
+    ''' in the bottom margin under the frame (the frame sits 5 px outside tRectSubWin), and keeps
+    ''' their rectangles for DiagHitCheckButton. A button that is on shows a tick and uppercase text.
+    ''' Called before the system is drawn, so the rectangles are in picture pixels.
+    ''' </summary>
+    Private Sub MX_DrawButtons(ByVal objGraphicsPartsDrg As Graphics, ByVal objFont As Font, ByVal objPen As Pen, ByVal objBrush As Brush, ByVal tRectPict As Rectangle, ByVal tRectSubWin As Rectangle)
+        Const BUTTON_GAP As Integer = 4
+        Dim szCompDrgs As String
+        Dim szInfoBox As String
+        Dim sizeOfString As SizeF
+        Dim nButtonHeight As Integer
+        Dim x As Integer
+        Dim y As Integer
+        Dim stringFormat As StringFormat
+
+        If InDiagCompDrgsShowGet() Then szCompDrgs = "✔ DRAWINGS" Else szCompDrgs = "  Drawings"
+        If InDiagInfoBoxShowGet() Then szInfoBox = "✔ INFO BOX" Else szInfoBox = "  Info box"
+
+        stringFormat = New StringFormat
+        stringFormat.Alignment = StringAlignment.Center
+        stringFormat.LineAlignment = StringAlignment.Center
+
+        'Bottom left of the picture, under the frame, one text line high
+        sizeOfString = objGraphicsPartsDrg.MeasureString(szCompDrgs, objFont)
+        nButtonHeight = CInt(sizeOfString.Height)
+        y = tRectPict.Bottom - nButtonHeight - 1
+        x = tRectSubWin.Left
+        mRectInDiagCompDrgShow = New Rectangle(x, y, CInt(sizeOfString.Width) + BUTTON_GAP, nButtonHeight)
+
+        x = mRectInDiagCompDrgShow.Right + BUTTON_GAP
+        sizeOfString = objGraphicsPartsDrg.MeasureString(szInfoBox, objFont)
+        mRectInDiagInfoBoxShow = New Rectangle(x, y, CInt(sizeOfString.Width) + BUTTON_GAP, nButtonHeight)
+
+        'Draw
+        objGraphicsPartsDrg.FillRectangle(Brushes.White, mRectInDiagCompDrgShow)
+        objGraphicsPartsDrg.DrawRectangle(objPen, mRectInDiagCompDrgShow)
+        objGraphicsPartsDrg.DrawString(szCompDrgs, objFont, objBrush, mRectInDiagCompDrgShow, stringFormat)
+
+        objGraphicsPartsDrg.FillRectangle(Brushes.White, mRectInDiagInfoBoxShow)
+        objGraphicsPartsDrg.DrawRectangle(objPen, mRectInDiagInfoBoxShow)
+        objGraphicsPartsDrg.DrawString(szInfoBox, objFont, objBrush, mRectInDiagInfoBoxShow, stringFormat)
+
+        stringFormat.Dispose()
+
+    End Sub
 
 End Module

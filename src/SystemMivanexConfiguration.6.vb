@@ -62,8 +62,8 @@ Partial Module SystemMivanexConfiguration
                 If (Not bAnalyzer) Then ConfigTypeAnalysis = MIVANEX_CONFIG_TYPE_ANALYSIS.STANDARD
             ' Only this branch can change the analysis type. Analyzer parts move it to
             ' POLARISATION, and other parts move it to STANDARD. OPTM_GR4_LFMOD_BASIC sets neither
-            ' flag, so STANDARD_And_PG is kept for it.
-            Case MIVANEX_CONFIG_TYPE_ANALYSIS.STANDARD_And_PG
+            ' flag, so FLUORESCENSE is kept for it.
+            Case MIVANEX_CONFIG_TYPE_ANALYSIS.FLUORESCENSE
                 If (bAnalyzer) Then
                     ConfigTypeAnalysis = MIVANEX_CONFIG_TYPE_ANALYSIS.POLARISATION
                 Else

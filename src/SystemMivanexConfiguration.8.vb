@@ -53,15 +53,15 @@ Partial Module SystemMivanexConfiguration
     Public Function EnumDescMivanexLevel(ByVal nLevel As MIVANEX_LEVEL) As String
         ' READABLE VERSION
         Select Case nLevel
-            Case MIVANEX_LEVEL.Ccd_Splitter
+            Case MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER
                 Return "Camera Adapter"
-            Case MIVANEX_LEVEL.Camera_Tube
+            Case MIVANEX_LEVEL.LVL2_CAMERA_TUBE
                 Return "Camera Tube"
-            Case MIVANEX_LEVEL.Zoom
+            Case MIVANEX_LEVEL.LVL3_ZOOM_MODULE
                 Return "Zoom Mod"
-            Case MIVANEX_LEVEL.Mech
+            Case MIVANEX_LEVEL.LVL4_LOWER_MODULE
                 Return "Lower Func Mod"
-            Case MIVANEX_LEVEL.Lens
+            Case MIVANEX_LEVEL.LVL5_LOWER_LENS
                 Return "Lower Lens"
         End Select
         Return ""
@@ -74,15 +74,15 @@ Partial Module SystemMivanexConfiguration
     Public Function EnumDescMivanexLevelShort(ByVal nLevel As MIVANEX_LEVEL) As String
         ' SHORT VERSION
         Select Case nLevel
-            Case MIVANEX_LEVEL.Ccd_Splitter
+            Case MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER
                 Return "CA"
-            Case MIVANEX_LEVEL.Camera_Tube
+            Case MIVANEX_LEVEL.LVL2_CAMERA_TUBE
                 Return "CT"
-            Case MIVANEX_LEVEL.Zoom
+            Case MIVANEX_LEVEL.LVL3_ZOOM_MODULE
                 Return "ZM"
-            Case MIVANEX_LEVEL.Mech
+            Case MIVANEX_LEVEL.LVL4_LOWER_MODULE
                 Return "LFM"
-            Case MIVANEX_LEVEL.Lens
+            Case MIVANEX_LEVEL.LVL5_LOWER_LENS
                 Return "LL"
         End Select
         Return ""
@@ -94,11 +94,11 @@ Partial Module SystemMivanexConfiguration
     Private Function ConfigTypeDescLayout(ByVal nType As MIVANEX_CONFIG_TYPE_LAYOUT) As String
         Dim szReturn As String = ""
         Select Case nType
-            Case MIVANEX_CONFIG_TYPE_LAYOUT.Basic
+            Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT0_SINGLE
                 Return "Basic system - no path splitter"
-            Case MIVANEX_CONFIG_TYPE_LAYOUT.Paired
+            Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT
                 Return "Split system with two sets of camera tubes & adapters"
-            Case MIVANEX_CONFIG_TYPE_LAYOUT.Dual
+            Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM
                 Return "Split system with two sets of zoom modules, camera tubes & adapters"
         End Select
         Return szReturn
@@ -111,11 +111,11 @@ Partial Module SystemMivanexConfiguration
     Private Function ConfigTypeDescZoom(ByVal nType As MIVANEX_CONFIG_TYPE_ZOOM) As String
         Dim szReturn As String = ""
         Select Case nType
-            Case MIVANEX_CONFIG_TYPE_ZOOM.UsMk3_1x
+            Case MIVANEX_CONFIG_TYPE_ZOOM.FIXED
                 Return "Fixed Magnification"
-            Case MIVANEX_CONFIG_TYPE_ZOOM.UsMk4_7x
+            Case MIVANEX_CONFIG_TYPE_ZOOM.ZOOM7
                 Return "Zoom 7:1"
-            Case MIVANEX_CONFIG_TYPE_ZOOM.UsMk5_12x3
+            Case MIVANEX_CONFIG_TYPE_ZOOM.ZOOM12
                 Return "Zoom 12.5:1"
         End Select
         Return szReturn
@@ -130,9 +130,9 @@ Partial Module SystemMivanexConfiguration
         Select Case nType
             Case MIVANEX_CONFIG_TYPE_ANALYSIS.Standard
                 Return "Standard light analysis"
-            Case MIVANEX_CONFIG_TYPE_ANALYSIS.Fluor
+            Case MIVANEX_CONFIG_TYPE_ANALYSIS.FLUORESCENSE
                 Return "Fluorescence analysis"
-            Case MIVANEX_CONFIG_TYPE_ANALYSIS.Polar
+            Case MIVANEX_CONFIG_TYPE_ANALYSIS.POLARISATION
                 Return "Polarisation analysis"
         End Select
         Return szReturn
@@ -144,13 +144,13 @@ Partial Module SystemMivanexConfiguration
     Private Function ConfigTypeDescLighting(ByVal nType As MIVANEX_CONFIG_TYPE_LIGHTING) As String
         Dim szReturn As String = ""
         Select Case nType
-            Case MIVANEX_CONFIG_TYPE_LIGHTING.Nil
+            Case MIVANEX_CONFIG_TYPE_LIGHTING.NONE
                 Return "No illumination systems"
-            Case MIVANEX_CONFIG_TYPE_LIGHTING.Coaxial
+            Case MIVANEX_CONFIG_TYPE_LIGHTING.COAX
                 Return "Coaxial illumination"
-            Case MIVANEX_CONFIG_TYPE_LIGHTING.Ring
+            Case MIVANEX_CONFIG_TYPE_LIGHTING.RINGLIGHT
                 Return "Ring light"
-            Case MIVANEX_CONFIG_TYPE_LIGHTING.RingAndCoaxial
+            Case MIVANEX_CONFIG_TYPE_LIGHTING.COAX_AND_RINGLIGHT
                 Return "Coaxial & ring light"
 
         End Select

@@ -261,12 +261,12 @@ Partial Module SystemMivanexConfiguration
 
             Select Case nTextAmount
                 Case SYS_TEXT_AMOUNT.FULL
-                    ' FULL shows description and part number, SONIA shows only the description,
-                    ' BILL shows only the part number; any other amount adds nothing.
+                    ' FULL shows description and part number, DESC_ONLY shows only the description,
+                    ' CODE_ONLY shows only the part number; any other amount adds nothing.
                     szSysPart = szSysPart & vbCrLf & Mivanex_PartDesc(szPart) & OPTM_PRINT_EMPTY & szPartNo
-                Case SYS_TEXT_AMOUNT.SONIA
+                Case SYS_TEXT_AMOUNT.DESC_ONLY
                     szSysPart = szSysPart & vbCrLf & Mivanex_PartDesc(szPart)
-                Case SYS_TEXT_AMOUNT.BILL
+                Case SYS_TEXT_AMOUNT.CODE_ONLY
                     szSysPart = szSysPart & vbCrLf & szPartNo
             End Select
         Next
@@ -324,5 +324,22 @@ Partial Module SystemMivanexConfiguration
     End Function
 
 #End Region
+
+    ''' <summary>
+    ''' Lays out both branches at unit size (user space, Y up, lower lens at the origin). The
+    ''' extents and lengths are reset first, because the part routines only ever widen and add to
+    ''' them. Branch 2 is always laid out: its parts below the splitter stay hidden, and in the
+    ''' single layout all of them do; only dual layouts scale and draw it.
+    ''' </summary>
+    Private Sub MX_Model1SetupUnscaled()
+
+        'Extents start at the origin, counts and lengths at 0
+        mtDrawMinMaxBr1 = New DrawMinMax(0, 0, 0)
+        mtDrawMinMaxBr2 = New DrawMinMax(0, 0, 0)
+
+        Call MX_Model1SetupBr(0, mtListDrawItemsBr1, mtDrawMinMaxBr1)
+        Call MX_Model1SetupBr(1, mtListDrawItemsBr2, mtDrawMinMaxBr2)
+
+    End Sub
 
 End Module

@@ -107,7 +107,7 @@ Partial Module SystemMivanexConfiguration
 	
 	Const MIVANEX_STAND_X95 As String = "35-07-12-000"
 	
-	Private mdictionParts As Dictionary(Of String, String)
+	Private mdictionParts As New Dictionary(Of String, String)
 	Const EMPTY_INI As String = ""
 	
 #End Region
@@ -143,11 +143,11 @@ Partial Module SystemMivanexConfiguration
 	Private mbInDiagInfoBoxShow As Boolean
 	Private mRectInDiagInfoBoxShow As Rectangle
 	
-	Private mdictDrgDim As Dictionary(Of String, Integer)
+	Private mdictDrgDim As New Dictionary(Of String, Integer)
 	Private mtDrgDims() As DrgDims
 	
-	Private mtListDrawItemsBr1 As List(Of DrawItem)
-	Private mtListDrawItemsBr2 As List(Of DrawItem)
+	Private mtListDrawItemsBr1 As New List(Of DrawItem)
+	Private mtListDrawItemsBr2 As New List(Of DrawItem)
 	Private mtDrawMinMaxBr1 As DrawMinMax
 	Private mtDrawMinMaxBr2 As DrawMinMax
 	
@@ -181,28 +181,28 @@ Partial Module SystemMivanexConfiguration
 	
 	
 #Region "OEM Group Internal Variables"
-	Private mtSysConfig As MivanexConfig
+	Private mtSysConfig As MivanexConfig = New MivanexConfig(True)
 	
-	Private CNV_INDEX_LIST_TO_VBCOL As Integer
-	Private CNV_INDEX_VBCOL_TO_LIST As Integer
+	Private CNV_INDEX_LIST_TO_VBCOL As Integer = 1  ' list index 0 is VB Collection item 1
+	Private CNV_INDEX_VBCOL_TO_LIST As Integer = -1
 	
 	Private mbConfigTypeColsSetup As Boolean
 	'          One col per group (of 6) & one for each zoom module mag multiplier (there are 2 zoom modules on Restrict Mivanex systems)
 	'          These setup in registry (within .dll as a resource file)'
-	Private mcolConfigTypeLayout As VB.Collection 	' to hold CONFIG_TYPE_LAYOUT Col
+	Private mcolConfigTypeLayout As New VB.Collection 	' to hold CONFIG_TYPE_LAYOUT Col
 	
-	Private mcolConfigTypeZoom As VB.Collection 	' to hold CONFIG_TYPE_ZOOM Cols
-	Private mcolConfigTypeAnalysis As VB.Collection 	' to hold CONFIG_TYPE_ANALYSIS Col
-	Private mcolConfigTypeLight As VB.Collection 	' to hold CONFIG_TYPE_LIGHTING Col
+	Private mcolConfigTypeZoom As New VB.Collection 	' to hold CONFIG_TYPE_ZOOM Cols
+	Private mcolConfigTypeAnalysis As New VB.Collection 	' to hold CONFIG_TYPE_ANALYSIS Col
+	Private mcolConfigTypeLight As New VB.Collection 	' to hold CONFIG_TYPE_LIGHTING Col
 	
 	Private mbAccessoryListsSetup As Boolean
-	Private mcolPartsLvl1CA As VB.Collection 	' to hold column data
-	Private mcolPartsLvl2CT As VB.Collection 	' to hold column data
-	Private mcolPartsLvl3ZMBr1 As VB.Collection 	' to hold column data
-	Private mcolPartsLvl3ZMBr2 As VB.Collection 	' to hold column data
-	Private mcolPartsLvl4LF As VB.Collection 	' to hold column data
-	Private mcolPartsLvl5LL As VB.Collection 	' to hold column data
-	Private mListAccessLvl() As List(Of MivanexAccessory)
+	Private mcolPartsLvl1CA As New VB.Collection 	' to hold column data
+	Private mcolPartsLvl2CT As New VB.Collection 	' to hold column data
+	Private mcolPartsLvl3ZMBr1 As New VB.Collection 	' to hold column data
+	Private mcolPartsLvl3ZMBr2 As New VB.Collection 	' to hold column data
+	Private mcolPartsLvl4LF As New VB.Collection 	' to hold column data
+	Private mcolPartsLvl5LL As New VB.Collection 	' to hold column data
+	Private mListAccessLvl(MIVANEX_LEVEL.LVL5_LOWER_LENS) As List(Of MivanexAccessory)
 	
 	Private mszSelSysLL As String
 	Private mnSelSysLLRow As Integer
@@ -317,7 +317,7 @@ Partial Module SystemMivanexConfiguration
 				' number is set against the columns for the current setup.
 				Case MIVANEX_LEVEL.LVL3_ZOOM_MODULE
 					Lvl3ZMSetupTypesCol(nZoomBranch, True) 'setup to default, then the list columns for current cam adapt
-				Case MIVANEX_LEVEL.LVL4_LOWER_FOCUS_MODULE
+				Case MIVANEX_LEVEL.LVL4_LOWER_MODULE
 					Call ControlMotorLvl4FocusSetByPart(szPartNoLine)
 					Call Lvl4LFSetupTypesCol(True)
 			End Select
@@ -469,9 +469,9 @@ Partial Module SystemMivanexConfiguration
 		nSystem = MIVANEX_BRANCH_1
 		eListStart = MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE
 		
-		' Branch one writes every accessory list from LVL2CT_SPL_ABOVE to LVL5LL_MIRROR_CUBE, even
+		' Branch one writes every accessory list from LVL2CT_SPL_ABOVE to LVL5LL, even
 		' when a list is empty.
-		For eThisList = eListStart To MIVANEX_ACCESS_LIST.LVL5LL_MIRROR_CUBE
+		For eThisList = eListStart To MIVANEX_ACCESS_LIST.LVL5LL
 			' The key is built from the list's numeric value treated as an MIVANEX_LEVEL. Reordering
 			' either enum changes the saved keys and breaks reading older files.
 			szPartNoLine = INIKeyMakeAccessories(nSystem, CType(eThisList, MIVANEX_LEVEL))
@@ -492,9 +492,9 @@ Partial Module SystemMivanexConfiguration
 			' is at the zoom module.
 			If ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM Then eListEnd = MIVANEX_ACCESS_LIST.LVL3ZM_SPL_BELOW
 			
-			' Starts at OA_EMPTY, so the lists written for branch two depend on the numeric order
+			' Starts at LVL2CT_SPL_ABOVE (0), so the lists written for branch two depend on the numeric order
 			' of MIVANEX_ACCESS_LIST.
-			For eThisList = MIVANEX_ACCESS_LIST.OA_EMPTY To eListEnd
+			For eThisList = MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE To eListEnd
 				szPartNoLine = INIKeyMakeAccessories(nSystem, CType(eThisList, MIVANEX_LEVEL))
 				szDataLine = INIDataMakeAccessories(nSystem, eThisList)
 				WriteLine(nFreeFile, szPartNoLine, szDataLine)

@@ -25,8 +25,8 @@ Module SystemMivanexLensComps
         For i = 1 To nLensNos
             Dim tLens As LensData
             tLens = LensGet(i)
-            ' Only MIVANEX_601_COMP lenses feed these pick lists.
-            If tLens.n_LensFamily = LENS_FAMILY.MIVANEX_601_COMP Then
+            ' Only Mivanex (family 5) lenses feed these pick lists.
+            If tLens.n_LensFamily = ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then
                 ' The part string must hold "objective/camtube". Element 0 is the objective and
                 ' element 1 is the cam tube.
                 Dim szPNs() As String = tLens.szPartNos.Split("/")

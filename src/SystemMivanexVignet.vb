@@ -21,6 +21,15 @@ Partial Module SystemMivanexVignet
         PO_Y_MAX
     End Enum
 
+    ''' <summary>
+    ''' Columns of the printed FOV table (PrintTable4ColMivanexFov), indexing rectTableFOVTextPosn:
+    ''' 1 is the branch 1 (lower lens) column and 2 the branch 2 column.
+    ''' </summary>
+    Private Enum MIVANEX_COL_IDX
+        OCI1_LENS_LOWER = 1
+        OCI2_LENS = 2
+    End Enum
+
     Private Enum PlotButtons
         ' ReSharper disable InconsistentNaming
         PB_COAX
@@ -164,15 +173,15 @@ Partial Module SystemMivanexVignet
         Dim bDisplayCoax As Boolean = False
         Dim tLensTypesNums As VignetFOVData_MivanexLensTypesNums = SystemMivanexConfiguration.getVigFOVDrgInfo(lSystem)
         ' The zoom type is read per branch, so the two printed pictures can differ.
-        Dim nDisplayConfigTypeZoom As SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_ZOOM = SystemMivanexConfiguration.get_ConfigTypeZoom(nBranch)
-        ' The COAX and DF lighting types show coax and SLUMP does not. Any other value leaves coax
-        ' off.
+        Dim nDisplayConfigTypeZoom As SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_ZOOM = SystemMivanexConfiguration.ConfigTypeZoom(nBranch)
+        ' The COAX and COAX_AND_RINGLIGHT lighting types show coax and RINGLIGHT does not. Any
+        ' other value leaves coax off.
         Select Case SystemMivanexConfiguration.ConfigTypeLighting
-            Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.OCT2_COAX
+            Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.COAX
                 bDisplayCoax = True
-            Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.OCT1_SLUMP
+            Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.RINGLIGHT
                 bDisplayCoax = False
-            Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.OCT1_DF
+            Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.COAX_AND_RINGLIGHT
                 bDisplayCoax = True
         End Select
 
@@ -476,7 +485,7 @@ Partial Module SystemMivanexVignet
         ' when that dimension exceeds the field. The returned fraction is field divided by
         ' dimension, for example 9 / 12 = 0.75, and stays 0 when there is no vignetting.
         Select Case eLen
-            Case SpecObjSizeDim.enSOS_diag
+            Case SpecObjSizeDim.enSOS_dia
                 If sSensorDia > sFOVToUse Then
                     colorBar = Color.Red
                     sVigFracVal = sFOVToUse / sSensorDia
@@ -573,7 +582,7 @@ Partial Module SystemMivanexVignet
             Dim eLen As SpecObjSizeDim = SystemMivanex.ObjSizeDimTypeGet
             If ReqsGetSpecImgIsLineScan() Then eLen = SpecObjSizeDim.enSOS_width
             Select Case eLen
-                Case SpecObjSizeDim.enSOS_diag
+                Case SpecObjSizeDim.enSOS_dia
                     If Not bForPrintout Then
                         szResultText = "Sensor FOV Diagonal "
                     Else
@@ -742,5 +751,52 @@ Partial Module SystemMivanexVignet
         End Select
     End Function
 #End Region
+
+
+    ''' <summary>
+    ''' Screen twin of Plot07CoaxZoomTypeDrawPrintout: instead of one caption, a row of four buttons
+    ''' (coax, fixed, 7:1, 12.5:1) centred under the plot. Their rectangles are kept for
+    ''' PlotHitCheckButtons, which ignores clicks inside rectPictInner, so the row starts just
+    ''' below it.
+    ''' </summary>
+    Private Sub Plot07CoaxZoomTypeDrawButtons(ByVal objGraphicsFOV As Graphics, ByVal objFontSmall As Font, ByVal objPen As Pen, ByVal objBrush As Brush, ByVal rectPictMid As Rectangle, ByVal rectPictInner As Rectangle, ByVal nDisplayConfigTypeZoom As SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_ZOOM, ByVal bDisplayCoax As Boolean)
+        Const BUTTON_GAP As Single = 3
+        Dim x As Single
+        Dim xmid As Single
+        Dim sizeOfString As SizeF
+        Dim y As Single
+        Dim sLeft As Single
+        Dim stringFormat As StringFormat
+        Dim szButton(PlotButtons.PB_MAG_12) As String
+        Dim sWidth(PlotButtons.PB_MAG_12) As Single
+        Dim sWidthAll As Single
+        Dim nButton As PlotButtons
+
+        stringFormat = New StringFormat
+        stringFormat.Alignment = StringAlignment.Center
+        stringFormat.LineAlignment = StringAlignment.Center
+
+        'Button texts and widths; the row is as wide as the buttons and the gaps between them
+        sWidthAll = -BUTTON_GAP
+        For nButton = PlotButtons.PB_COAX To PlotButtons.PB_MAG_12
+            szButton(nButton) = PlotCoaxZoomTypeTextButton(nButton, nDisplayConfigTypeZoom, bDisplayCoax)
+            sizeOfString = objGraphicsFOV.MeasureString(szButton(nButton), objFontSmall)
+            sWidth(nButton) = sizeOfString.Width + BUTTON_GAP
+            sWidthAll += sWidth(nButton) + BUTTON_GAP
+        Next
+
+        sLeft = rectPictMid.Left
+        y = rectPictInner.Bottom + 1
+        xmid = CSng(sLeft + rectPictMid.Width / 2)
+        x = xmid - sWidthAll / 2
+        For nButton = PlotButtons.PB_COAX To PlotButtons.PB_MAG_12
+            mrectCoaxZoomTypeButtons(nButton) = New Rectangle(CInt(x), CInt(y), CInt(sWidth(nButton)), CInt(sizeOfString.Height))
+            objGraphicsFOV.FillRectangle(Brushes.White, PlotCoaxZoomTypeButtonRect(nButton))
+            objGraphicsFOV.DrawRectangle(objPen, PlotCoaxZoomTypeButtonRect(nButton))
+            objGraphicsFOV.DrawString(szButton(nButton), objFontSmall, objBrush, PlotCoaxZoomTypeButtonRect(nButton), stringFormat)
+            x += sWidth(nButton) + BUTTON_GAP
+        Next
+        stringFormat.Dispose()
+    End Sub
 
 End Module

@@ -28,14 +28,14 @@ Partial Public Class frmMivanexConfiguration
     End Function
 
     ''' <summary>
-    ''' Only the WAIT_FOR_DRG state shows the wait cursor. Any other state restores the default
+    ''' Only the STATE_CHANGING (1) state shows the wait cursor. Any other state restores the default
     ''' cursor.
     ''' </summary>
     Private Sub SMMivanexSet(ByRef nState As Short)
 
         mnState = nState
 
-        If mnState = STATE_MIVANEX_CONFIG.ST_MIVANEX_CONFIG_WAIT_FOR_DRG Then
+        If mnState = StateMachine.STATE_CHANGING Then
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         Else
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default

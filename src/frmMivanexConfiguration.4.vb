@@ -121,7 +121,7 @@ Partial Public Class frmMivanexConfiguration
                 ' its RES_COLS_MIVANEX value. The .Item(nCol) call below and every
                 ' arrstrData(RES_COLS_MIVANEX.xxx) write depend on this, so keep the enum and this
                 ' loop in step.
-                For nCol = RES_COLS_MIVANEX.RC0_SECTION To nFinalCol
+                For nCol = RES_COLS_MIVANEX.RC0_BRANCH To nFinalCol
                     sColName = "grdcol" & nCol
                     sCaption = SetupResultsGridHeader(nCol)
 
@@ -154,11 +154,11 @@ Partial Public Class frmMivanexConfiguration
                         With .Item(nCol)
                             Select Case nCol
 
-                                Case RES_COLS_MIVANEX.RC0_SECTION
+                                Case RES_COLS_MIVANEX.RC0_BRANCH
                                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                                     .DefaultCellStyle.Font = New Font(FontMV.FontForGrid(), 8, FontStyle.Bold)
 
-                                Case RES_COLS_MIVANEX.RC5_QTY
+                                Case RES_COLS_MIVANEX.RC5_QUANTITY
                                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                                     .Width = 20
 
@@ -170,7 +170,7 @@ Partial Public Class frmMivanexConfiguration
                                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                                     .Width = 75
 
-                                Case RES_COLS_MIVANEX.RC8_LENGTH
+                                Case RES_COLS_MIVANEX.RC8_LEN
                                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                                     .Width = 65
 
@@ -197,23 +197,23 @@ Partial Public Class frmMivanexConfiguration
         'Purpose:   Header text has change a bit with mivanex config layouts
         '******************************************************************************
         Select Case nCol
-            Case RES_COLS_MIVANEX.RC0_SECTION
+            Case RES_COLS_MIVANEX.RC0_BRANCH
                 Return "Section"
-            Case RES_COLS_MIVANEX.RC1_MODULE 'We will not show for Mivanex config
+            Case RES_COLS_MIVANEX.RC1_SECTION 'We will not show for Mivanex config
                 Return "Module"
             Case RES_COLS_MIVANEX.RC2_COMPONENT
                 Return "Component"
-            Case RES_COLS_MIVANEX.RC4_PARTNO
+            Case RES_COLS_MIVANEX.RC4_PARTCODE
                 Return "Part number"
             Case RES_COLS_MIVANEX.RC3_PIC
                 Return "Graphic"
-            Case RES_COLS_MIVANEX.RC5_QTY
+            Case RES_COLS_MIVANEX.RC5_QUANTITY
                 Return "x"
             Case RES_COLS_MIVANEX.RC6_COST
                 Return "Cost"
             Case RES_COLS_MIVANEX.RC7_WEIGHT
                 Return "Weight"
-            Case RES_COLS_MIVANEX.RC8_LENGTH
+            Case RES_COLS_MIVANEX.RC8_LEN
                 Return "In system length"
             Case RES_COLS_MIVANEX.RC9_SOLIDMODEL
                 Return "3DModel"
@@ -289,7 +289,7 @@ Partial Public Class frmMivanexConfiguration
 
                 ' Bino: both branches get their camera parts, then the shared splitter, then one
                 ' zoom module on branch 0 only.
-                Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_BINO
+                Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT
                     'Updating dual branch: Cam adapter, cam tube (Don't need to update the system controls)
                     'Pale green accessories above the spl..
                     'Green branch
@@ -314,7 +314,7 @@ Partial Public Class frmMivanexConfiguration
 
                 ' Stereo: each branch lists its full path, including its own zoom module, before
                 ' the shared splitter.
-                Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_STEREO
+                Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM
                     'Updating dual branch: Cam adapter, cam tube (Don't need to update the system controls)
                     'Pale green accessories above the spl.. The whole Green branch
                     UpdateResGridMainItem(grdPartsList, nRow, 0, MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER, lColourPaleGreen, sCostCumul, sWeightCumul)
@@ -369,10 +369,10 @@ Partial Public Class frmMivanexConfiguration
         With grdPartsList
             If SystemMivanexConfiguration.ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT0_SINGLE Then
                 'Single branch, force show the section header
-                .Columns(RES_COLS_MIVANEX.RC0_SECTION).Visible = True
+                .Columns(RES_COLS_MIVANEX.RC0_BRANCH).Visible = True
             Else
                 'Two brances - the branch number is shown by section col.
-                .Columns(RES_COLS_MIVANEX.RC0_SECTION).Visible = True
+                .Columns(RES_COLS_MIVANEX.RC0_BRANCH).Visible = True
             End If
             ' The picture column is hidden when drawings are set to show no pictures.
             If SystemMivanexConfiguration.CompDrgShowInSpreadGet() = SystemMivanexConfiguration.DrgShowCompsInSpread.NO_PICS Then
@@ -427,7 +427,7 @@ Partial Public Class frmMivanexConfiguration
         End If
 
         Select Case SystemMivanexConfiguration.ConfigTypeLayout
-            Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_BINO
+            Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT
                 'Label types branch 1, branch 2
                 If nLevel = MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER Then
                     ' + binds tighter than &, so branch 0 reads "Branch 1" and branch 1 reads
@@ -439,7 +439,7 @@ Partial Public Class frmMivanexConfiguration
 
             ' In stereo each branch has its own zoom module, so the shared "Main stem" label
             ' starts at the lower module. In bino it starts at the zoom module.
-            Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_STEREO
+            Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM
                 If nLevel = MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER Then
                     sSectionName = "Branch " & nBranch + 1
                 ElseIf nLevel = MIVANEX_LEVEL.LVL4_LOWER_MODULE Then
@@ -457,10 +457,10 @@ Partial Public Class frmMivanexConfiguration
                 End If
         End Select
 
-        arrstrData(RES_COLS_MIVANEX.RC0_SECTION) = sSectionName
-        arrstrData(RES_COLS_MIVANEX.RC1_MODULE) = sDescrip
+        arrstrData(RES_COLS_MIVANEX.RC0_BRANCH) = sSectionName
+        arrstrData(RES_COLS_MIVANEX.RC1_SECTION) = sDescrip
         arrstrData(RES_COLS_MIVANEX.RC2_COMPONENT) = SystemMivanexConfiguration.Mivanex_PartDesc(sPartNos)
-        arrstrData(RES_COLS_MIVANEX.RC4_PARTNO) = sPartNosCust
+        arrstrData(RES_COLS_MIVANEX.RC4_PARTCODE) = sPartNosCust
 
         UpdateResGridFindCostWeightLengthLink(sPartNos, arrstrData, sLinkLen, 1, sCostCuml, sWeightCuml)
         ' After this call nRow is the index after the new row, and the graphic call uses that
@@ -485,11 +485,11 @@ Partial Public Class frmMivanexConfiguration
             Dim sPartNos As String = "35-03-50-000"
             Dim sPartNosCust As String = Customisation.CustomPartNos_UIOnly(sPartNos)
             Dim arrstrData(9) As String
-            arrstrData(RES_COLS_MIVANEX.RC0_SECTION) = "Main stem"
-            arrstrData(RES_COLS_MIVANEX.RC1_MODULE) = "LFM accessory"
+            arrstrData(RES_COLS_MIVANEX.RC0_BRANCH) = "Main stem"
+            arrstrData(RES_COLS_MIVANEX.RC1_SECTION) = "LFM accessory"
 
             arrstrData(RES_COLS_MIVANEX.RC2_COMPONENT) = SystemMivanexConfiguration.Mivanex_PartDesc(sPartNos)
-            arrstrData(RES_COLS_MIVANEX.RC4_PARTNO) = sPartNosCust
+            arrstrData(RES_COLS_MIVANEX.RC4_PARTCODE) = sPartNosCust
 
             UpdateResGridFindCostWeightLengthLink(sPartNos, arrstrData, sLinkLen, 1, sCostCuml, sWeightCuml)
             nRow = UpdateResGridItem(grdPartsList, nRow, lColour, arrstrData, sLinkLen)
@@ -511,10 +511,10 @@ Partial Public Class frmMivanexConfiguration
             Dim sPartNos As String = "30-17-03-000"
             Dim sPartNosCust As String = Customisation.CustomPartNos_UIOnly(sPartNos)
             Dim arrstrData(9) As String
-            arrstrData(RES_COLS_MIVANEX.RC0_SECTION) = ""
-            arrstrData(RES_COLS_MIVANEX.RC1_MODULE) = ""
+            arrstrData(RES_COLS_MIVANEX.RC0_BRANCH) = ""
+            arrstrData(RES_COLS_MIVANEX.RC1_SECTION) = ""
             arrstrData(RES_COLS_MIVANEX.RC2_COMPONENT) = SystemMivanexConfiguration.Mivanex_PartDesc(sPartNos)
-            arrstrData(RES_COLS_MIVANEX.RC4_PARTNO) = sPartNosCust
+            arrstrData(RES_COLS_MIVANEX.RC4_PARTCODE) = sPartNosCust
 
             UpdateResGridFindCostWeightLengthLink(sPartNos, arrstrData, sLinkLen, 1, sCostCuml, sWeightCuml)
             nRow = UpdateResGridItem(grdPartsList, nRow, lColour, arrstrData, sLinkLen)
@@ -535,10 +535,10 @@ Partial Public Class frmMivanexConfiguration
             Dim sPartNos As String = "35-07-10-000"
             Dim sPartNosCust As String = Customisation.CustomPartNos_UIOnly(sPartNos)
             Dim arrstrData(9) As String
-            arrstrData(RES_COLS_MIVANEX.RC0_SECTION) = ""
-            arrstrData(RES_COLS_MIVANEX.RC1_MODULE) = ""
+            arrstrData(RES_COLS_MIVANEX.RC0_BRANCH) = ""
+            arrstrData(RES_COLS_MIVANEX.RC1_SECTION) = ""
             arrstrData(RES_COLS_MIVANEX.RC2_COMPONENT) = SystemMivanexConfiguration.Mivanex_PartDesc(sPartNos)
-            arrstrData(RES_COLS_MIVANEX.RC4_PARTNO) = sPartNosCust
+            arrstrData(RES_COLS_MIVANEX.RC4_PARTCODE) = sPartNosCust
 
             UpdateResGridFindCostWeightLengthLink(sPartNos, arrstrData, sLinkLen, 1, sCostCuml, sWeightCuml)
             nRow = UpdateResGridItem(grdPartsList, nRow, lColour, arrstrData, sLinkLen)
@@ -567,10 +567,10 @@ Partial Public Class frmMivanexConfiguration
             sLinkLen = ""
             sLable = SystemMivanexConfiguration.EnumDescMivanexLevel(SystemMivanexConfiguration.MIVANEX_LEVEL.LVL4_LOWER_MODULE)
 
-            arrstrData(RES_COLS_MIVANEX.RC0_SECTION) = ""
-            arrstrData(RES_COLS_MIVANEX.RC1_MODULE) = sLable
+            arrstrData(RES_COLS_MIVANEX.RC0_BRANCH) = ""
+            arrstrData(RES_COLS_MIVANEX.RC1_SECTION) = sLable
             arrstrData(RES_COLS_MIVANEX.RC2_COMPONENT) = SystemMivanexConfiguration.Mivanex_PartDesc(sPartNos)
-            arrstrData(RES_COLS_MIVANEX.RC4_PARTNO) = sPartNosCust
+            arrstrData(RES_COLS_MIVANEX.RC4_PARTCODE) = sPartNosCust
 
             UpdateResGridFindCostWeightLengthLink(sPartNos, arrstrData, sLinkLen, 1, sCostCuml, sWeightCuml)
             nRow = UpdateResGridItem(grdPartsList, nRow, lColour, arrstrData, sLinkLen)
@@ -598,10 +598,10 @@ Partial Public Class frmMivanexConfiguration
         sPartNos = "35-07-01-000"
         sPartNosCust = Customisation.CustomPartNos_UIOnly(sPartNos)
 
-        arrstrData(RES_COLS_MIVANEX.RC0_SECTION) = "Path splitter"
-        arrstrData(RES_COLS_MIVANEX.RC1_MODULE) = ""
+        arrstrData(RES_COLS_MIVANEX.RC0_BRANCH) = "Path splitter"
+        arrstrData(RES_COLS_MIVANEX.RC1_SECTION) = ""
         arrstrData(RES_COLS_MIVANEX.RC2_COMPONENT) = SystemMivanexConfiguration.Mivanex_PartDesc(sPartNos)
-        arrstrData(RES_COLS_MIVANEX.RC4_PARTNO) = sPartNosCust
+        arrstrData(RES_COLS_MIVANEX.RC4_PARTCODE) = sPartNosCust
 
         UpdateResGridFindCostWeightLengthLink(sPartNos, arrstrData, sLinkLen, 1, sCostCuml, sWeightCuml)
         nRow = UpdateResGridItem(grdPartsList, nRow, lColour, arrstrData, sLinkLen)
@@ -625,10 +625,10 @@ Partial Public Class frmMivanexConfiguration
             'Only add in if the corrector is in place (camera at bottom of the cube
             sPartNos = "35-07-00-000"
             sPartNosCust = Customisation.CustomPartNos_UIOnly(sPartNos)
-            arrstrData(RES_COLS_MIVANEX.RC0_SECTION) = "Image reversal correction"
-            arrstrData(RES_COLS_MIVANEX.RC1_MODULE) = ""
+            arrstrData(RES_COLS_MIVANEX.RC0_BRANCH) = "Image reversal correction"
+            arrstrData(RES_COLS_MIVANEX.RC1_SECTION) = ""
             arrstrData(RES_COLS_MIVANEX.RC2_COMPONENT) = SystemMivanexConfiguration.Mivanex_PartDesc(sPartNos)
-            arrstrData(RES_COLS_MIVANEX.RC4_PARTNO) = sPartNosCust
+            arrstrData(RES_COLS_MIVANEX.RC4_PARTCODE) = sPartNosCust
 
             UpdateResGridFindCostWeightLengthLink(sPartNos, arrstrData, sLinkLen, 1, sCostCuml, sWeightCuml)
             nRow = UpdateResGridItem(grdPartsList, nRow, lColour, arrstrData, sLinkLen)
@@ -656,10 +656,10 @@ Partial Public Class frmMivanexConfiguration
         If SystemMivanexConfiguration.MirrorCubeLvl5Tip Then
             sPartNos = "35-07-02-000"
             sPartNosCust = Customisation.CustomPartNos_UIOnly(sPartNos)
-            arrstrData(RES_COLS_MIVANEX.RC0_SECTION) = ""
-            arrstrData(RES_COLS_MIVANEX.RC1_MODULE) = ""
+            arrstrData(RES_COLS_MIVANEX.RC0_BRANCH) = ""
+            arrstrData(RES_COLS_MIVANEX.RC1_SECTION) = ""
             arrstrData(RES_COLS_MIVANEX.RC2_COMPONENT) = SystemMivanexConfiguration.Mivanex_PartDesc(sPartNos)
-            arrstrData(RES_COLS_MIVANEX.RC4_PARTNO) = sPartNosCust
+            arrstrData(RES_COLS_MIVANEX.RC4_PARTCODE) = sPartNosCust
 
             UpdateResGridFindCostWeightLengthLink(sPartNos, arrstrData, sLinkLen, 1, sCostCuml, sWeightCuml)
             nRow = UpdateResGridItem(grdPartsList, nRow, lColour, arrstrData, sLinkLen)
@@ -668,10 +668,10 @@ Partial Public Class frmMivanexConfiguration
             'Bottom support
             sPartNos = "35-07-00-000"
             sPartNosCust = Customisation.CustomPartNos_UIOnly(sPartNos)
-            arrstrData(RES_COLS_MIVANEX.RC0_SECTION) = ""
-            arrstrData(RES_COLS_MIVANEX.RC1_MODULE) = ""
+            arrstrData(RES_COLS_MIVANEX.RC0_BRANCH) = ""
+            arrstrData(RES_COLS_MIVANEX.RC1_SECTION) = ""
             arrstrData(RES_COLS_MIVANEX.RC2_COMPONENT) = SystemMivanexConfiguration.Mivanex_PartDesc(sPartNos)
-            arrstrData(RES_COLS_MIVANEX.RC4_PARTNO) = sPartNosCust
+            arrstrData(RES_COLS_MIVANEX.RC4_PARTCODE) = sPartNosCust
 
             UpdateResGridFindCostWeightLengthLink(sPartNos, arrstrData, sLinkLen, 1, sCostCuml, sWeightCuml)
             nRow = UpdateResGridItem(grdPartsList, nRow, lColour, arrstrData, sLinkLen)
@@ -704,8 +704,8 @@ Partial Public Class frmMivanexConfiguration
 
         ' Section and module text are the same for every accessory in the list, so they are set
         ' once before the loop. The per-item fields are overwritten on each pass.
-        arrstrData(RES_COLS_MIVANEX.RC0_SECTION) = ""
-        arrstrData(RES_COLS_MIVANEX.RC1_MODULE) = "accessory"
+        arrstrData(RES_COLS_MIVANEX.RC0_BRANCH) = ""
+        arrstrData(RES_COLS_MIVANEX.RC1_SECTION) = "accessory"
 
         If nNumItems > 0 Then
             'Setup font
@@ -719,7 +719,7 @@ Partial Public Class frmMivanexConfiguration
                 sDescrip = SystemMivanexConfiguration.Mivanex_PartDesc(sPartNos)
 
                 arrstrData(RES_COLS_MIVANEX.RC2_COMPONENT) = sDescrip
-                arrstrData(RES_COLS_MIVANEX.RC4_PARTNO) = sPartNosCust
+                arrstrData(RES_COLS_MIVANEX.RC4_PARTCODE) = sPartNosCust
                 UpdateResGridFindCostWeightLengthLink(sPartNos, arrstrData, sLinkLen, 1, sCostCuml, sWeightCuml)
                 nRow = UpdateResGridItem(grdPartsList, nRow, lColour, arrstrData, sLinkLen)
                 UpdateResGridItemGraphic(grdPartsList, nRow, sPartNos)
@@ -798,6 +798,54 @@ Partial Public Class frmMivanexConfiguration
         UpdateResGridListNonOpticals(grdPartsList, lstControlUnits, sSectionText, nRow, lColour, nNewLine, sCostCuml, sWeightCuml)
 
     End Function
+
+    ''' <summary>
+    ''' Fills the quantity, cost, weight, length and 3D model columns of one row for szPartNos, and
+    ''' adds the row's cost and weight (times nQuantity) to the running totals. Cost comes from
+    ''' pricesMivanex.txt, weight and length from partslistMivanex51.txt; a value not listed is 0
+    ''' and its cell is left empty. sz3DModel returns the model file for the row's link, or "";
+    ''' each model is listed once in mt3DModels for the download of one or all files.
+    ''' </summary>
+    Private Sub UpdateResGridFindCostWeightLengthLink(ByVal szPartNos As String, ByRef szTextForCell() As String, ByRef sz3DModel As String, ByVal nQuantity As Integer, ByRef sCostCuml As Single, ByRef sWeightCuml As Single)
+        Dim sCost As Single
+        Dim sWeight As Single
+        Dim sLength As Single
+        Dim tPartInfo As PartsList.PartListData
+        Dim nModel As Integer
+
+        'cost
+        sCost = RelCostMivanex.GetCostMivanex(szPartNos) * nQuantity
+        sCostCuml = sCostCuml + sCost
+
+        'weight and in system length
+        tPartInfo = PartsList.PartListGetName(szPartNos)
+        sWeight = tPartInfo.sMivanexWeight * nQuantity
+        sWeightCuml = sWeightCuml + sWeight
+        sLength = SystemMivanexConfiguration.partLength(tPartInfo)
+
+        szTextForCell(RES_COLS_MIVANEX.RC5_QUANTITY) = CStr(nQuantity)
+        szTextForCell(RES_COLS_MIVANEX.RC6_COST) = RelCostMivanex.GetCurrSymbMivanex & sCost
+        szTextForCell(RES_COLS_MIVANEX.RC7_WEIGHT) = ""
+        If sWeight > 0 Then szTextForCell(RES_COLS_MIVANEX.RC7_WEIGHT) = Format(sWeight, "0g")
+        szTextForCell(RES_COLS_MIVANEX.RC8_LEN) = ""
+        If sLength > 0 Then szTextForCell(RES_COLS_MIVANEX.RC8_LEN) = Format(sLength, "0mm")
+
+        'solid model link
+        sz3DModel = Models3DSingle.Model3DFileName(Trim(PartsList.PartListModel3D(szPartNos)))
+        If sz3DModel = "" Then
+            szTextForCell(RES_COLS_MIVANEX.RC9_SOLIDMODEL) = ""
+        Else
+            szTextForCell(RES_COLS_MIVANEX.RC9_SOLIDMODEL) = "Download"
+            'store each model once for the download of one or all files
+            If Not mcol3DModels.Contains(sz3DModel) Then
+                mcol3DModels.Add(sz3DModel, sz3DModel)
+                nModel = mcol3DModels.Count - 1
+                ReDim Preserve mt3DModels(nModel)
+                mt3DModels(nModel) = New Models3DMultiple.Model3DInfo(szTextForCell(RES_COLS_MIVANEX.RC4_PARTCODE), szTextForCell(RES_COLS_MIVANEX.RC2_COMPONENT), sz3DModel, "")
+            End If
+        End If
+
+    End Sub
 
 #End Region
 

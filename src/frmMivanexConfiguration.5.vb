@@ -319,24 +319,24 @@ Partial Public Class frmMivanexConfiguration
 	
 	Private Sub UpdateAcessoriesAll()
 		
-		UpdateAccessories(0, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.CAMERA_FORMAT, lblLvl2CT_AccessBr1)
-		UpdateAccessories(0, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.ZOOM_NOSE_PIECE_TYPE, lblLvl3ZM_AccessBr1)
-		UpdateAccessories(0, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.LOWER_FRONT, lblLvl4LF_Access)
-		UpdateAccessories(0, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.LOWER_LENS, lblLvl5LL_Access)
+		UpdateAccessories(0, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE, lblLvl2CT_AccessBr1)
+		UpdateAccessories(0, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE, lblLvl3ZM_AccessBr1)
+		UpdateAccessories(0, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.LVL4LW, lblLvl4LF_Access)
+		UpdateAccessories(0, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.LVL5LL, lblLvl5LL_Access)
 		
 		' Branch 2 and joint labels are filled only for the two-branch layouts. Under any other
-		' layout, Config1x1 included, they keep their previous text.
+		' layout, OCT0_SINGLE included, they keep their previous text.
 		Select Case SystemMivanexConfiguration.ConfigTypeLayout
 			
-			Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.Config1x2
-				UpdateAccessories(1, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.CAMERA_FORMAT, lblLvl2CT_AccessBr2)
+			Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT
+				UpdateAccessories(1, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE, lblLvl2CT_AccessBr2)
 				' The joint accessory is looked up with branch 0.
-				UpdateAccessories(0, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.BRANCH_JOINT, lblLvl2CT_AccessBrJoint)
+				UpdateAccessories(0, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.LVL2CT_SPL_BELOW, lblLvl2CT_AccessBrJoint)
 				
-			Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.Config2x3
-				UpdateAccessories(1, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.CAMERA_FORMAT, lblLvl2CT_AccessBr2)
-				UpdateAccessories(0, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.ZOOM_BRANCH_JOINT, lblLvl3ZM_AccessBrJoint)
-				UpdateAccessories(1, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.ZOOM_NOSE_PIECE_TYPE, lblLvl3ZM_AccessBr2)
+			Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM
+				UpdateAccessories(1, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE, lblLvl2CT_AccessBr2)
+				UpdateAccessories(0, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.LVL3ZM_SPL_BELOW, lblLvl3ZM_AccessBrJoint)
+				UpdateAccessories(1, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE, lblLvl3ZM_AccessBr2)
 				
 		End Select
 		
@@ -602,15 +602,15 @@ Partial Public Class frmMivanexConfiguration
 		
 		lblSysLight_StandardPartsCoax.Text = sz_Renamed
 		
-		' The list order is fixed here: index 0 is FIBER_PTR3 and index 1 is LED_SRC4. Any other
-		' format clears the selection with -1.
+		' The list order is fixed here: index 0 is LED and index 1 is HALOGEN_FIBER, as in the
+		' designer's list and its click handler. Any other format clears the selection with -1.
 		Select Case SystemMivanexConfiguration.SysLightFormat(SystemMivanexConfiguration.MIVANEX_SYS_LIGHT.COAXIAL)
 			
-			Case SystemMivanexConfiguration.MIVANEX_SYS_LIGHT_SOURCE_FORMAT.FIBER_PTR3
-				lstSysLight_FormatCoax.SelectedIndex = 0
-				
-			Case SystemMivanexConfiguration.MIVANEX_SYS_LIGHT_SOURCE_FORMAT.LED_SRC4
+			Case SystemMivanexConfiguration.MIVANEX_SYS_LIGHT_SOURCE_FORMAT.HALOGEN_FIBER
 				lstSysLight_FormatCoax.SelectedIndex = 1
+				
+			Case SystemMivanexConfiguration.MIVANEX_SYS_LIGHT_SOURCE_FORMAT.LED
+				lstSysLight_FormatCoax.SelectedIndex = 0
 				
 			Case Else
 				lstSysLight_FormatCoax.SelectedIndex = -1
@@ -650,11 +650,11 @@ Partial Public Class frmMivanexConfiguration
 		' Same mapping as on the coaxial tab.
 		Select Case SystemMivanexConfiguration.SysLightFormat(SystemMivanexConfiguration.MIVANEX_SYS_LIGHT.RING)
 			
-			Case SystemMivanexConfiguration.MIVANEX_SYS_LIGHT_SOURCE_FORMAT.FIBER_PTR3
-				lstSysLight_FormatRing.SelectedIndex = 0
-				
-			Case SystemMivanexConfiguration.MIVANEX_SYS_LIGHT_SOURCE_FORMAT.LED_SRC4
+			Case SystemMivanexConfiguration.MIVANEX_SYS_LIGHT_SOURCE_FORMAT.HALOGEN_FIBER
 				lstSysLight_FormatRing.SelectedIndex = 1
+				
+			Case SystemMivanexConfiguration.MIVANEX_SYS_LIGHT_SOURCE_FORMAT.LED
+				lstSysLight_FormatRing.SelectedIndex = 0
 				
 			Case Else
 				lstSysLight_FormatRing.SelectedIndex = -1
@@ -707,7 +707,7 @@ Partial Public Class frmMivanexConfiguration
 		
 		Select Case SystemMivanexConfiguration.ConfigTypeLayout()
 			
-			Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.Config1x1
+			Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.OCT0_SINGLE
 				UpdateCtrlVisTabPnlLay(tabLayPnlLvl3ZM, False)
 				UpdateCtrlVisTabPnlLay(tabLayPnlLvl2CT, False)
 				UpdateCtrlVisTabPnlLay(tabLayPnlLvl1CA, False)
@@ -715,7 +715,7 @@ Partial Public Class frmMivanexConfiguration
 				bDisplayCamTubeBr2_Renamed = False
 				bDisplayZoomBr2_Renamed = False
 				
-			Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.Config1x2
+			Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT
 				UpdateCtrlVisTabPnlLay(tabLayPnlLvl1CA, True)
 				UpdateCtrlVisTabPnlLay(tabLayPnlLvl2CT, True)
 				UpdateCtrlVisTabPnlLay(tabLayPnlLvl3ZM, False)
@@ -724,7 +724,7 @@ Partial Public Class frmMivanexConfiguration
 				bDisplayZoomBr2_Renamed = False
 				
 				
-			Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.Config2x3
+			Case SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM
 				UpdateCtrlVisTabPnlLay(tabLayPnlLvl1CA, True)
 				UpdateCtrlVisTabPnlLay(tabLayPnlLvl2CT, True)
 				UpdateCtrlVisTabPnlLay(tabLayPnlLvl3ZM, True)

@@ -41,9 +41,9 @@ Partial Public Class frmMivanexConfiguration
 
     'Determine whether user supplied kit can be set (only if the stand is not defined :
     Select Case SystemMivanexConfiguration.ConfigTypeLighting
-      ' Coaxial lighting is unavailable with no lighting or Z-motion only. Its whole panel is
+      ' Coaxial lighting is unavailable with no lighting or ring light only. Its whole panel is
       ' disabled and the user-supplied-kit option is hidden.
-      Case MIVANEX_CONFIG_TYPE_LIGHTING.NONE, MIVANEX_CONFIG_TYPE_LIGHTING.Z_MOTION_ONLY
+      Case MIVANEX_CONFIG_TYPE_LIGHTING.NONE, MIVANEX_CONFIG_TYPE_LIGHTING.RINGLIGHT
         bIsSysLightDef = False
         tabLayPnlSysLightCoax.Enabled = False
 
@@ -67,33 +67,33 @@ Partial Public Class frmMivanexConfiguration
         bFibPolVis = False
         bFiberSrcVis = False
 
-      ' This is the only subset in which the format list stays visible, because it keeps the
-      ' default of True.
-      Case MIVANEX_SYS_LIGHT_SUBSET.LED_AND_FIBER_SRC
+      ' Only the two coax subsets occur here (SysLightSubset). Both keep the LED/fibre format
+      ' list visible, so the user can switch between them; each shows its own options.
+      Case MIVANEX_SYS_LIGHT_SUBSET.RINGLIGHT_FIBER_OBJ
         bLedPrismVis = True
         bFibPolVis = True
         bFiberSrcVis = True
 
-      Case MIVANEX_SYS_LIGHT_SUBSET.LED_ONLY
-        bFormatVis = False
+      Case MIVANEX_SYS_LIGHT_SUBSET.COAX_LED
+        bFormatVis = True
         bLedPrismVis = True
         bFibPolVis = False
         bFiberSrcVis = False
 
-      Case MIVANEX_SYS_LIGHT_SUBSET.FIBRE_ONLY
+      Case MIVANEX_SYS_LIGHT_SUBSET.RINGLIGHT_FIBER
         bFormatVis = False
         bLedPrismVis = False
         bFibPolVis = True
         bFiberSrcVis = False
 
-      Case MIVANEX_SYS_LIGHT_SUBSET.FIBRE_SRC_ONLY
+      Case MIVANEX_SYS_LIGHT_SUBSET.RINGLIGHT_LED
         bFormatVis = False
         bLedPrismVis = False
         bFibPolVis = False
         bFiberSrcVis = True
 
-      Case MIVANEX_SYS_LIGHT_SUBSET.FibrePolariserAndSource
-        bFormatVis = False
+      Case MIVANEX_SYS_LIGHT_SUBSET.COAX_FIBER
+        bFormatVis = True
         bLedPrismVis = False
         bFibPolVis = True
         bFiberSrcVis = True
@@ -127,9 +127,9 @@ Partial Public Class frmMivanexConfiguration
 
     'Determine whether user supplied kit can be set (only if the stand is not defined
     Select Case SystemMivanexConfiguration.ConfigTypeLighting
-      ' Ring lighting is unavailable with no lighting or single lighting. Unlike coaxial, Z-motion
+      ' Ring lighting is unavailable with no lighting or coaxial only. Unlike coaxial, ring light
       ' only keeps the ring panel enabled.
-      Case MIVANEX_CONFIG_TYPE_LIGHTING.NONE, MIVANEX_CONFIG_TYPE_LIGHTING.SINGLE
+      Case MIVANEX_CONFIG_TYPE_LIGHTING.NONE, MIVANEX_CONFIG_TYPE_LIGHTING.COAX
         bIsSysLightDef = False
         tabLayPnlSysLightRing.Enabled = False
       Case Else 'bConfigTypeLighting = MIVANEX_CONFIG_TYPE_LIGHTING.DUAL, MIVANEX_CONFIG_TYPE_LIGHTING.JOINTLIGHT, MIVANEX_CONFIG_TYPE_LIGHTING.Z_MOTION_ONLY
@@ -147,19 +147,19 @@ Partial Public Class frmMivanexConfiguration
         bFormatVis = False
         bFiberSrcVis = False
 
-      Case MIVANEX_SYS_LIGHT_SUBSET.LED_AND_FIBER_SRC
+      Case MIVANEX_SYS_LIGHT_SUBSET.RINGLIGHT_FIBER_OBJ
         bFiberSrcVis = True
 
-      ' LED-only and fibre-source-only set nothing, so they show the format list and hide the
-      ' fibre source list.
-      Case MIVANEX_SYS_LIGHT_SUBSET.LED_ONLY
+      ' COAX_LED (never a ring subset) and RINGLIGHT_LED set nothing, so they show the format
+      ' list and hide the fibre source list.
+      Case MIVANEX_SYS_LIGHT_SUBSET.COAX_LED
 
-      Case MIVANEX_SYS_LIGHT_SUBSET.FIBRE_ONLY
+      Case MIVANEX_SYS_LIGHT_SUBSET.RINGLIGHT_FIBER
         bFiberSrcVis = True
 
-      Case MIVANEX_SYS_LIGHT_SUBSET.FIBRE_SRC_ONLY
+      Case MIVANEX_SYS_LIGHT_SUBSET.RINGLIGHT_LED
 
-      Case MIVANEX_SYS_LIGHT_SUBSET.FibrePolariserAndSource
+      Case MIVANEX_SYS_LIGHT_SUBSET.COAX_FIBER
         bFormatVis = False
         bFiberSrcVis = True
     End Select
@@ -375,7 +375,14 @@ Partial Public Class frmMivanexConfiguration
     SMMivanexSet(0)
   End Sub
 
-  Private Sub lstLvl2CT_TypesBr1_SelectedIndexChanged(sender As Object, e As EventArgs)
+  Private Sub lstLvl2CT_TypesBr1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstLvl2CT_TypesBr1.SelectedIndexChanged
+    'Prevent undefined events from being fired in this control
+    If SMMivanexGet() = 1 Then Exit Sub
+    SMMivanexSet(1)
+
+    ChangePartLvl2CT(lstLvl2CT_TypesBr1.SelectedIndex, 0)
+
+    SMMivanexSet(0)
 
   End Sub
 
@@ -652,7 +659,7 @@ Partial Public Class frmMivanexConfiguration
   Private Sub grdPartsList_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles grdPartsList.CellClick
     'If a 3D model is clicked download it
 
-    Dim nModelnos As Integer
+    Dim nModelnos() As Models3DMultiple.Model3DInfo
 
     Dim strFilename As String, strDialogBoxText As String, rtn As Boolean
     Dim nRowNo As Integer, nColNo As RES_COLS_MIVANEX
@@ -677,7 +684,7 @@ Partial Public Class frmMivanexConfiguration
             strDialogBoxText = .CurrentCell.Tag
             nModelnos = Model3DGetSingleMivanex(strDialogBoxText)
 
-            rtn = Model3DDownloadDialog(Model3DFilePathRemoteMivanex, strFilename, enFile3DFamily.f2_MIVANEX, "", nModelnos, " for Mivanex system")
+            Model3DDownloadDialog(Model3DFilePathRemoteMivanex, strFilename, enFile3DFamily.f2_MIVANEX, "", nModelnos, " for Mivanex system")
 
         End Select
 
@@ -688,7 +695,7 @@ Partial Public Class frmMivanexConfiguration
           Case RES_COLS_MIVANEX.RC9_SOLIDMODEL
             'if a solid model is clicked, select all these to download
             nModelnos = Model3DGetAllMivanex()
-            rtn = Model3DDownloadDialog(Model3DFilePathRemoteMivanex, strFilename, enFile3DFamily.f2_MIVANEX, "", nModelnos, " for Mivanex system")
+            Model3DDownloadDialog(Model3DFilePathRemoteMivanex, strFilename, enFile3DFamily.f2_MIVANEX, "", nModelnos, " for Mivanex system")
 
         End Select
 

@@ -837,4 +837,171 @@ Partial Module SystemStandardBasic
 
 #End Region 'Coordinate Systems Standard - Basic Processing
 
+    ''' <summary>
+    ''' Order matters: the plot areas and the axis scales are set first, because every later step
+    ''' converts values with cnvX/cnvY; the sensor and lens boxes are then rebuilt for those scales;
+    ''' the curves and axes go under the sensor names and lens markers, and the scale buttons are
+    ''' drawn last, on top. tRectPlot returns the area of the three plots and tRectSensor that of
+    ''' their name strips.
+    ''' </summary>
+    Private Sub Plot01Draw(ByVal picDrawing As System.Windows.Forms.PictureBox, ByVal objGraphics As System.Drawing.Graphics, _
+                           ByVal objFont As System.Drawing.Font, ByVal objFontSmall As System.Drawing.Font, _
+                           ByVal objPen As System.Drawing.Pen, ByVal objBrush As System.Drawing.Brush, _
+                           ByRef tRectPlot As System.Drawing.Rectangle, ByRef tRectSensor As System.Drawing.Rectangle)
+
+        Call Plot02aPlotAreas(picDrawing, objGraphics, objFont, objFontSmall, tRectPlot, tRectSensor)
+        Call Plot03SetupSensorLensNames(objGraphics, objFontSmall)
+        Call Plot04BackGroundCurves(objGraphics, objFont, objFontSmall, objPen, objBrush)
+        Call Plot05DrawAxes(objGraphics, objFont, objFontSmall, objPen, objBrush)
+        Call Plot06DiffractionLimitLadders(objGraphics, objFontSmall, objPen, objBrush)
+        Call Plot07CurrCurves(objGraphics, objFont, objFontSmall, objPen, objBrush)
+        Call Plot09SensorNames(objGraphics, objFont, objFontSmall, objPen, objBrush)
+        Call Plot11LensDetails(objGraphics, objFont, objFontSmall, objPen, objBrush)
+        Call Plot13ScaleLimButtonsDraw(objGraphics, objFontSmall, objPen, objBrush, tRectPlot, tRectSensor)
+
+        Return
+    End Sub
+
+    ''' <summary>
+    ''' The three plots are stacked top to bottom in PlotType order (dimensions, resolutions,
+    ''' distances), each the full width of the picture, so the distances plot ends at the bottom
+    ''' right corner where LensesListDisplay puts the lens list. In a plot the LEFT, MID and RIGHT
+    ''' axes are narrow columns: LEFT at the left edge with its labels left of it, RIGHT with its
+    ''' labels right of it, MID half way between the LEFT and RIGHT axis lines. The name strip
+    ''' (RIGHT_SENSORNAMES) takes the right 35% of a plot when sensors, or lenses on the distance
+    ''' plot, are shown; otherwise it has no width. Every axis of a plot maps its own log limits
+    ''' onto the same two pixel rows.
+    ''' </summary>
+    Private Sub Plot02aPlotAreas(ByVal picDrawing As System.Windows.Forms.PictureBox, ByVal objGraphics As System.Drawing.Graphics, _
+                                 ByVal objFont As System.Drawing.Font, ByVal objFontSmall As System.Drawing.Font, _
+                                 ByRef tRectPlot As System.Drawing.Rectangle, ByRef tRectSensor As System.Drawing.Rectangle)
+        Dim nPlot As PlotType
+        Dim nAxis As AxisTypeLocation
+        Dim nPlotHeight As Integer
+        Dim nKeyBand As Integer
+        Dim nLabWidth As Integer
+        Dim nAxWidth As Integer
+        Dim nButtonWidth As Integer
+        Dim nSquare As Integer
+        Dim nStripWidth As Integer
+        Dim nXRightEdge As Integer
+        Dim nXMid As Integer
+        Dim nOuterTop As Integer
+        Dim nOuterHeight As Integer
+        Dim nAxisTop As Integer
+        Dim nAxisHeight As Integer
+        Dim nYPixTop As Integer
+        Dim nYPixBottom As Integer
+        Dim bOverlay As Boolean
+        Dim tSizeOfString1000x As System.Drawing.SizeF
+        Dim tSizeOfStringSmall As System.Drawing.SizeF
+        Dim tSizeOfStringLabel As System.Drawing.SizeF
+        Dim tSizeOfStringButton As System.Drawing.SizeF
+        Dim tRectLeftAxis As System.Drawing.Rectangle
+        Dim tRectRightAxis As System.Drawing.Rectangle
+
+        tSizeOfString1000x = objGraphics.MeasureString("1000x", objFont)
+        tSizeOfStringSmall = objGraphics.MeasureString("1000x", objFontSmall)
+        ' The widest tick label, e.g. the 10000mm full maximum of the FWD axis.
+        tSizeOfStringLabel = objGraphics.MeasureString("10000mm", objFontSmall)
+        ' Same button size as Plot13ScaleLimButtonsDraw, and an axis column holds two buttons side
+        ' by side.
+        tSizeOfStringButton = objGraphics.MeasureString("+", objFontSmall)
+        nButtonWidth = CInt(System.Math.Max(tSizeOfStringButton.Width, tSizeOfStringButton.Height) * 1.2!)
+        nAxWidth = 2 * nButtonWidth + 4
+        ' Beside the tick labels, 1.5 lines are kept for the vertical key value label, which
+        ' Plot05rAxisLog centres 0.75 of a line in from the outer edge.
+        nKeyBand = CInt(1.5 * tSizeOfString1000x.Height)
+        nLabWidth = CInt(tSizeOfStringLabel.Width) + nKeyBand
+        ' Side of the "P" square of PlotHighLightRect (outer width less axis width, less twice its
+        ' offset of 15, less 2).
+        nSquare = nLabWidth - 2 * 15 - 2
+
+        tRectPlot = New System.Drawing.Rectangle(OFFSET_X_L, OFFSET_Y, picDrawing.ClientRectangle.Width - 2 * OFFSET_X_L - 1, picDrawing.ClientRectangle.Height - 2 * OFFSET_Y - 1)
+        nPlotHeight = CInt(Int(tRectPlot.Height / (NOS_OF_PLOTS + 1)))
+
+        For nPlot = PlotType.DIMENSIONS To PlotType.DISTANCES
+            With mtPlotData(nPlot)
+                .tOutlineRect = New System.Drawing.Rectangle(tRectPlot.Left, tRectPlot.Top + CInt(nPlot) * nPlotHeight, tRectPlot.Width, nPlotHeight - OFFSET_Y)
+                ' Same overlay test as Plot05DrawAxes_2Caption and Plot05rAxisLog.
+                bOverlay = (nPlot = PlotType.DISTANCES And BLS_ShowLenses()) Or ((nPlot <> PlotType.DISTANCES) And BLS_ShowCameraSensors())
+                nStripWidth = 0
+                If bOverlay Then nStripWidth = CInt(0.35 * .tOutlineRect.Width)
+                nXRightEdge = .tOutlineRect.Right - nStripWidth
+
+                ' The caption takes the first line of the outer boxes and the axis columns the rest.
+                nOuterTop = .tOutlineRect.Top + OFFSET_Y
+                nOuterHeight = .tOutlineRect.Height - 2 * OFFSET_Y
+                nAxisTop = nOuterTop + CInt(tSizeOfString1000x.Height)
+                nAxisHeight = nOuterTop + nOuterHeight - OFFSET_Y - nAxisTop
+                ' Scale buttons take two rows above the axis columns and one below them: the mouse
+                ' up check tries the axis columns first, so the buttons must lie outside them.
+                If BLS_Flag_ShowScaleButtons Then
+                    nAxisTop = nAxisTop + 2 * nButtonWidth
+                    nAxisHeight = nAxisHeight - 3 * nButtonWidth
+                End If
+                ' The scale starts below the P/s square, which begins half a caption line below the
+                ' axis top, and leaves half a label at each end for the end labels.
+                nYPixTop = nAxisTop + CInt(0.5 * tSizeOfString1000x.Height) + nSquare + CInt(0.5 * tSizeOfStringSmall.Height) + 2
+                nYPixBottom = nAxisTop + nAxisHeight - CInt(0.5 * tSizeOfStringSmall.Height) - OFFSET_Y
+
+                tRectLeftAxis = New System.Drawing.Rectangle(.tOutlineRect.Left + OFFSET_X_L + nLabWidth, nAxisTop, nAxWidth, nAxisHeight)
+                tRectRightAxis = New System.Drawing.Rectangle(nXRightEdge - OFFSET_X_L - nLabWidth - nAxWidth, nAxisTop, nAxWidth, nAxisHeight)
+                nXMid = CInt((tRectLeftAxis.Left + tRectRightAxis.Right) / 2)
+                ' LEFT: key value band and tick labels, then the axis column (x 0 to 1, line on its
+                ' left edge).
+                .tPlotDataAxis(AxisTypeLocation.LEFT).tOutlineRectAxis = tRectLeftAxis
+                .tPlotDataAxis(AxisTypeLocation.LEFT).tOutlineRectOuter = New System.Drawing.Rectangle(tRectLeftAxis.Left - nLabWidth, nOuterTop, nLabWidth + nAxWidth, nOuterHeight)
+                ' MID: tick labels, the axis column (x -1 to 1, ticks both sides of the middle line),
+                ' then the key value band.
+                .tPlotDataAxis(AxisTypeLocation.MID).tOutlineRectAxis = New System.Drawing.Rectangle(nXMid - nAxWidth, nAxisTop, 2 * nAxWidth, nAxisHeight)
+                .tPlotDataAxis(AxisTypeLocation.MID).tOutlineRectOuter = New System.Drawing.Rectangle(nXMid - nAxWidth - nLabWidth + nKeyBand, nOuterTop, nLabWidth + 2 * nAxWidth, nOuterHeight)
+                ' RIGHT: the axis column (x -1 to 0, line on its right edge), then tick labels and
+                ' key value band.
+                .tPlotDataAxis(AxisTypeLocation.RIGHT).tOutlineRectAxis = tRectRightAxis
+                .tPlotDataAxis(AxisTypeLocation.RIGHT).tOutlineRectOuter = New System.Drawing.Rectangle(tRectRightAxis.Left, nOuterTop, nAxWidth + nLabWidth, nOuterHeight)
+                ' Name strip: from the end of the RIGHT labels to the plot edge.
+                .tPlotDataAxis(AxisTypeLocation.RIGHT_SENSORNAMES).tOutlineRectOuter = New System.Drawing.Rectangle(nXRightEdge, nOuterTop, System.Math.Max(nStripWidth - OFFSET_X_L, 0), nOuterHeight)
+                .tPlotDataAxis(AxisTypeLocation.RIGHT_SENSORNAMES).tOutlineRectAxis = New System.Drawing.Rectangle(nXRightEdge + OFFSET_X_L, nAxisTop, System.Math.Max(nStripWidth - 3 * OFFSET_X_L, 0), nAxisHeight)
+            End With
+
+            For nAxis = AxisTypeLocation.LEFT To AxisTypeLocation.RIGHT_SENSORNAMES
+                Call Plot02bAxisScale(nPlot, nAxis, nYPixTop, nYPixBottom)
+            Next nAxis
+
+            If nPlot = PlotType.DIMENSIONS Then
+                tRectSensor = mtPlotData(nPlot).tPlotDataAxis(AxisTypeLocation.RIGHT_SENSORNAMES).tOutlineRectOuter
+            Else
+                tRectSensor = System.Drawing.Rectangle.Union(tRectSensor, mtPlotData(nPlot).tPlotDataAxis(AxisTypeLocation.RIGHT_SENSORNAMES).tOutlineRectOuter)
+            End If
+        Next nPlot
+
+        Return
+    End Sub
+
+    ''' <summary>
+    ''' Sets the draw scale that cnvX/cnvY use: X maps the axis's X limits across its axis column,
+    ''' and Y maps its current log limits from nYPixBottom (the minimum) up to nYPixTop (the
+    ''' maximum).
+    ''' </summary>
+    Private Sub Plot02bAxisScale(ByVal nPlot As PlotType, ByVal nAxis As AxisTypeLocation, ByVal nYPixTop As Integer, ByVal nYPixBottom As Integer)
+        Dim tPlotDataAxis As PlotDataAxis
+        Dim sXMin As Single
+        Dim sXMax As Single
+        Dim sYMin As Single
+        Dim sYMax As Single
+
+        tPlotDataAxis = mtPlotData(nPlot).tPlotDataAxis(nAxis)
+        sXMin = PlotScaleLim(tPlotDataAxis, PlotButOptions.PO_X_MIN_P)
+        sXMax = PlotScaleLim(tPlotDataAxis, PlotButOptions.PO_X_MAX_M)
+        sYMin = PlotScaleLim(tPlotDataAxis, PlotButOptions.PO_Y_MIN_P)
+        sYMax = PlotScaleLim(tPlotDataAxis, PlotButOptions.PO_Y_MAX_M)
+        With mtPlotData(nPlot).tPlotDataAxis(nAxis)
+            .tDrawScale.nOffsetXX = .tOutlineRectAxis.Left
+            .tDrawScale.sSFXX = CSng(.tOutlineRectAxis.Width / (sXMax - sXMin))
+            .tDrawScale.nOffsetYY = nYPixBottom
+            .tDrawScale.sSFYY = CSng((nYPixBottom - nYPixTop) / (sYMax - sYMin))
+        End With
+    End Sub
+
 End Module

@@ -262,7 +262,7 @@ Partial Module SystemStandardBasic
     End Sub
 
     ''' <summary>
-    ''' Runs the five sensor steps for DIMENSIONS and DISTANCES only. Steps 01 to 03 fill the ByRef
+    ''' Runs the five sensor steps for DIMENSIONS and RESOLUTIONS only. Steps 01 to 03 fill the ByRef
     ''' locals that later steps read, so their order must be kept.
     ''' </summary>
     Private Sub Plot09SensorNames(ByVal objGraphics As Graphics, ByVal objFont As Font, ByVal objFontSmall As Font, ByVal objPen As Pen, ByVal objBrush As Brush)
@@ -304,7 +304,7 @@ Partial Module SystemStandardBasic
         '_________________________________________________________05DisplaySensorBoxes
 
 
-        For nPlot = PlotType.DIMENSIONS To PlotType.DISTANCES
+        For nPlot = PlotType.DIMENSIONS To PlotType.RESOLUTIONS
             If nPlot = PlotType.DIMENSIONS Then nPlotAlt = PlotType.RESOLUTIONS Else nPlotAlt = PlotType.DIMENSIONS ' Draw sensor name after 2nd plot done only
 
             SensorPlot_01FindPlotLims(nPlot _
@@ -920,4 +920,292 @@ Partial Module SystemStandardBasic
         Return sImgSizeMax / sMagKP
 
     End Function
+    ''' <summary>
+    ''' Works out, for the current scale, where each sensor box of the plot lies in the name strip
+    ''' and whether it shows. A box is cut to the visible part of the scale: VISIBLE_ABOVE or
+    ''' VISIBLE_BELOW when it runs past the top or bottom, INVISIBLE when none of its sensors lies in
+    ''' the visible part. A box that shows gives every one of its sensors a slot (nSensorsVisible);
+    ''' SensorPlot_05z1DisplaySensor then skips those whose row lies outside the cut outline. Runs
+    ''' after SensorPlot_02FindSensorPositions, which sets the sensor rows.
+    ''' </summary>
+    Private Sub SensorPlot_03FindBoxesCoordsVisPrelim(ByVal objGraphics As System.Drawing.Graphics, ByVal objFont As System.Drawing.Font, ByVal objFontSmall As System.Drawing.Font, _
+                                                      ByVal objPen As System.Drawing.Pen, ByVal objBrush As System.Drawing.Brush, ByVal nPlot As PlotType, ByVal bDebug As Boolean, _
+                                                      ByVal sPlotLog10YMin As Single, ByVal sPlotLog10YMax As Single, ByVal sPlotYMin As Single, ByVal sPlotYMax As Single, _
+                                                      ByVal nXPixMin As Integer, ByVal nXPixMax As Integer, ByVal sizeOfString As SizeF)
+        Dim nAxis As AxisTypeLocation = AxisTypeLocation.RIGHT_SENSORNAMES
+        Dim ix As Integer
+        Dim nBox As Integer
+        Dim nBoxLast As Integer
+        Dim nSensor As Integer
+        Dim nSensorInList As Integer
+        Dim nSensorsInRange As Integer
+        Dim nYPix As Integer
+        Dim nYPixPlotTop As Integer
+        Dim nYPixPlotBottom As Integer
+        Dim nTop As Integer
+        Dim nBottom As Integer
+
+        ' Shown flags and hit rectangles of the previous draw are cleared; SensorPlot_05 sets them
+        ' again for every sensor it draws.
+        For ix = 0 To CInt(mlSensorsCameras) - 1
+            SensorPlot_05zHideSensor(ix, nPlot)
+        Next ix
+
+        nYPixPlotTop = cnvY(nPlot, nAxis, sPlotLog10YMax)
+        nYPixPlotBottom = cnvY(nPlot, nAxis, sPlotLog10YMin)
+        nBoxLast = mtSensorBoxes(nPlot).nBoxes - 1
+
+        For nBox = 0 To nBoxLast
+            With mtSensorBoxes(nPlot).tSensorBoxes(nBox)
+                ' Box limits over the full scale range; screen Y grows downward, so the maximum is
+                ' the top.
+                .nYPixMin = cnvY(nPlot, nAxis, .sLog10YMin)
+                .nYPixMax = cnvY(nPlot, nAxis, .sLog10YMax)
+                .bPointerAndTextShownB = False
+                .nVisibility = SensorBoxVisibility.VISIBLE
+                nTop = .nYPixMax
+                nBottom = .nYPixMin
+                If nTop < nYPixPlotTop Then nTop = nYPixPlotTop : .nVisibility = SensorBoxVisibility.VISIBLE_ABOVE
+                If nBottom > nYPixPlotBottom Then nBottom = nYPixPlotBottom : .nVisibility = SensorBoxVisibility.VISIBLE_BELOW
+
+                nSensorsInRange = 0
+                For nSensor = 1 To .colKeysToSensorsOrdered.Count
+                    nSensorInList = .colKeysToSensorsOrdered(nSensor)
+                    nYPix = SensorPlot_04mGetSensorYPixMarker(nPlot, nSensorInList)
+                    If nYPix >= nTop And nYPix <= nBottom Then nSensorsInRange = nSensorsInRange + 1
+                Next nSensor
+
+                If nBottom <= nTop Or nSensorsInRange = 0 Then
+                    .nVisibility = SensorBoxVisibility.INVISIBLE
+                    .nSensorsVisible = 0
+                Else
+                    .nSensorsVisible = .colKeysToSensorsOrdered.Count
+                End If
+
+                ' Every box keeps the strip's left edge and width, even an invisible one, as
+                ' SensorPlot_05DisplaySensorBoxes takes the pointer column from box 0.
+                .tRectFullOutline = New System.Drawing.Rectangle(nXPixMin, nTop, nXPixMax - nXPixMin, System.Math.Max(nBottom - nTop, 0))
+                .nLinesOfTextPossible = CInt(Int(.tRectFullOutline.Height / sizeOfString.Height))
+
+                If bDebug = True And .nVisibility <> SensorBoxVisibility.INVISIBLE Then
+                    objGraphics.DrawRectangle(objPen, .tRectFullOutline)
+                End If
+            End With
+        Next nBox
+
+    End Sub
+
+    ''' <summary>
+    ''' Rebuilds the markers of every box: the box's sensors, in size order, are grouped by pixel
+    ''' row through SensorPlot_04yLinkSensorToMarker, so tMarkers runs from the lowest row on screen
+    ''' upward. Only sensors whose row lies inside the box's visible outline are linked, and
+    ''' invisible boxes get no markers.
+    ''' </summary>
+    Private Sub SensorPlot_04LinkSensorsToMarkers(ByVal objGraphics As System.Drawing.Graphics, ByVal objPen As System.Drawing.Pen, _
+                                                  ByVal nPlot As PlotType, ByVal bDebug As Boolean, ByVal sizeOfString As SizeF)
+        Dim nBox As Integer
+        Dim nBoxLast As Integer
+        Dim nSensor As Integer
+        Dim nSensors As Integer
+        Dim nSensorInList As Integer
+        Dim nYPixMarker As Integer
+        Dim tRectBox As System.Drawing.Rectangle
+
+        nBoxLast = mtSensorBoxes(nPlot).nBoxes - 1
+
+        For nBox = 0 To nBoxLast
+            ' Markers of the previous draw are dropped; the first new marker starts a fresh array.
+            mtSensorBoxes(nPlot).tSensorBoxes(nBox).dictKeysToMarkers.Clear()
+            mtSensorBoxes(nPlot).tSensorBoxes(nBox).tMarkers = Nothing
+
+            If mtSensorBoxes(nPlot).tSensorBoxes(nBox).nVisibility <> SensorBoxVisibility.INVISIBLE Then
+                tRectBox = mtSensorBoxes(nPlot).tSensorBoxes(nBox).tRectFullOutline
+                nSensors = mtSensorBoxes(nPlot).tSensorBoxes(nBox).colKeysToSensorsOrdered.Count
+                For nSensor = 1 To nSensors
+                    nSensorInList = getSensorInList(mtSensorBoxes(nPlot).tSensorBoxes(nBox), nSensor)
+                    nYPixMarker = SensorPlot_04mGetSensorYPixMarker(nPlot, nSensorInList)
+                    If nYPixMarker >= tRectBox.Top And nYPixMarker <= tRectBox.Bottom Then
+                        SensorPlot_04yLinkSensorToMarker(nPlot, mtSensorBoxes(nPlot).tSensorBoxes(nBox), nSensorInList, nYPixMarker)
+                        If bDebug = True Then
+                            objGraphics.DrawLine(objPen, tRectBox.Left, nYPixMarker, tRectBox.Left + SENSOR_MARKER_LEN, nYPixMarker)
+                        End If
+                    End If
+                Next nSensor
+            End If
+        Next nBox
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Places every lens marker on the name strip at the row of its approximate EFL. A marker has
+    ''' a short tick from the strip's left edge (tRectPointerLMa), a 3 px handle after it
+    ''' (tRectPointerLMb) and its caption SENSOR_TEXT_OFFSET further right, centred on the row
+    ''' (LensesPlot_04zReposnMarkerInBox may move the caption up or down later). All markers start
+    ''' hidden; LensesPlot_04 and LensesPlot_05 decide which show. With bDebug, a tick is drawn at
+    ''' every marker with lenses inside the plot range, as in LensesPlot_02DEBUG_FindLensesPositions.
+    ''' </summary>
+    Private Sub LensesPlot_02FindLensMarkerPositions(ByVal objGraphics As System.Drawing.Graphics, _
+                                                     ByVal objFont As System.Drawing.Font, ByVal objFontSmall As System.Drawing.Font, _
+                                                     ByVal objPen As System.Drawing.Pen, ByVal objBrush As System.Drawing.Brush, _
+                                                     ByVal nPlot As PlotType, ByVal bDebug As Boolean, _
+                                                     ByVal sPlotLog10YMin As Single, ByVal sPlotLog10YMax As Single, ByVal sPlotYMin As Single, ByVal sPlotYMax As Single, _
+                                                     ByVal nXPixMin As Integer, ByVal nXPixMax As Integer)
+        Dim nAxis As AxisTypeLocation = AxisTypeLocation.RIGHT_SENSORNAMES
+        Dim nLensMarker As Integer
+        Dim nYPix As Integer
+        Dim nYPixNoLens As Integer
+        Dim nTextHalf As Integer
+        Dim sLog10EFL As Single
+        Dim sizeOfString As SizeF
+
+        sizeOfString = objGraphics.MeasureString("1000x", objFontSmall)
+        nTextHalf = CInt(sizeOfString.Height / 2)
+        ' A marker with no lens is put a decade below the full scale minimum, below the lowest lens
+        ' marker box, so LensesPlot_04LinkMarkerBoxesToMarkers links it to no box and it is never
+        ' shown; LensesPlot_05zDisplayLensMarker reads the first lens of every marker it shows.
+        nYPixNoLens = cnvY(nPlot, nAxis, mtPlotData(nPlot).tPlotDataAxis(nAxis).sYLogMinValFull - 1)
+
+        For nLensMarker = 1 To mnLensMarkers
+            With mtLensMarkers(nLensMarker)
+                sLog10EFL = CSng(System.Math.Log10(.sYEFL_Approx))
+                If .colLensesAtMarkerOrdered.Count = 0 Then
+                    nYPix = nYPixNoLens
+                Else
+                    nYPix = cnvY(nPlot, nAxis, sLog10EFL)
+                End If
+                .nYPixMarker = nYPix
+                .bPointerAndTextShownM = False
+                .tRectPointerLMa = New System.Drawing.Rectangle(nXPixMin, nYPix, SENSOR_MARKER_LEN - 1, 1)
+                .tRectPointerLMb = New System.Drawing.Rectangle(nXPixMin + SENSOR_MARKER_LEN, nYPix - 1, 3, 3)
+                .tRectTextLM = New System.Drawing.Rectangle(.tRectPointerLMb.Right + SENSOR_TEXT_OFFSET, nYPix - nTextHalf, CInt(sizeOfString.Width), CInt(sizeOfString.Height))
+
+                If bDebug = True Then
+                    If .colLensesAtMarkerOrdered.Count > 0 And sLog10EFL > sPlotLog10YMin And sLog10EFL < sPlotLog10YMax Then
+                        objGraphics.DrawLine(objPen, nXPixMin, nYPix, nXPixMin + 4, nYPix)
+                    End If
+                End If
+            End With
+        Next nLensMarker
+
+    End Sub
+
+    ''' <summary>
+    ''' Works out the pixel limits and outline of every lens marker box for the current scale. The
+    ''' outline spans the box's full value range (off screen parts included, as the drawing is
+    ''' clipped to the strip) and is as wide as the marker column: tick, handle, the caption gap and
+    ''' room for a range caption such as "105-135". nLinesOfTextPossibleB is how many captions fit
+    ''' one above the other in the box.
+    ''' </summary>
+    Private Sub LensesPlot_03FindBoxesCoords(ByVal objGraphics As System.Drawing.Graphics, _
+                                             ByVal objFont As System.Drawing.Font, ByVal objFontSmall As System.Drawing.Font, _
+                                             ByVal objPen As System.Drawing.Pen, ByVal objBrush As System.Drawing.Brush, _
+                                             ByVal nPlot As PlotType, ByVal bDebug As Boolean, _
+                                             ByVal sPlotLog10YMin As Single, ByVal sPlotLog10YMax As Single, ByVal sPlotYMin As Single, ByVal sPlotYMax As Single, _
+                                             ByVal nXPixMin As Integer, ByVal nXPixMax As Integer, ByVal sizeOfString As SizeF)
+        Dim nAxis As AxisTypeLocation = AxisTypeLocation.RIGHT_SENSORNAMES
+        Dim nBox As Integer
+        Dim nBoxLast As Integer
+        Dim nWidth As Integer
+
+        nWidth = SENSOR_MARKER_LEN + 3 + SENSOR_TEXT_OFFSET + CInt(2 * sizeOfString.Width)
+        If nWidth > nXPixMax - nXPixMin Then nWidth = nXPixMax - nXPixMin
+        nBoxLast = mtLensMarkerBoxes.nBoxes - 1
+
+        For nBox = 0 To nBoxLast
+            With mtLensMarkerBoxes.tLensMarkerBoxes(nBox)
+                ' Screen Y grows downward, so the box maximum is its top row.
+                .nYPixMin = cnvY(nPlot, nAxis, .sLog10YMin)
+                .nYPixMax = cnvY(nPlot, nAxis, .sLog10YMax)
+                .tRectFullOutline = New System.Drawing.Rectangle(nXPixMin, .nYPixMax, nWidth, .nYPixMin - .nYPixMax)
+                .nLinesOfTextPossibleB = CInt(Int(.tRectFullOutline.Height / sizeOfString.Height))
+                .bPointerAndTextShownB = False
+                If bDebug = True Then
+                    objGraphics.DrawRectangle(objPen, .tRectFullOutline)
+                End If
+            End With
+        Next nBox
+
+    End Sub
+
+    ''' <summary>
+    ''' Writes the suitable lenses (BLS_SuitableLensDescSimple: the EFL band and the lens names) as
+    ''' a block in the name strip, right of the marker column, centred on the key EFL and kept
+    ''' inside the strip and above the lens list (BLS_LensListHeight). A bar marks the EFL band and
+    ''' a stepped line joins the key EFL to the block. The block is the hit area
+    ''' mrectSuitableLenses, and its first line is kept as mszSuitableLensesCaption for
+    ''' LensesHitChkCaptionSuitable. With bDebug the block is outlined.
+    ''' </summary>
+    Private Sub LensesPlot_06DisplaySuitableLenses(ByVal objGraphics As System.Drawing.Graphics, _
+                                                   ByVal objFont As System.Drawing.Font, ByVal objFontSmall As System.Drawing.Font, _
+                                                   ByVal objPen As System.Drawing.Pen, ByVal objBrush As System.Drawing.Brush, _
+                                                   ByVal nPlot As PlotType, ByVal bDebug As Boolean)
+        Dim nAxis As AxisTypeLocation = AxisTypeLocation.RIGHT_SENSORNAMES
+        Dim sEFL As Single
+        Dim sEFLMin As Single
+        Dim sEFLMax As Single
+        Dim nYPixEFL As Integer
+        Dim nYPixEFLMin As Integer
+        Dim nYPixEFLMax As Integer
+        Dim nXRange As Integer
+        Dim nXLeft As Integer
+        Dim nWidth As Integer
+        Dim nTop As Integer
+        Dim nTopMin As Integer
+        Dim nBottomMax As Integer
+        Dim nLinesMax As Integer
+        Dim szTitle As String
+        Dim szDesc As String
+        Dim sizeOfString As SizeF
+        Dim sizeOfDesc As SizeF
+        Dim tRectStrip As System.Drawing.Rectangle
+        Dim objRegion As System.Drawing.Region
+        Dim objPenRange As System.Drawing.Pen
+
+        tRectStrip = mtPlotData(nPlot).tPlotDataAxis(nAxis).tOutlineRectAxis
+        sizeOfString = objGraphics.MeasureString("1000x", objFontSmall)
+
+        nXRange = mtLensMarkerBoxes.tLensMarkerBoxes(0).tRectFullOutline.Right + SENSOR_TEXT_OFFSET_RH
+        nXLeft = nXRange + SENSOR_TEXT_OFFSET
+        nWidth = tRectStrip.Right - nXLeft
+        nTopMin = tRectStrip.Top
+        nBottomMax = tRectStrip.Bottom - BLS_LensListHeight
+        nLinesMax = CInt(Int((nBottomMax - nTopMin) / sizeOfString.Height))
+
+        ' Same EFL band as GetLensesSTDSuitable used to fill mcolSuitableLenses.
+        sEFL = BLS_KeyParamValDistEFL
+        Call GetLensesEFLRange(sEFL, sEFLMin, sEFLMax)
+        szTitle = ""
+        szDesc = BLS_SuitableLensDescSimple(nLinesMax, sEFLMin, sEFLMax, szTitle)
+        ' With no suitable lens the title is not set; the text itself ("EFL a-bmm: no lenses")
+        ' then serves, as only its part before the ':' is read.
+        If szTitle = "" Then szTitle = szDesc
+        mszSuitableLensesCaption = szTitle
+
+        sizeOfDesc = objGraphics.MeasureString(szDesc, objFontSmall, nWidth)
+        nYPixEFL = cnvY(nPlot, nAxis, CSng(System.Math.Log10(sEFL)))
+        nYPixEFLMin = cnvY(nPlot, nAxis, CSng(System.Math.Log10(sEFLMin)))
+        nYPixEFLMax = cnvY(nPlot, nAxis, CSng(System.Math.Log10(sEFLMax)))
+        nTop = nYPixEFL - CInt(sizeOfDesc.Height / 2)
+        If nTop + CInt(sizeOfDesc.Height) > nBottomMax Then nTop = nBottomMax - CInt(sizeOfDesc.Height)
+        If nTop < nTopMin Then nTop = nTopMin
+        mrectSuitableLenses = New System.Drawing.Rectangle(nXLeft, nTop, nWidth, CInt(sizeOfDesc.Height))
+
+        ' Clipped to the strip, like the lens markers.
+        objRegion = Plot12LensClipPrep(LensesPlot_05xPrepClipRegion(nPlot))
+        objGraphics.SetClip(objRegion, System.Drawing.Drawing2D.CombineMode.Replace)
+        objPenRange = New System.Drawing.Pen(Color.Chartreuse, 3)
+        objGraphics.DrawLine(objPenRange, nXRange, nYPixEFLMin, nXRange, nYPixEFLMax)
+        LensesPlot_05zDrawMarkerLines(objGraphics, objPen, nXRange, nXRange + CInt(SENSOR_TEXT_OFFSET / 2), nXLeft, nYPixEFL, mrectSuitableLenses.Top + CInt(mrectSuitableLenses.Height / 2))
+        If bDebug = True Then
+            objGraphics.DrawRectangle(objPen, mrectSuitableLenses)
+        End If
+        objGraphics.DrawString(szDesc, objFontSmall, objBrush, mrectSuitableLenses)
+        objGraphics.ResetClip()
+
+        objPenRange.Dispose()
+        objRegion.Dispose()
+
+    End Sub
+
 End Module

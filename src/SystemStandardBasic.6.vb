@@ -673,4 +673,35 @@ Partial Module SystemStandardBasic
     '##################################################################################
     'ARRAY STORING LENSES
 
+    ''' <summary>
+    ''' Places the bracket and range caption of a box whose markers are folded into one caption.
+    ''' The bracket (tRectPointerB, drawn as "]" by LensesPlot_05xDisplayLensMarkerBox) spans the
+    ''' rows of the box's markers: markers are in EFL order, so the first is the lowest on screen
+    ''' and the last the highest. The caption, sized to its text, sits just right of the bracket,
+    ''' centred on it; no connector is drawn to it.
+    ''' </summary>
+    Private Sub LensesPlot_04x2BoxPosnRect(ByVal objGraphics As System.Drawing.Graphics, ByVal objFontSmall As System.Drawing.Font, _
+                                           ByVal sizeOfString As SizeF, ByVal nBox As Integer, ByVal nMarkersInBox As Integer)
+        Dim nLensMarkerFirst As Integer
+        Dim nLensMarkerLast As Integer
+        Dim nYTop As Integer
+        Dim nYBottom As Integer
+        Dim nYMid As Integer
+        Dim sizeOfCaption As SizeF
+
+        With mtLensMarkerBoxes.tLensMarkerBoxes(nBox)
+            nLensMarkerFirst = .colKeysToLensMarkerOrdered(1)
+            nLensMarkerLast = .colKeysToLensMarkerOrdered(nMarkersInBox)
+            nYBottom = mtLensMarkers(nLensMarkerFirst).nYPixMarker
+            nYTop = mtLensMarkers(nLensMarkerLast).nYPixMarker
+            nYMid = CInt((nYTop + nYBottom) / 2)
+
+            .tRectPointerB = New System.Drawing.Rectangle(.tRectFullOutline.Left, nYTop, SENSOR_MARKER_LEN + 3, nYBottom - nYTop)
+            sizeOfCaption = objGraphics.MeasureString(.szCaptionEFLRange, objFontSmall)
+            .tRectTextB = New System.Drawing.Rectangle(.tRectPointerB.Right + SENSOR_TEXT_OFFSET_RH, nYMid - CInt(sizeOfString.Height / 2), _
+                                                       CInt(sizeOfCaption.Width) + 1, CInt(sizeOfString.Height))
+        End With
+
+    End Sub
+
 End Module

@@ -790,4 +790,51 @@ Partial Module SystemStandardBasic
 
 #End Region
 
+    ''' <summary>
+    ''' Draws the five scale buttons of one axis and keeps their rectangles in
+    ''' mrectScaleLimButtons, where PlotMouseUpHitChk looks for them. x is the left of a pair of
+    ''' buttons and y the step between button rows. The buttons sit in the rows that
+    ''' Plot02aPlotAreas leaves free outside the axis column, which the mouse up check tries
+    ''' first: the reset button two rows above it, centred, the maximum pair (down, up) on the row
+    ''' just above it and the minimum pair (down, up) on the row just below it.
+    ''' </summary>
+    Private Sub Plot13ScaleLimButtonsDrawOneAxis(ByVal objGraphics As Graphics, ByVal objFontSmall As Font, ByVal objPen As Pen, ByVal objBrush As Brush, _
+                                                 ByVal tRectOuter As Rectangle, ByVal tRectAxis As Rectangle, ByVal nButtonWidth As Int32, _
+                                                 ByVal stringFormat As StringFormat, ByVal nPlotType As PlotType, ByVal nAxisType As AxisTypeLocation, _
+                                                 ByVal x As Single, ByVal y As Single, ByVal nButtonHeight As Int32)
+        Dim nPlotButOptions As PlotButOptions
+        Dim nXBut As Int32
+        Dim nYBut As Int32
+        Dim tRectBut As Rectangle
+
+        ' Walks the same contiguous range of PlotButOptions as the hit check in PlotMouseUpHitChk.
+        For nPlotButOptions = PlotButOptions.PO_Y_MIN_m To PlotButOptions.PO_Z_RESET
+            Select Case nPlotButOptions
+                Case PlotButOptions.PO_Y_MAX_M
+                    nXBut = CInt(x)
+                    nYBut = CInt(tRectAxis.Top - y)
+                Case PlotButOptions.PO_Y_MAX_P
+                    nXBut = CInt(x) + nButtonWidth
+                    nYBut = CInt(tRectAxis.Top - y)
+                Case PlotButOptions.PO_Z_RESET
+                    nXBut = CInt(x + nButtonWidth / 2)
+                    nYBut = CInt(tRectAxis.Top - 2 * y)
+                Case PlotButOptions.PO_Y_MIN_m
+                    nXBut = CInt(x)
+                    nYBut = tRectAxis.Bottom
+                Case PlotButOptions.PO_Y_MIN_P
+                    nXBut = CInt(x) + nButtonWidth
+                    nYBut = tRectAxis.Bottom
+                Case Else
+                    Continue For
+            End Select
+            tRectBut = New Rectangle(nXBut, nYBut, nButtonWidth, nButtonHeight)
+            mrectScaleLimButtons(nPlotType, nAxisType, nPlotButOptions) = tRectBut
+            objGraphics.FillRectangle(Brushes.WhiteSmoke, tRectBut)
+            objGraphics.DrawRectangle(objPen, tRectBut)
+            objGraphics.DrawString(PlotScaleLimButtonText(nPlotButOptions), objFontSmall, objBrush, tRectBut, stringFormat)
+        Next nPlotButOptions
+
+    End Sub
+
 End Module

@@ -332,6 +332,8 @@ Partial Module SystemMivanexConfiguration
     End Sub
 
     Public Sub AlterSFExtra()
+        ' The extra factor is 1, so both axes keep the same scale and the aspect ratio.
+        msSF_ExtrA = 1.0!
     End Sub
 
     Private Function DrawCnvCoordX(ByVal nXIn As Integer) As Integer

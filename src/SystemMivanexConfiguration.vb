@@ -118,15 +118,15 @@ Partial Module SystemMivanexConfiguration
 	Public MIVANEX_FONT_DRG As String
 	Public MIVANEX_FONT_GRID As String
 	
-	Public MIVANEX_GREEN As Color
-	Public MIVANEX_GREEN_LITE As Color
-	Public MIVANEX_GREEN_LITE_PLUS As Color
-	Public MIVANEX_BLUE As Color
-	Public MIVANEX_BLUE_LITE As Color
-	Public MIVANEX_BLUE_LITE_PLUS As Color
-	Public MIVANEX_PINK As Color
-	Public MIVANEX_PINK_LITE As Color
-	Public MIVANEX_PINK_TRANS As Color
+	Public MIVANEX_GREEN As Color = Color.FromArgb(255, 150, 205, 120)
+	Public MIVANEX_GREEN_LITE As Color = Color.FromArgb(255, 190, 235, 200)
+	Public MIVANEX_GREEN_LITE_PLUS As Color = Color.FromArgb(255, 225, 248, 230)
+	Public MIVANEX_BLUE As Color = Color.FromArgb(255, 0, 90, 170)
+	Public MIVANEX_BLUE_LITE As Color = Color.FromArgb(255, 180, 210, 240)
+	Public MIVANEX_BLUE_LITE_PLUS As Color = Color.FromArgb(255, 220, 235, 250)
+	Public MIVANEX_PINK As Color = Color.FromArgb(255, 220, 60, 140)
+	Public MIVANEX_PINK_LITE As Color = Color.FromArgb(255, 245, 195, 220)
+	Public MIVANEX_PINK_TRANS As Color = Color.FromArgb(96, 220, 60, 140)
 	
 	Private COLOUR_BR1 As Color
 	Private COLOUR_BR2 As Color

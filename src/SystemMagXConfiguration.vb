@@ -1951,6 +1951,72 @@ Partial Module SystemMagXConfiguration
 
     End Function
 
+    ''' <summary>
+    ''' Writes the one line the MX_GetCost call before it appended to szDesc (part code,
+    ''' description, quantity and cost split by tabs) as a grid row in the group colour bColOek,
+    ''' then clears szDesc so the next MX_GetCost call starts empty. A part with a 3D model gets
+    ''' "Download" in the solid model column, the model name in that cell's Tag, and is listed once
+    ''' in col3DModels (keyed by model name) and t3DModels for the download dialog. Caller resets
+    ''' both before the first row: col3DModels empty, t3DModels with one empty element 0, which the
+    ''' first model fills.
+    ''' </summary>
+    Private Sub MX_SplitCost(ByRef nRow As Short, ByRef grdCostsNet As DataGridView, ByRef szDesc As String, ByVal sz3DModel As String, ByVal bColOek As Color, ByRef t3DModels() As Models3DMultiple.Model3DInfo, ByRef col3DModels As Collection)
+
+        Dim vSplit() As String
+        Dim szRow(RES_COLS_MAGX.enCC4_SOLIDMODEL) As String
+        Dim nModel As Integer
+
+        If Trim(szDesc) <> "" Then
+
+            vSplit = Split(szDesc, vbTab)
+            sz3DModel = Trim(sz3DModel)
+
+            ' The part code comes first in the line but goes to the second column.
+            szRow(RES_COLS_MAGX.enCC0_COMPONENT) = vSplit(1)
+            szRow(RES_COLS_MAGX.enCC1_PARTCODE) = vSplit(0)
+            szRow(RES_COLS_MAGX.enCC2_QUANTITY) = vSplit(2)
+            szRow(RES_COLS_MAGX.enCC3_COST) = MX_SplitCostCleanup(vSplit(3))
+            If sz3DModel = "" Then
+                szRow(RES_COLS_MAGX.enCC4_SOLIDMODEL) = ""
+            Else
+                szRow(RES_COLS_MAGX.enCC4_SOLIDMODEL) = "Download"
+            End If
+
+            With grdCostsNet.Rows
+                .Add()
+                With .Item(nRow)
+                    .DefaultCellStyle.BackColor = bColOek
+                    .SetValues(szRow)
+                    With .Cells.Item(RES_COLS_MAGX.enCC4_SOLIDMODEL)
+                        If sz3DModel = "" Then
+                            .Tag = ""
+                            .ToolTipText = "no model file yet"
+                        Else
+                            .Tag = sz3DModel
+                            .ToolTipText = sz3DModel
+                        End If
+                    End With
+                End With
+            End With
+
+            'store each model once for the download of one or all files
+            If sz3DModel <> "" Then
+                If Not col3DModels.Contains(sz3DModel) Then
+                    col3DModels.Add(sz3DModel, sz3DModel)
+                    nModel = col3DModels.Count - 1
+                    ReDim Preserve t3DModels(nModel)
+                    t3DModels(nModel) = New Models3DMultiple.Model3DInfo(szRow(RES_COLS_MAGX.enCC1_PARTCODE), szRow(RES_COLS_MAGX.enCC0_COMPONENT), sz3DModel, "")
+                End If
+            End If
+
+            nRow = nRow + 1
+
+        End If
+
+        szDesc = ""
+
+    End Sub
+
     Public Sub MX_GridPartsCAToObj(lSystem As Long, ByRef grdCostsNet As DataGridView, ByRef nRow As Short, ByRef sCostCuml As Single, ByRef szDesc As String, ByRef t3DModels() As Models3DMultiple.Model3DInfo, ByRef col3DModels As Collection, Optional ByRef sz3DModel As String = "")
 
         Dim szLens As String = ""
@@ -2447,7 +2513,7 @@ Partial Module SystemMagXConfiguration
         Select Case nCameraAdapter
 
             Case _
-                 ValteLixConsts.CyneTiaCameraAdapt.enCA_C_Mount, _
+                 ValteLixConsts.CyneTiaCameraAdapt.enCA_CMount, _
                  ValteLixConsts.CyneTiaCameraAdapt.enCA_M42
 
                 Return True
@@ -2464,8 +2530,8 @@ Partial Module SystemMagXConfiguration
         Select Case nCameraAdapter
 
             Case _
-                  ValteLixConsts.CyneTiaCameraAdapt.enCA_F_Mount, _
-                  ValteLixConsts.CyneTiaCameraAdapt.enCA_M72_DALSA
+                  ValteLixConsts.CyneTiaCameraAdapt.enCA_FMount, _
+                  ValteLixConsts.CyneTiaCameraAdapt.enCA_M72
 
                 Return True
 
@@ -2481,8 +2547,8 @@ Partial Module SystemMagXConfiguration
         Select Case nCameraAdapter
 
             Case _
-                 ValteLixConsts.CyneTiaCameraAdapt.enCA_F_Mount, _
-                  ValteLixConsts.CyneTiaCameraAdapt.enCA_M72_DALSA, _
+                 ValteLixConsts.CyneTiaCameraAdapt.enCA_FMount, _
+                  ValteLixConsts.CyneTiaCameraAdapt.enCA_M72, _
                   ValteLixConsts.CyneTiaCameraAdapt.enCA_M58, ValteLixConsts.CyneTiaCameraAdapt.enCA_M95
 
                 Return True
@@ -2587,7 +2653,7 @@ Partial Module SystemMagXConfiguration
         Select Case enCA
 
 
-            Case ValteLixConsts.CyneTiaCameraAdapt.enCA_M72_DALSA
+            Case ValteLixConsts.CyneTiaCameraAdapt.enCA_M72
 
                 'add the items that fit the tube to the subset
                 If (szSystemLensTubePartCode = MAGX_LENS_TUBE_1_7X) Then
@@ -2604,7 +2670,7 @@ Partial Module SystemMagXConfiguration
                 ' whatever was chosen before.
                 mszGr5CATypePartCodeCurr(CInt(enCA)) = mcolGr5CATypesTempSubset(1)
 
-            Case ValteLixConsts.CyneTiaCameraAdapt.enCA_F_Mount
+            Case ValteLixConsts.CyneTiaCameraAdapt.enCA_FMount
 
                 'add the items that fit the tube to the subset
                 If (szSystemLensTubePartCode = MAGX_LENS_TUBE_1_7X) Then
@@ -2676,7 +2742,7 @@ Partial Module SystemMagXConfiguration
 
                     mcolGr5CATypesAllPartCodes(CInt(enCA)).Add(MAGX_CA_M42, MAGX_CA_M42)
 
-                Case ValteLixConsts.CyneTiaCameraAdapt.enCA_M72_DALSA
+                Case ValteLixConsts.CyneTiaCameraAdapt.enCA_M72
 
                     mcolGr5CATypesAllPartCodes(CInt(enCA)).Add(MAGX_CA_M72_DALSA656_225x, MAGX_CA_M72_DALSA656_225x)
                     mcolGr5CATypesAllPartCodes(CInt(enCA)).Add(MAGX_CA_M72_DALSA12_225x, MAGX_CA_M72_DALSA12_225x)
@@ -2686,10 +2752,10 @@ Partial Module SystemMagXConfiguration
 
                     mcolGr5CATypesAllPartCodes(CInt(enCA)).Add(MAGX_CA_M95, MAGX_CA_M95)
 
-                Case ValteLixConsts.CyneTiaCameraAdapt.enCA_C_Mount
+                Case ValteLixConsts.CyneTiaCameraAdapt.enCA_CMount
                     mcolGr5CATypesAllPartCodes(CInt(enCA)).Add(MAGX_CA_CMOUNT, MAGX_CA_CMOUNT)
 
-                Case ValteLixConsts.CyneTiaCameraAdapt.enCA_F_Mount
+                Case ValteLixConsts.CyneTiaCameraAdapt.enCA_FMount
                     mcolGr5CATypesAllPartCodes(CInt(enCA)).Add(MAGX_CA_FMOUNT, MAGX_CA_FMOUNT)
                     mcolGr5CATypesAllPartCodes(CInt(enCA)).Add(MAGX_CA_FMOUNT_173x, MAGX_CA_FMOUNT_173x)    'and 1.73x format 
 

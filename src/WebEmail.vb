@@ -15,7 +15,7 @@ Module WebEmail
         szAddress = Customisation.CustCompanyWebAddress()
 
         Try
-            Process.Start(szAddress)
+            ShellExecute(0, "open", szAddress, "", "", SW_SHOWNORMAL)
         Catch ex As Exception
 
         End Try
@@ -49,7 +49,7 @@ Module WebEmail
         End If
 
         Try
-            Process.Start(szAddress)
+            ShellExecute(0, "open", szAddress, "", "", SW_SHOWNORMAL)
         Catch ex As Exception
 
         End Try

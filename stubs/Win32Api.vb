@@ -118,6 +118,7 @@ Public Module Win32Api
     Public Function ShellExecute(ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
         Try
             Dim szTarget As String = lpFile
+            If szTarget.StartsWith("www.", StringComparison.OrdinalIgnoreCase) Then szTarget = "http://" & szTarget
             If Not szTarget.Contains(":/") AndAlso Not szTarget.StartsWith("mailto:", StringComparison.OrdinalIgnoreCase) Then
                 szTarget = szTarget.Replace("\"c, "/"c)
                 If Not File.Exists(szTarget) AndAlso Not Directory.Exists(szTarget) Then Return 2

@@ -118,16 +118,17 @@ Module DataGridViewRoutines
                 .Alignment = nAlignment
                 .SelectionBackColor = Color.Azure
             End With
-        End With
-        With column
-            .CellTemplate = cell
-            .HeaderText = szHeader
+            ' The link colours go on the cell template: a link column outside a grid refuses them.
             .ActiveLinkColor = Color.White
             .LinkBehavior = LinkBehavior.SystemDefault
             .LinkColor = Color.Blue
             ' Visited links are drawn black and active ones white, blue otherwise.
             .TrackVisitedState = True
             .VisitedLinkColor = Color.Black
+        End With
+        With column
+            .CellTemplate = cell
+            .HeaderText = szHeader
             .SortMode = DataGridViewColumnSortMode.Automatic
             .UseColumnTextForLinkValue = False
             .Visible = bVisible

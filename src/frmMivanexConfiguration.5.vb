@@ -228,9 +228,6 @@ Partial Public Class frmMivanexConfiguration
 			
 		End With
 		
-		'---------------------------
-		'Get rid of font.
-		fntBold.Dispose()
 		
 		UpdateResGridItemTotal = nRow
 		

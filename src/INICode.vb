@@ -336,8 +336,10 @@ Public Module INICode
                     MyFile.RenameFile(szFile, szFileBUKPCurr)
                 End If
                 ' AllDialogs shows the shell progress and overwrite dialogs. Cancelling raises
-                ' OperationCanceledException, which the Catch below reports.
-                MyFile.CopyFile(szFileCurr, szFile, UIOption.AllDialogs)
+                ' OperationCanceledException, which the Catch below reports. The shared FileIO
+                ' routine is called because Mono's My.Computer.FileSystem.CopyFile with a UIOption
+                ' treats the source as a folder and fails.
+                Microsoft.VisualBasic.FileIO.FileSystem.CopyFile(szFileCurr, szFile, UIOption.AllDialogs)
                 ' Adopt the new path only when the copy is actually present.
                 If MyFile.FileExists(szFile) = True Then
                     INIFilePathSet(szINIPathNew)

@@ -485,6 +485,8 @@ Partial Class frmMain
         End If
     End Sub
 
+    Private mtDemoHiddenItems As New List(Of ToolStripItem)
+
     Private Sub DemoModeChange()
         Dim bEnableSetup As Boolean = True
         Dim bEnableRes As Boolean = True
@@ -541,9 +543,12 @@ Partial Class frmMain
             ' Update, the logo label and Open stay visible in every step but are disabled with the
             ' rest of the toolbar.
             If (tsi IsNot tlbbuUpdate) And (tsi IsNot tlbLblLogo) And (tsi IsNot tlbbuOpen) Then
-                tsi.Visible = bEnableTlb
+                ' Only the items shown before the demo started are hidden, and shown again in step 0.
+                If Not bEnableTlb And tsi.Available Then mtDemoHiddenItems.Add(tsi)
+                If mtDemoHiddenItems.Contains(tsi) Then tsi.Visible = bEnableTlb
             End If
         Next tsi
+        If bEnableTlb Then mtDemoHiddenItems.Clear()
 
         ' New style objects are assigned each time, so the colours of the current step replace
         ' those of the previous one.

@@ -26,6 +26,7 @@ Public Class frmCamera
         '#2.4.09 8/26/03
 
         mbDuringLoad = True             'for sortorder checkup routine need this
+        mbUpdate = False
 
         'Setup the dialog
         Me.ShowDialog()
@@ -117,7 +118,7 @@ Public Class frmCamera
 
         If CameraMakerIsUnique() Then
             ' The maker name is used in the title only when every listed camera shares one maker.
-            Me.Text = CameraMakerUniqueName() & "Camera Selector"
+            Me.Text = CameraMakerUniqueName() & " Camera Selector"
         Else
 
         End If

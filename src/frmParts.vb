@@ -327,7 +327,7 @@ Friend Class frmParts
 
         If Not mbShowPreview Then
         ElseIf eventArgs.RowIndex >= 0 Then
-            ' szPartName is always empty here.
+            Call PartInfo(nPart, szPartNos, szPartName, nPartListTypeU)
             mchildFrmPreviewPDF.PDFUpdatePart(nPart, szPartName)
         End If
 

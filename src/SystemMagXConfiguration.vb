@@ -446,10 +446,12 @@ Partial Module SystemMagXConfiguration
     End Function
 
     Private Function IsThisCodeForGr1BaseUnitOK(ByVal szPartNos As String) As Boolean
+        If mcolGr1BaseUnits.Count = 0 Then SetupColBaseUnits(mcolGr1BaseUnits)
         Return IsItemInCollection(szPartNos, mcolGr1BaseUnits)
     End Function
 
     Private Function IsThisCodeForGr2FiberAdapterOK(ByVal szPartNos As String) As Boolean
+        If mcolGr2FiberAdapters.Count = 0 Then SetupColFiberAdapters(mcolGr2FiberAdapters)
         Return IsItemInCollection(szPartNos, mcolGr2FiberAdapters)
     End Function
 
@@ -669,9 +671,7 @@ Partial Module SystemMagXConfiguration
             Case "magxBaseUnit"
                 Input(nFreeFile, szDataIn)
                 ' Discontinued base units are mapped before the check, as mcolGr1BaseUnits lists
-                ' only current units. The check needs that collection filled by
-                ' SetupGr1ListBaseUnits; an empty one rejects every code and the current unit is
-                ' kept.
+                ' only current units. A code not in it keeps the current unit.
                 szDataIn = ReplaceDisconUnits(szDataIn)
                 If IsThisCodeForGr1BaseUnitOK(szDataIn) Then Gr1BaseUnit = szDataIn
 
@@ -685,9 +685,13 @@ Partial Module SystemMagXConfiguration
 
             Case "magxLightChainFiberAdapter"
                 Input(nFreeFile, szDataIn)
-                ' Needs mcolGr2FiberAdapters filled by SetupGr2LightChainSource; otherwise every
-                ' code is rejected and the current adapter stays.
+                ' A code not in mcolGr2FiberAdapters keeps the current adapter.
                 If IsThisCodeForGr2FiberAdapterOK(szDataIn) Then Gr2FiberAdapter = szDataIn
+
+            Case "magxLightSourceOption"
+                Dim nSource As Integer
+                Input(nFreeFile, nSource)
+                Gr2LightSourceOption = CType(nSource, OrderGr2LightSourceOptions)
 
             Case "magxFilterPair"
                 ' The old format value is read only to move past it; it is not applied.
@@ -744,6 +748,7 @@ Partial Module SystemMagXConfiguration
                   Gr2ItemsUsed(OrderGr2LightChain.ORDER_LS_2_FIBER_ADAPTER_CHOICE), Gr2ItemsUsed(OrderGr2LightChain.ORDER_LS_3_ILLUM_TUBE))
 
         WriteLine(CInt(nFreeFile), "magxLightChainFiberAdapter", Gr2FiberAdapter)
+        WriteLine(CInt(nFreeFile), "magxLightSourceOption", CInt(Gr2LightSourceOption))
 
         ' The filter pair is saved as its enum number 0 to 2 and read back by the magxFilterPairv5
         ' case.
@@ -785,6 +790,7 @@ Partial Module SystemMagXConfiguration
 
 
         Gr2FiberAdapter = INICode.ReadFromINIString("magxConfiguration", "magxLightChainFiberAdapter", MAGX_DEFAULT_LIGHT_FIBER_ADAPTER)
+        Gr2LightSourceOption = CType(CInt(INICode.ReadFromINIString("magxConfiguration", "magxLightSourceOption", CStr(CInt(Gr2LightSourceOption)))), OrderGr2LightSourceOptions)
 
         ' No range check here; the number is cast as stored.
         Gr3FilterPair = CType(INICode.ReadFromINIInt("magxConfiguration", "magxFilterPairv5"), MAGX_FILTERS_POL)
@@ -842,6 +848,7 @@ Partial Module SystemMagXConfiguration
         INICode.WriteToINIString("magxConfiguration", "magxBaseUnit", Gr1BaseUnit)
         INICode.WriteToINIString("magxConfiguration", "magxLightChainItem", sz1)
         INICode.WriteToINIString("magxConfiguration", "magxLightChainFiberAdapter", Gr2FiberAdapter)
+        INICode.WriteToINIString("magxConfiguration", "magxLightSourceOption", CStr(CInt(Gr2LightSourceOption)))
         INICode.WriteToINIString("magxConfiguration", "magxFilterPairv5", Gr3FilterPair)
 
         sz1 = INICode.INIBoolToIntStr(Gr4ItemsUsed(OrderGr4Misc.ORDER_MISC_0_PIEZO)) & "," &
@@ -861,7 +868,7 @@ Partial Module SystemMagXConfiguration
     '==================================
     Public Sub SetupGr1ListBaseUnits(ByVal lstBox As ListBox)
 
-        ' Filled on first use; the load check in FileReadDataMagX relies on this having run.
+        ' Filled on first use, here or by the load check in FileReadDataMagX.
         If mcolGr1BaseUnits.Count = 0 Then SetupColBaseUnits(mcolGr1BaseUnits)
         SetupListBox(mcolGr1BaseUnits, lstBox)
 
@@ -2666,9 +2673,8 @@ Partial Module SystemMagXConfiguration
                     mcolGr5CATypesTempSubset.Add(MAGX_CA_FINGERLAKE_225x, MAGX_CA_FINGERLAKE_225x)
                 End If
 
-                ' For M72 and F mount the current code is always reset to the first subset item,
-                ' whatever was chosen before.
-                mszGr5CATypePartCodeCurr(CInt(enCA)) = mcolGr5CATypesTempSubset(1)
+                ' A current code that does not fit the tube goes back to the first subset item.
+                If Not mcolGr5CATypesTempSubset.Contains(mszGr5CATypePartCodeCurr(CInt(enCA))) Then mszGr5CATypePartCodeCurr(CInt(enCA)) = mcolGr5CATypesTempSubset(1)
 
             Case ValteLixConsts.CyneTiaCameraAdapt.enCA_FMount
 
@@ -2682,7 +2688,7 @@ Partial Module SystemMagXConfiguration
                     mcolGr5CATypesTempSubset.Add(MAGX_CA_FINGERLAKE_225x, MAGX_CA_FINGERLAKE_225x)
                 End If
 
-                mszGr5CATypePartCodeCurr(CInt(enCA)) = mcolGr5CATypesTempSubset(1)
+                If Not mcolGr5CATypesTempSubset.Contains(mszGr5CATypePartCodeCurr(CInt(enCA))) Then mszGr5CATypePartCodeCurr(CInt(enCA)) = mcolGr5CATypesTempSubset(1)
 
             Case Else
                 'loop though and add each of the matched part codes to list

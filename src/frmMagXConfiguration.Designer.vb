@@ -279,6 +279,7 @@ Partial Class frmMagXConfiguration
         '
         'grdCostCol0
         '
+        Me.grdCostCol0.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
         Me.grdCostCol0.HeaderText = "Component"
         Me.grdCostCol0.Name = "grdCostCol0"
         Me.grdCostCol0.ReadOnly = True
@@ -286,6 +287,7 @@ Partial Class frmMagXConfiguration
         '
         'grdCostCol1
         '
+        Me.grdCostCol1.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
         Me.grdCostCol1.HeaderText = "Part number"
         Me.grdCostCol1.Name = "grdCostCol1"
         Me.grdCostCol1.ReadOnly = True
@@ -307,6 +309,7 @@ Partial Class frmMagXConfiguration
         '
         'grdCostCol4
         '
+        Me.grdCostCol4.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
         Me.grdCostCol4.HeaderText = "3DModels"
         Me.grdCostCol4.Name = "grdCostCol4"
         Me.grdCostCol4.ReadOnly = True
@@ -372,7 +375,7 @@ Partial Class frmMagXConfiguration
         Me.Controls.Add(Me.comClose)
         Me.MaximizeBox = True
         Me.MinimizeBox = False
-        Me.MinimumSize = New System.Drawing.Size(920, 728)
+        Me.MinimumSize = New System.Drawing.Size(1016, 728)
         Me.Name = "frmMagXConfiguration"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual

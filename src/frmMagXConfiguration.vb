@@ -167,7 +167,8 @@ Public Class frmMagXConfiguration
 
     ''' <summary>
     ''' Headers and widths from the module; a width of 0 (the cost column without prices) hides
-    ''' the column. The 3D header names the current model type.
+    ''' the column. The 3D header names the current model type. Component, part number and 3D
+    ''' columns then size to their text (designer AutoSizeMode), so no part number is cut.
     ''' </summary>
     Private Sub SetupResultsGrid()
 

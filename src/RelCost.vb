@@ -511,9 +511,33 @@ NoFile:
         If nItem > 0 Then
             ReDim Preserve mt3DModels(nItem)
         End If
-        mt3DModels(nItem) = New Models3DMultiple.Model3DInfo(szPartNos, szDesc, sz3DModel, "")
+        mt3DModels(nItem) = New Models3DMultiple.Model3DInfo(szPartNos, szDesc, sz3DModel, Model3DRemotePathOfPart(sz3DModel))
         mcol3DModels.Add(nItem, sz3DModel)
     End Sub
+
+    ''' <summary>
+    ''' The server folder of a parts-list model follows the part's type, as in the parts catalogue:
+    ''' mag.x and Mivanex parts have their own folders. Lens models, which the parts list does not
+    ''' hold, and standard parts give "", so the dialog's standard folder is used.
+    ''' </summary>
+    Private Function Model3DRemotePathOfPart(ByVal sz3DModel As String) As String
+        Dim nPart As Short
+
+        For nPart = 0 To PartsList.PartsListNos()
+            With PartsList.PartListGet(nPart)
+                If sz3DModel = Trim(.sz3DModelStep) Or sz3DModel = Trim(.sz3DModelPara) Then
+                    Select Case .nPartListTypeU
+                        Case PartsList.PartListTypes.enPLT_MAGX
+                            Return Models3DMultiple.Model3DFilePathRemoteMagX()
+                        Case PartsList.PartListTypes.enPLT_MIVANEX
+                            Return Models3DMultiple.Model3DFilePathRemoteMivanex()
+                    End Select
+                    Return ""
+                End If
+            End With
+        Next nPart
+        Return ""
+    End Function
 
     Public Function Model3DGetStandardAll() As Models3DMultiple.Model3DInfo()
         Model3DGetStandardAll = mt3DModels

@@ -68,6 +68,7 @@ Partial Class frmAbout
         Me.lblText1.Size = New System.Drawing.Size(284, 127)
         Me.lblText1.TabIndex = 1
         Me.lblText1.Text = "Label1"
+        Me.lblText1.UseMnemonic = False
         '
         'lblText2
         '

@@ -450,9 +450,9 @@ Partial Module SystemMivanexConfiguration
         ' For example, a 400x300 picture gives an active area of 370x265 at (15,15).
         rectActive = New Rectangle(15, 15, rectPic.Width - 30, rectPic.Height - 30 - 5)
 
-        MX_DrawButtons(objGraphicsPartsDrg, fontTypeLabel, penLKWFrameSystem, brushBlack, rectPic, rectActive)
-
         MX_DrawSystem(lSystem, objGraphicsPartsDrg, brushBlack, fontPartLabel, fontTypeLabel, penLKWFrameSystem, rectPic, rectActive, True)
+
+        MX_DrawButtons(objGraphicsPartsDrg, fontTypeLabel, penLKWFrameSystem, brushBlack, rectPic, rectActive)
         picDrawing.Image = bitmapPartsDrg
 
         'Dispose
@@ -583,7 +583,8 @@ Partial Module SystemMivanexConfiguration
     ''' Draws the two toggle buttons of the configuration drawing, component drawings and info box,
     ''' in the bottom margin under the frame (the frame sits 5 px outside tRectSubWin), and keeps
     ''' their rectangles for DiagHitCheckButton. A button that is on shows a tick and uppercase text.
-    ''' Called before the system is drawn, so the rectangles are in picture pixels.
+    ''' Called after the system is drawn (MX_DrawSystem resets the transform), so the buttons lie over
+    ''' the component drawings and the rectangles are in picture pixels.
     ''' </summary>
     Private Sub MX_DrawButtons(ByVal objGraphicsPartsDrg As Graphics, ByVal objFont As Font, ByVal objPen As Pen, ByVal objBrush As Brush, ByVal tRectPict As Rectangle, ByVal tRectSubWin As Rectangle)
         Const BUTTON_GAP As Integer = 4

@@ -193,10 +193,9 @@ Partial Public Class frmMivanexConfiguration
     End Sub
 
     Private Sub ChangeConfigTypeAnalysis(ByVal nItem As SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_ANALYSIS)
-        Call SystemMivanexConfigBackup.SysBackup(SystemMivanexConfigBackup.MIVANEX_SYSCONFIG_BACKUP_EVENTS.CHANGE_CONFIG_ANALYSIS)
-
         ' The analysis type, lighting type, level 4 type list and both ring light checkboxes are
-        ' passed together, so they are updated as one.
+        ' passed together, so they are updated as one. ASM_AnalyLightControl_AN takes the backup
+        ' itself, only when the analysis changes, so one undo step reverses one change.
         Call SystemMivanexConfiguration.ASM_AnalyLightControl_AN(nItem, lstConfigTypeAnalysis, lstConfigTypeLighting, lstLvl4LF_Types, chkLvl4LF_RingLight, chkLvl5LL_RingLight)
 
         Call refreshAuxTabs()
@@ -204,8 +203,7 @@ Partial Public Class frmMivanexConfiguration
     End Sub
 
     Private Sub ChangeConfigTypeLighting(ByVal nItem As SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING)
-        Call SystemMivanexConfigBackup.SysBackup(SystemMivanexConfigBackup.MIVANEX_SYSCONFIG_BACKUP_EVENTS.CHANGE_CONFIG_LIGHTING)
-
+        ' ASM_AnalyLightControl_LI takes the backup itself, only when the lighting changes.
         Call SystemMivanexConfiguration.ASM_AnalyLightControl_LI(nItem, lstConfigTypeAnalysis, lstConfigTypeLighting, lstLvl4LF_Types, chkLvl4LF_RingLight, chkLvl5LL_RingLight)
 
         ' Both coaxial and ring standard parts are refreshed, since the lighting type is shared by

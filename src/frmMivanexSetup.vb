@@ -1011,6 +1011,7 @@ Public Class frmMivanexSetup
 
         'update display
         Me.SyncAdvancedGridVis()
+        Me.SyncGrdSelection()
 
         'Reshow the data for the current selection with or wtihout vignet
         If Not ShowAdvancedGridGet() Then

@@ -229,6 +229,8 @@ Public Class CameraChoiceTests
 
     Public Sub New()
         TheProgram.Click(frm.tlbbuNew)
+        ' The camera controls are on the Specifications tab, which the user has in front.
+        Ui.Run(Sub() frm.tabSetupNET.SelectedTab = frm.TabPage1)
     End Sub
 
     <Fact>

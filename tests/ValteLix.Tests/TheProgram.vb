@@ -10,6 +10,10 @@ Friend Module TheProgram
     Public ReadOnly Property MainForm() As frmMain
         Get
             If Not mbShown Then
+                ' Each run starts as a first start: no INI left by an earlier run.
+                For Each szIni As String In IO.Directory.GetFiles(AppFolder, "*.INI")
+                    IO.File.Delete(szIni)
+                Next
                 Ui.Run(Sub()
                            ' The test host, not ValteLix.exe, is the entry assembly here: point the
                            ' program's My.Application.Info (one per thread) at ValteLix.exe, so it

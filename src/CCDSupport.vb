@@ -645,12 +645,12 @@ Friend Class CSApplication
             If nWidth > Screen.PrimaryScreen.Bounds.Height() Then nWidth = CInt(0.9 * Screen.PrimaryScreen.Bounds.Height())
             If nHeight > Screen.PrimaryScreen.Bounds.Width() Then nHeight = CInt(0.9 * Screen.PrimaryScreen.Bounds.Width())
 
-            ' 0 means nothing is stored yet. The form then uses its minimum size, or a third of
+            ' 0 means nothing is stored yet. The form then keeps its own size (at least its minimum), or a third of
             ' the screen, and is centred. For example, with no minimum on a 1080-high screen the
             ' height is 360 and the top is 360.
             If nWidth <= 0 Then
                 If .MinimumSize.Height > 0 Then
-                    nWidth = .MinimumSize.Height
+                    nWidth = Math.Max(.MinimumSize.Height, .Height)
                 Else
                     nWidth = CInt(Screen.PrimaryScreen.Bounds.Height() / 3.0#)
                 End If
@@ -658,7 +658,7 @@ Friend Class CSApplication
             End If
             If nHeight <= 0 Then
                 If .MinimumSize.Width > 0 Then
-                    nHeight = .MinimumSize.Width
+                    nHeight = Math.Max(.MinimumSize.Width, .Width)
                 Else
                     nHeight = CInt(Screen.PrimaryScreen.Bounds.Width() / 3.0#)
                 End If

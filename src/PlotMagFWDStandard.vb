@@ -600,7 +600,7 @@ Private Sub Plot03cLensesSel(ByVal objGraphics As Graphics, ByVal objFontSmall A
          objGraphics.DrawCurve(objPenMounts, mtPlotStandards(nC).tPointsPixel)
       Else
          tCircPoint = mtPlotStandards(nC).tPointsPixel(0)
-         tCircPoint.X += PLOT_CIRC_RAD : tCircPoint.Y += PLOT_CIRC_RAD
+         tCircPoint.X -= PLOT_CIRC_RAD : tCircPoint.Y -= PLOT_CIRC_RAD
          tCircRect = New Rectangle(CInt(tCircPoint.X), CInt(tCircPoint.Y), PLOT_CIRC_DIA, PLOT_CIRC_DIA)
          objGraphics.DrawEllipse(objPenMounts, tCircRect)
       End If

@@ -257,6 +257,7 @@ Partial Module SystemStandardBasic
 		GetLensesSTD_MakeMarker(105, 103, 114, "105")
 		GetLensesSTD_MakeMarker(120, 119, 121, "120")
 		GetLensesSTD_MakeMarker(135, 133, 137, "135")
+		GetLensesSTD_MakeMarker(150, 148, 152, "150")
 
 	End Sub
 

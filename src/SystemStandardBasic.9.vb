@@ -149,10 +149,10 @@ Partial Module SystemStandardBasic
 
         Select Case nKPPrimary
             ' Given sValMag (which has can vary), we now want to calculate the dimension of the sensor
-            Case SystemStandardBasic.KeyParamType.t02_DIM_SENSOR
+            Case SystemStandardBasic.KeyParamType.t01_DIM_OBJECT
                 PlotKeyParamValSet(nPlot, nAxisSecondary, s * sValMag)
                 ' Given sValMag (which has can vary), we now want to calculate the dimension of the object
-            Case SystemStandardBasic.KeyParamType.t01_DIM_OBJECT
+            Case SystemStandardBasic.KeyParamType.t02_DIM_SENSOR
                 PlotKeyParamValSet(nPlot, nAxisSecondary, s / sValMag)
                 ' We know sValMag, resSensor and we wish to find the resolution of the object
                 ' sValMag = sResObjLpMM / sResSensorLpMM

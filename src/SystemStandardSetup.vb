@@ -79,7 +79,7 @@ Friend Module SystemStandardSetup 'begin 6 Jan 06
 
         ' user specified camera data
         szSect = "STDCameraData"
-        sKeyCurrLens = "CD_HasData"
+        sKeyCurrLens = "STDCD_HasData"
         mtReqs.bCD_UsingSpecificCameraData = ReadFromINIString(szSect, sKeyCurrLens, "0")
 
         ' Camera fields are read only when specific camera data was saved. Otherwise the

@@ -656,7 +656,7 @@ Partial Class frmBasicSetup
         Me.tabLayPnlKeyParams.RowStyles.Add(New System.Windows.Forms.RowStyle())
         Me.tabLayPnlKeyParams.RowStyles.Add(New System.Windows.Forms.RowStyle())
         Me.tabLayPnlKeyParams.RowStyles.Add(New System.Windows.Forms.RowStyle())
-        Me.tabLayPnlKeyParams.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.tabLayPnlKeyParams.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.tabLayPnlKeyParams.Size = New System.Drawing.Size(260, 677)
         Me.tabLayPnlKeyParams.TabIndex = 116
         '

@@ -169,7 +169,7 @@ Public Class frmBasicSetupLenses
         End With
 
         ' When first loaded, widen the form to show the row headers and all visible columns
-        If bOnLoad Then Me.Width = 20 + nExcessWidth + nColHeadersHeight + nWidthVisibleCols
+        If bOnLoad Then Me.Width = 20 + nExcessWidth + nColWidth
 
         With Me.grdLensData
 
@@ -191,9 +191,10 @@ Public Class frmBasicSetupLenses
             '  of all displayed rows, but is slow to execute
             With .Rows
                 nRowsHeight = .GetRowsHeight(DataGridViewElementStates.Displayed)
-                ' Needs at least one displayed row. GetFirstRow returns -1 when there is none, and
-                ' the indexer then fails.
-                nRowHeight = .Item(.GetFirstRow(DataGridViewElementStates.Displayed)).Height
+                ' Needs at least one visible row; while the form loads, no row may count as
+                ' displayed yet. GetFirstRow returns -1 when there is none, and the indexer then
+                ' fails.
+                nRowHeight = .Item(.GetFirstRow(DataGridViewElementStates.Visible)).Height
             End With
 
             ' The grid is fitted exactly when fewer than ten combinations exist or the displayed

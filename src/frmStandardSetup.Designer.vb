@@ -186,7 +186,7 @@ Partial Class frmStandardSetup
         Me.tabLayPnlMain.RowStyles.Add(New System.Windows.Forms.RowStyle())
         Me.tabLayPnlMain.RowStyles.Add(New System.Windows.Forms.RowStyle())
         Me.tabLayPnlMain.RowStyles.Add(New System.Windows.Forms.RowStyle())
-        Me.tabLayPnlMain.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.tabLayPnlMain.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.tabLayPnlMain.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
         Me.tabLayPnlMain.Size = New System.Drawing.Size(605, 434)
         Me.tabLayPnlMain.TabIndex = 108

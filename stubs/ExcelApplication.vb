@@ -222,12 +222,6 @@ Public Class ExcelWorksheet
         Next
     End Sub
 
-    Friend Function ColumnWidthGet(ByVal nCol As Integer) As Double
-        Dim dWidth As Double
-        If mColWidths.TryGetValue(nCol, dWidth) Then Return dWidth
-        Return STANDARD_WIDTH
-    End Function
-
     ''' <summary>
     ''' Removes the block's cells and moves the cells below it up (bShiftUp) or those to its right
     ''' left, by the block's height or width; deleting whole rows or columns moves their heights or
@@ -385,13 +379,6 @@ Public Class ExcelRange
                 Sheet.RowHeightSet(nRow, CDbl(value))
             Next
         End Set
-    End Property
-
-    ''' <summary>Width in characters of the block's first column.</summary>
-    Public ReadOnly Property ColumnWidth() As Object
-        Get
-            Return Sheet.ColumnWidthGet(Col1)
-        End Get
     End Property
 
     Public ReadOnly Property EntireColumn() As ExcelRange

@@ -96,7 +96,6 @@ Public Class ExcelWorksheet
 
     Friend Const MAX_ROWS As Integer = 1048576
     Friend Const MAX_COLS As Integer = 16384
-    Private Const STANDARD_WIDTH As Double = 8.43
     Private Const STANDARD_HEIGHT As Double = 15
 
     Public ReadOnly Name As String

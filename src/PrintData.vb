@@ -141,6 +141,7 @@ Module PrintData
         objGraphics.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
 
         objGraphics.FillRectangle(brushBlack, rectBG)
+        stringFormat.FormatFlags = stringFormat.FormatFlags Or StringFormatFlags.NoClip
         objGraphics.DrawString(szText, objFont, Brushes.Black, rectBG, stringFormat)
 
         objGraphics.CompositingQuality = CompQSavePrev
@@ -2150,9 +2151,9 @@ Module PrintData
         fontText = New Font(szFontName, sFontSize, nFontWeight)
 
         brushText = Brushes.Black
-        stringFormat = New StringFormat
+        stringFormat = New StringFormat(StringFormatFlags.NoClip)
         ' The text box is always 600 wide and one line plus 20% tall. Text wider than 600
-        ' wraps, and the extra lines fall outside the box and are clipped.
+        ' wraps, and the extra lines fall outside the box. Without NoClip Mono prints no text.
         lWidth = 600
         lHeight = CInt(fontText.GetHeight * 1.2)
 
@@ -2195,7 +2196,7 @@ Module PrintData
         fontText = New Font(szFontName, sFontSize, nFontWeight)
 
         brushText = Brushes.Black
-        stringFormat = New StringFormat
+        stringFormat = New StringFormat(StringFormatFlags.NoClip)
         ' Only one line height is returned, even when the text wraps over several lines inside
         ' the box.
         lHeight = CInt(fontText.GetHeight * 1.2)

@@ -1,6 +1,5 @@
 Imports System.Windows.Forms
-Imports System.Drawing
-Imports System.Drawing.Printing
+Imports System.Diagnostics
 Imports System.Net
 Imports System.Net.Sockets
 
@@ -91,47 +90,31 @@ Public Class OutputTests
     End Sub
 
     ''' <summary>
-    ''' The pages of the last print job, drawn on bitmaps: frmMain's print document raises PrintPage
-    ''' until HasMorePages is False, as PrintDocument.Print does for a printer (Mono's Print needs an
-    ''' installed printer even to preview). Letter paper with 1 inch margins, in 1/100 inch.
+    ''' Prints through a Print button and the Print dialog's OK to the default printer (the "PDF" printer
+    ''' of stubs/pdf-printer.sh) and returns the text (pdftotext) of each page of the PDF it writes to ~/PDF.
     ''' </summary>
-    Private Function PrintedPages() As List(Of Bitmap)
-        Return Ui.Run(Function()
-                          Dim tDoc As PrintDocument = frm.dlgPrintDialog.Document
-                          Dim tOnPrintPage = GetType(PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                          Dim tPages As New List(Of Bitmap)
-                          Dim e As PrintPageEventArgs
-                          Do
-                              Dim bmp As New Bitmap(850, 1100)
-                              Using g As Graphics = Graphics.FromImage(bmp)
-                                  g.Clear(Color.White)
-                                  e = New PrintPageEventArgs(g, New Rectangle(100, 100, 650, 900), New Rectangle(0, 0, 850, 1100), Nothing)
-                                  tOnPrintPage.Invoke(tDoc, New Object() {e})
-                              End Using
-                              tPages.Add(bmp)
-                          Loop While e.HasMorePages AndAlso tPages.Count < 5
-                          Return tPages
-                      End Function)
-    End Function
-
-    Private Shared Function InkedPixels(ByVal bmp As Bitmap) As Integer
-        Dim n As Integer
-        For x As Integer = 0 To bmp.Width - 1 Step 5
-            For y As Integer = 0 To bmp.Height - 1 Step 5
-                If bmp.GetPixel(x, y).GetBrightness() < 0.5 Then n += 1
-            Next
-        Next
-        Return n
-    End Function
-
-    ''' <summary>Opens the Print dialog through a Print button, cancels it and returns the pages printed.</summary>
-    Private Function PrintThroughTheDialog(Optional ByVal tPrint As ToolStripItem = Nothing) As List(Of Bitmap)
+    Private Function PrintThroughTheDialog(Optional ByVal tPrint As ToolStripItem = Nothing) As String()
+        Dim szDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Directory.CreateDirectory(szDir)
+        Dim asBefore As String() = Directory.GetFiles(szDir)
         If tPrint Is Nothing Then tPrint = frm.tlbbuPrint
         Dim tClick As IAsyncResult = Ui.Post(Sub() tPrint.PerformClick())
         Dim dlg As Form = Ui.WaitForForm(Function(f) f.Text = "Print" AndAlso f.GetType().Name = "DialogForm")
-        Ui.Run(Sub() dlg.Controls.OfType(Of Button)().First(Function(b) b.Text = "Cancel").PerformClick())
+        Ui.Run(Sub() dlg.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
         tClick.AsyncWaitHandle.WaitOne(10000)
-        Return PrintedPages()
+        Dim szPdf As String = Nothing, nLength As Long = -1
+        Dim tEnd As Date = Now.AddSeconds(60)
+        Do Until Now > tEnd OrElse (szPdf IsNot Nothing AndAlso nLength > 0 AndAlso nLength = New FileInfo(szPdf).Length)
+            If szPdf IsNot Nothing Then nLength = New FileInfo(szPdf).Length
+            Threading.Thread.Sleep(500)
+            If szPdf Is Nothing Then szPdf = Directory.GetFiles(szDir).Except(asBefore).FirstOrDefault()
+        Loop
+        Assert.NotNull(szPdf)
+        Using tText As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & szPdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim szText As String = tText.StandardOutput.ReadToEnd()
+            File.Delete(szPdf)
+            Return szText.TrimEnd(ChrW(12)).Split(ChrW(12))
+        End Using
     End Function
 
     ''' <summary>
@@ -188,20 +171,25 @@ Public Class OutputTests
     <Fact>
     Public Sub PrintOfAStandardLensGivesOneDataSheetPage()
         Assert.True(SelectedFamily() < ValteLixConsts.CyneTiaLensType.enLT_MagX)
-        Dim tPages As List(Of Bitmap) = PrintThroughTheDialog()
-        Assert.Equal(1, tPages.Count)
-        Assert.True(InkedPixels(tPages(0)) > 500)
+        TheProgram.EnterText(frm.txtProjNotes, "Check the caps on line 4")
+        Dim asPages As String() = PrintThroughTheDialog()
+        Assert.Equal(1, asPages.Length)
+        Assert.Contains("Designer: " & Ui.Run(Function() frm.txtProjDesigner.Text), asPages(0))
+        Assert.Contains("Free Working Distance - F.W.D", asPages(0))
+        Assert.Contains(Ui.Run(Function() frm.txtSpecCongVal.Text), asPages(0))
+        Assert.Contains(TheProgram.RowTexts(frm.grdCostsNET, 0)(RelCost.CostCols.enCC0_COMPONENT), asPages(0))
+        Assert.Contains("Check the caps on line 4", asPages(0))
     End Sub
 
     <Fact>
     Public Sub PrintOfAMagXSystemGivesTwoPages()
         SpecWDAndMag("62", "2")
         Assert.Equal(ValteLixConsts.CyneTiaLensType.enLT_MagX, SelectedFamily())
-        Dim tPages As List(Of Bitmap) = PrintThroughTheDialog()
-        Assert.Equal(2, tPages.Count)
-        Assert.True(InkedPixels(tPages(1)) > 100)
+        Dim asPages As String() = PrintThroughTheDialog()
+        Assert.Equal(2, asPages.Length)
+        Assert.Contains(TheProgram.RowTexts(frm.grdCostsNET, 1)(RelCost.CostCols.enCC1_PARTCODE), asPages(1))
         ' A new print job starts again at page 1.
-        Assert.Equal(2, PrintThroughTheDialog().Count)
+        Assert.Equal(2, PrintThroughTheDialog().Length)
     End Sub
 
     <Fact>
@@ -211,14 +199,16 @@ Public Class OutputTests
         Ui.Post(Sub() frm.tlbbuPrint.PerformClick())
         Assert.Contains("Mivanex printouts must come from inside the Mivanex configurator", Ui.AnswerMessageBox(DialogResult.Yes))
         Dim frmConfig As frmMivanexConfiguration = CType(Ui.WaitForForm(Function(f) TypeOf f Is frmMivanexConfiguration), frmMivanexConfiguration)
-        Dim tPages As List(Of Bitmap)
+        Dim asPages As String(), szTubePartNo As String
         Try
-            tPages = PrintThroughTheDialog(frmConfig.tlbbuPrint)
+            szTubePartNo = Ui.Run(Function() CStr(frmConfig.grdPartsList.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(2).Value).StartsWith("Camera Tube")).Cells(4).Value))
+            asPages = PrintThroughTheDialog(frmConfig.tlbbuPrint)
         Finally
             Ui.Run(Sub() frmConfig.tlbbuClose.PerformClick())
         End Try
-        Assert.Equal(3, tPages.Count)
-        Assert.True(InkedPixels(tPages(2)) > 100)
+        Assert.Equal(3, asPages.Length)
+        Assert.Contains(szTubePartNo, asPages(0))
+        Assert.Contains("FOV - ", asPages(0))
     End Sub
 
     <Fact>

@@ -348,12 +348,12 @@ Partial Module SystemMivanexConfiguration
         With lstSysCtrlUnit.Items
             .Clear()
             .Add("Controller with 24V power supply " & Customisation.CustomPartNos_UIOnly(MIVANEX_CONTROL_POWER))
-            .Add("Controller OEM Board " & Customisation.CustomPartNos_UIOnly(MIVANEX_LIGHT_FIBRE_HALO_SOURCE_220V))
+            .Add("Controller OEM Board " & Customisation.CustomPartNos_UIOnly(MIVANEX_CONTROL_OEM_BOARD))
         End With
         With lstSysCtrlUnit_Zoom.Items
             .Clear()
             .Add("Controller with 24V power supply " & Customisation.CustomPartNos_UIOnly(MIVANEX_CONTROL_POWER))
-            .Add("Controller OEM Board " & Customisation.CustomPartNos_UIOnly(MIVANEX_LIGHT_FIBRE_HALO_SOURCE_220V))
+            .Add("Controller OEM Board " & Customisation.CustomPartNos_UIOnly(MIVANEX_CONTROL_OEM_BOARD))
         End With
         With lstSysCtrlPowerCord.Items
             .Clear()

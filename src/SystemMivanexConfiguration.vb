@@ -239,7 +239,7 @@ Partial Module SystemMivanexConfiguration
 		szSysLensPartNos = GetSysDataLensPartNos(lSystem)
 		
 		If szSysLensPartNos <> mszInitSysPartNos Then
-			LvlsAllPartNosSetupCols(False)
+			LvlsAllPartNosSetupCols(True)
 			LvlsAllPartNosSetDef(lSystem)
 			Mivanex_SetupDrgDims()
 			FindCurrSysItemsLL()

@@ -273,17 +273,17 @@ Partial Public Class frmMivanexConfiguration
 
             Call SystemMivanexConfiguration.LvlPartNosSet(nBranch, nPartLevel, sPartCode)
 
-            ' A camera adapter change re-finds the camera tube items of its own branch only.
-            ' Branch 0 is the first branch, and any other value is the second.
+            ' A camera adapter or camera tube change re-finds the camera tube items of its own
+            ' branch only. Branch 0 is the first branch, and any other value is the second.
             Select Case nPartLevel
-                Case SystemMivanexConfiguration.MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER
+                Case SystemMivanexConfiguration.MIVANEX_LEVEL.LVL1_CAMERA_ADAPTER, SystemMivanexConfiguration.MIVANEX_LEVEL.LVL2_CAMERA_TUBE
                     If nBranch = 0 Then
                         Call SystemMivanexConfiguration.FindCurrSysItemsCTBr1()
                     Else
                         Call SystemMivanexConfiguration.FindCurrSysItemsCTBr2()
                     End If
                     Call UpdateCurrSysData()
-                Case SystemMivanexConfiguration.MIVANEX_LEVEL.LVL2_CAMERA_TUBE
+                Case SystemMivanexConfiguration.MIVANEX_LEVEL.LVL3_ZOOM_MODULE
                     Call refreshTabControl()
             End Select
 

@@ -324,6 +324,19 @@ Public Class MivanexTests
         CloseDialog(Sub() dlg.tlbbuClose.PerformClick())
     End Sub
 
+    ''' <summary>"New" after a 7:1 zoom gives the fixed magnification with its aperture set (issue 16).</summary>
+    <Fact>
+    Public Sub NewAfterAZoomGivesTheApertureSet()
+        Dim dlg As frmMivanexConfiguration = OpenConfiguratorOnMivanex()
+        Ui.Run(Sub()
+                   dlg.lstConfigTypeZM_Br1.SelectedIndex = 1
+                   dlg.tlbbuNewConfig.PerformClick()
+               End Sub)
+        Assert.Equal(0, Ui.Run(Function() dlg.lstConfigTypeZM_Br1.SelectedIndex))
+        Assert.Contains(PartsRows(dlg), Function(r) r(4) = "35-07-20-000")
+        CloseDialog(Sub() dlg.tlbbuClose.PerformClick())
+    End Sub
+
     ''' <summary>
     ''' The first branch's camera tube list changes the configuration, its parts and its drawing
     ''' (issue 12). NB the list is shown disabled ("branch one [fixed]", UpdateCtrlVis), so only the
@@ -363,6 +376,27 @@ Public Class MivanexTests
         Dim tRows As List(Of String()) = PartsRows(dlg)
         Assert.Contains(tRows, Function(r) r(0) = "Branch 2")
         Assert.Contains(tRows, Function(r) r(0) = "Path splitter")
+        CloseDialog(Sub() dlg.tlbbuClose.PerformClick())
+    End Sub
+
+    ''' <summary>
+    ''' A second branch's camera tube shows in that branch's overview, and the 7:1 zoom stepper's
+    ''' controller shows on the Control System tab (issue 16).
+    ''' </summary>
+    <Fact>
+    Public Sub TubeAndZoomStepperChoicesUpdateTheOverviewAndControlTab()
+        Dim dlg As frmMivanexConfiguration = OpenConfiguratorOnMivanex()
+        Ui.Run(Sub()
+                   dlg.lstConfigTypeLayout.SelectedIndex = 1
+                   dlg.lstLvl2CT_TypesBr2.SelectedIndex = 4
+               End Sub)
+        Assert.Contains(SystemMivanexConfiguration.LvlPartNosZ(1, SystemMivanexConfiguration.MIVANEX_LEVEL.LVL2_CAMERA_TUBE), Ui.Run(Function() dlg.lblSelSystemOverallBr2.Text))
+        Ui.Run(Sub()
+                   dlg.lstConfigTypeZM_Br1.SelectedIndex = 1
+                   dlg.lstLvl3ZM_TypesBr1.SelectedIndex = 2
+               End Sub)
+        Assert.Contains(PartsRows(dlg), Function(r) r(0) = "Control Unit")
+        Assert.Equal("Stepper controller:", Ui.Run(Function() dlg.lblSysCtrlCaption.Text))
         CloseDialog(Sub() dlg.tlbbuClose.PerformClick())
     End Sub
 

@@ -952,6 +952,10 @@ Module SystemMivanex
                 End With
             Next
         End With
+        ' Mono applies neither AutoSizeRowsMode nor the header auto-size after the values are set.
+        grdLensCombo.AutoResizeColumnHeadersHeight()
+        grdLensCombo.AutoResizeRowHeadersWidth(DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders)
+        grdLensCombo.AutoResizeRows()
     End Sub
 
     ''' <summary>

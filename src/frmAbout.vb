@@ -4,6 +4,8 @@ Public Class frmAbout
     ''' Fills both text blocks and the version line, then blocks until the user closes the dialog.
     ''' </summary>
     Public Sub Display(ByVal szText1 As String, ByVal szText2 As String)
+        ' Mono leaves the Help drop-down open over this modal box: a second About click while it shows does nothing.
+        If Me.Visible Then Exit Sub
         'Set the text
         lblText1.Text = szText1
         lblText2.Text = szText2

@@ -68,7 +68,8 @@ Public Class frmBasicSetupSensors
             sTemp = sTemp & nWidthHeadCols & vbCrLf
         End With
 
-        Me.Width = 20 + nFormWidthNotInGrid + nHeaderWidth + nWidthColsVis
+        ' Mono's GetColumnsWidth always returns 0: the widths summed in the loop above are used.
+        Me.Width = 20 + nFormWidthNotInGrid + nWidthHeadCols
 
         With grdCameraType
             nHeightDGVSpacePreRow = .Rows.GetRowsHeight(DataGridViewElementStates.Displayed)

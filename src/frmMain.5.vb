@@ -294,6 +294,8 @@ Partial Friend Class frmMain
             Me.lstLINOCameraAdapter.Top = Me.lstLINOCameraAdapter.Top - 28 'Adaptaer
             Me.fraLINOCameraBodyCust.Top = Me.fraLINOCameraBodyCust.Top - 28 'Adaptaer
         End If
+        ' Mono draws the camera combo and the custom width box taller: "..." and the line-sensor check go below them.
+        Me.comCameraData.Top = Me.cmbCameraType.Bottom : Me.chkSpecImgSizeLineSensor.Top = Me.txtSpecImgSizeCustWidth.Bottom
 
         'Logo picture:
         With Me.picLogoMain
@@ -551,7 +553,10 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub grdResNET_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdResNET.MouseClick
-
+        ' Mono raises no RowHeaderMouseClick and keeps the current cell: a row-header hit makes that row current (CellEnter).
+        With grdResNET.HitTest(e.X, e.Y)
+            If .Type = System.Windows.Forms.DataGridViewHitTestType.RowHeader Then grdResNET.CurrentCell = grdResNET.Item(SysResCols.enSR_LensName - 1, .RowIndex)
+        End With
     End Sub
 
 #End Region

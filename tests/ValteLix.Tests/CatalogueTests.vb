@@ -331,6 +331,16 @@ Public Class BrowseSolutionsTests
     End Sub
 
     <Fact>
+    Public Sub RowHeaderClickShowsThatSolution()
+        ' Under Mono a row-header click raises only the grid's MouseClick.
+        ClickCell(frm.grdResNET, 1, Systems.EXTR_ROWS)
+        Dim rHeader As Drawing.Rectangle = Ui.Run(Function() frm.grdResNET.GetCellDisplayRectangle(-1, Systems.EXTR_ROWS + 1, False))
+        TheProgram.Raise(frm.grdResNET, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, rHeader.X + rHeader.Width \ 2, rHeader.Y + rHeader.Height \ 2, 0))
+        Dim nSys As Integer = Ui.Run(Function() Systems.FindSystemForItem(2))
+        Assert.Contains("Solution 2    Lens: " & Trim(Ui.Run(Function() Systems.GetSysDataLensName(nSys))), Ui.Run(Function() frm.lblDataOne.Text))
+    End Sub
+
+    <Fact>
     Public Sub ComponentDrawingOfEveryListedSystemDrawsWithoutError()
         ' Issue 9: the drawing takes each part's picture from My.Resources (placeholders); a
         ' missing picture must not stop the drawing.

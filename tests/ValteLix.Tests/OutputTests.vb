@@ -77,9 +77,9 @@ Public Class OutputTests
     End Function
 
     ''' <summary>Clicks a drop-down item of the toolbar (e.g. Help▼ "About ValteLix") without waiting.</summary>
-    Private Sub PostDropDownClick(ByVal tDrop As ToolStripDropDownItem, ByVal szItem As String)
-        Ui.Post(Sub() tDrop.DropDownItems.Cast(Of ToolStripItem)().First(Function(t) t.Text = szItem).PerformClick())
-    End Sub
+    Private Function PostDropDownClick(ByVal tDrop As ToolStripDropDownItem, ByVal szItem As String) As IAsyncResult
+        Return Ui.Post(Sub() tDrop.DropDownItems.Cast(Of ToolStripItem)().First(Function(t) t.Text = szItem).PerformClick())
+    End Function
 
     ''' <summary>Clicks a cell of a grid as the user does (current cell, then CellClick), without waiting.</summary>
     Private Sub PostCellClick(ByVal grd As DataGridView, ByVal nCol As Integer, ByVal nRow As Integer)
@@ -403,6 +403,22 @@ Public Class OutputTests
     Public Sub LogoClickOpensTheCompanyWebPage()
         TheProgram.Raise(frm.picLogoMain, "OnClick")
         Assert.Equal({"http://www.lensvendor.example/machine-vision"}, Opened())
+    End Sub
+
+    <Fact>
+    Public Sub AboutClickedAgainWhileOpenDoesNoHarmAndOpensAgainAfterClosing()
+        ' Under Mono the Help drop-down stays open over the modal About box, so it can be clicked again.
+        For nOpen As Integer = 1 To 2
+            Dim tDone As IAsyncResult = PostDropDownClick(frm.tlbdropbuHelp, "About ValteLix")
+            Dim dlg As frmAbout = CType(Ui.WaitForForm(Function(f) TypeOf f Is frmAbout), frmAbout)
+            Dim tAgain As IAsyncResult = PostDropDownClick(frm.tlbdropbuHelp, "About ValteLix")
+            Assert.True(tAgain.AsyncWaitHandle.WaitOne(10000))
+            ' EndInvoke rethrows what the second click threw.
+            frm.EndInvoke(tAgain)
+            Assert.True(Ui.Run(Function() dlg.Visible))
+            Ui.Run(Sub() dlg.OK_Button.PerformClick())
+            WaitDone(tDone)
+        Next
     End Sub
 #End Region
 

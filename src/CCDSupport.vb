@@ -75,11 +75,12 @@ Friend Class CCommonDialog
             .CheckPathExists = True
             .CheckPathExists = True
             .OverwritePrompt = True
+            .InitialDirectory = szFilePath
 
             ' Display Save Dialog
             On Error Resume Next
 
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Return False
             Select Case Err.Number
                 Case 0
                     mszFileNameSave = .FileName

@@ -66,7 +66,7 @@ Module CalcsDOF
             ' Example: F/4 at image distance 60 with EFL 50 gives 4.8.
             dFnEffSystem = sFNosInfin * tRes.sImgDist / dEFL          'required fnEff calc for our particular imgDist/EFL values
         End If
-        dCofC = tReqs.sSpecCircOfConf
+        dCofC = Requirements.ReqsGetSpecCircOfConf(tReqs)
 
         ' And binds tighter than Or, so each lens type gets its own zero test. dEFL stays 0 for
         ' afocal lenses and is checked only for the others.
@@ -128,7 +128,7 @@ ErrNF:
                 'scale by EFL to get image value at this FnInfin
                 dFnEffSystem = dFnInfin * .sImgDist / dEFL
             End If
-            dCofC = tReqs.sSpecCircOfConf
+            dCofC = Requirements.ReqsGetSpecCircOfConf(tReqs)
 
             If Not bLocal And (dFnEffSystem = 0 Or dCofC = 0 Or dEFL = 0) Or _
              bLocal And (dFnEffSystem = 0 Or dCofC = 0) Then

@@ -242,15 +242,15 @@ Module Requirements
 					GetSpecImgSizeCustForDisplay = tReqs.sImgDimWidthCust
 			End Select
 		Else
-			GetSpecImgSizeCustForDisplay = GetCD_ImgSizeCustForDisplay(nDim)
+			GetSpecImgSizeCustForDisplay = GetCD_ImgSizeCustForDisplay(nDim, tReqs)
 		End If
 
 	End Function
 	Public Function GetSpecImgSizeCustForDisplay(ByRef nDim As Short) As Single
 		GetSpecImgSizeCustForDisplay = GetSpecImgSizeCustForDisplay(nDim, ReqsGetCD_UseCameraData(), mtReqs)
 	End Function
-	Private Function GetCD_ImgSizeCustForDisplay(ByRef nDim As Short) As Single
-		GetCD_ImgSizeCustForDisplay = mtReqs.DCamera.ImageDimHalf(nDim)
+	Private Function GetCD_ImgSizeCustForDisplay(ByRef nDim As Short, ByVal tReqs As Reqs) As Single
+		GetCD_ImgSizeCustForDisplay = tReqs.DCamera.ImageDimHalf(nDim)
 	End Function
 	Public Function ReqsGet() As Reqs
 		ReqsGet = mtReqs
@@ -381,6 +381,14 @@ Module Requirements
 		Else
 			' With camera data, the camera's pixel width is used as the circle of confusion.
 			ReqsGetSpecCircOfConf = mtReqs.DCamera.PixelWidth
+		End If
+	End Function
+	Public Function ReqsGetSpecCircOfConf(ByVal tReqs As Reqs) As Single
+		' The rule above for the requirements given; a zero value is returned as it is.
+		If Not (tReqs.bCD_UsingSpecificCameraData And tReqs.bCD_ActivatedCameraData) Then
+			ReqsGetSpecCircOfConf = tReqs.sSpecCircOfConf
+		Else
+			ReqsGetSpecCircOfConf = tReqs.DCamera.PixelWidth
 		End If
 	End Function
 	

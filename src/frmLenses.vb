@@ -144,6 +144,9 @@ Friend Class frmLenses
         Call RefreshCaptions()
 
         Call Lenses.LensesDisplay(mbDuringLoad, grdLensesNET)
+        ' Mono's grid sorts a number column by parsing its formatted text, which the currency
+        ' symbol of the price breaks, so a click on the price header does not sort.
+        grdLensesNET.Columns(Lenses.LensDataCols.enLDC_Price - 1).SortMode = DataGridViewColumnSortMode.NotSortable
 
         mbDuringLoad = False
     End Sub

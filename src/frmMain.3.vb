@@ -81,12 +81,13 @@ Partial Friend Class frmMain
         szTitle = "Save specifications/options to disk for re-use"
         szDirectory = tApp.Path & "UserData"
 
+        On Error Resume Next
+        ' The folder is created only when Dir finds nothing at that path, before the dialog
+        ' starts in it.
+        If Dir(szDirectory) = "" Then MkDir(szDirectory)
         If Not mcCMD.FileSave(IO_FILTER_SPEC, nSpecType, sFileType, szTitle, szDirectory, szFileName) Then Exit Sub
 
         szFileName = Trim(szFileName)
-        On Error Resume Next
-        ' The folder is created only when Dir finds nothing at that path.
-        If Dir(szDirectory) = "" Then MkDir(szDirectory)
         nFileToSave = FreeFile
         FileOpen(nFileToSave, szDirectory & szFileName, OpenMode.Output)
 

@@ -1093,12 +1093,11 @@ Partial Friend Class frmMain
         If SMGet() = STATE_CHANGING Then Exit Sub
         SMSet(STATE_CHANGING)
 
-        ' The first request turns preview on and ticks chkPDFPreview while the state is set, so
-        ' handlers that check the state skip the change.
+        ' The first request turns preview on (when it shows one) and ticks chkPDFPreview while the
+        ' state is set, so handlers that check the state skip the change.
         If Not mbShowPreview Then
-            mbShowPreview = True
             Me.CurrSysPDFPreviewDisplay()
-            Me.chkPDFPreview.Checked = True
+            Me.chkPDFPreview.Checked = mbShowPreview
         Else
             Me.CurrSysPDFPreviewDisplay()
         End If

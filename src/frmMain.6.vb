@@ -386,17 +386,13 @@ Partial Class frmMain
 
         StateMachine.SMSet(STATE_CHANGING)
 
+        ' Showing opens the preview for the selected system and sets mbShowPreview; with none to
+        ' show, the check is unticked again. Hiding closes the child form and drops the reference.
         If (chkPDFPreview.Checked) Then
-            mbShowPreview = True
+            Call CurrSysPDFPreviewDisplay()
+            chkPDFPreview.Checked = mbShowPreview
         Else
             mbShowPreview = False
-        End If
-
-        ' Showing opens the preview for the selected system. Hiding closes the child form and
-        ' drops the reference.
-        If (mbShowPreview) Then
-            Call CurrSysPDFPreviewDisplay()
-        Else
             Call CurrSysPDFPreviewClear()
         End If
 
@@ -410,7 +406,7 @@ Partial Class frmMain
         Dim sPartsList As String
 
         ' Needs a selected item (1 or more) and at least one good system. Otherwise nothing is
-        ' shown, though mbShowPreview is already True.
+        ' shown and mbShowPreview is left as it was.
         If ((mnSelectedSys >= 1) And (Systems.TotalSystemsGood > 0)) Then
             nSysIndex = 0
             nSysIndex = Systems.FindSystemForItem(mnSelectedSys)

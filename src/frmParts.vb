@@ -72,8 +72,8 @@ Friend Class frmParts
         ' holds the upper bound, not the count: three files give 2.
         nNumberOfFiles = 0 - 1
 
-        ' Part numbers are 1-based, from 1 to PartsListNos.
-        For nPart = 1 To nNumber
+        ' Part numbers are 0-based, from 0 to PartsListNos (the highest index).
+        For nPart = 0 To nNumber
             ' szPathSrcRemote is overwritten for each part, so the dialog gets the last part's
             ' remote path. PrepForDownLoad never assigns nFileFamily, so nFSource is not changed
             ' here.

@@ -252,6 +252,20 @@ Public Class CameraChoiceTests
     End Sub
 
     <Fact>
+    Public Sub DepthOfFieldUsesTheChosenCamerasPixelSize()
+        ' By magnification the first system's optics do not depend on the sensor: the same lens
+        ' and depth of field as with a manual circle of confusion of the camera's pixel size.
+        Dim fLensAndDof = Function() String.Join("|", TheProgram.RowTexts(frm.grdResNET, Systems.EXTR_ROWS).Where(Function(s, i) i = Systems.SysResCols.enSR_LensName - 1 OrElse i = Systems.SysResCols.enSR_DofField - 1))
+        Ui.Run(Sub() frm.cmbSpecObjType.SelectedIndex = 1)
+        SetIndex(frm.cmbSpecCofC, 0)
+        TheProgram.EnterText(frm.txtSpecCofCCustom, "3.45")
+        Dim szWant As String = fLensAndDof()
+        TheProgram.EnterText(frm.txtSpecCofCCustom, "12")
+        SetIndex(frm.cmbCameraType, 2)      ' KV-5000M, 3.45 um
+        Assert.Equal(szWant, fLensAndDof())
+    End Sub
+
+    <Fact>
     Public Sub CameraDialogListsTheShippedCamerasAndItsSelectColumnPicksOne()
         Dim tCams = DataRecords("CameraList.csv")
         Dim tDone As IAsyncResult = Nothing
@@ -434,6 +448,20 @@ Public Class PdfPreviewTests
         Assert.Null(OpenPreview())
         Assert.Empty(Ui.mtErrors)
     End Sub
+
+    <Fact>
+    Public Sub ViewWithoutSolutionsOpensNoPreviewAndUndoBringsThemBack()
+        Ui.Run(Sub() frm.cmbSpecObjType.SelectedIndex = 1)
+        TheProgram.EnterText(frm.txtSpecObjSizeVal, "0.2")
+        TheProgram.EnterText(frm.txtSpecCongVal, "62")
+        Assert.Equal(0, Ui.Run(Function() Systems.TotalSystemsGood()))
+        TheProgram.Click(frm.tlbbuViewPDF)
+        Assert.Null(OpenPreview())
+        Assert.False(Ui.Run(Function() frm.chkPDFPreview.Checked))
+        TheProgram.Click(frm.tlbbuUndo)
+        Assert.Equal(500.0!, Requirements.ReqsGetSpecCongVal())
+        Assert.True(Ui.Run(Function() Systems.TotalSystemsGood()) > 0)
+    End Sub
 End Class
 
 ''' <summary>
@@ -548,6 +576,20 @@ Public Class LensCatalogueTests
             IO.File.Move(szPdf & ".away", szPdf)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub PriceHeaderClickLeavesTheOrder()
+        Dim tDone As IAsyncResult = Nothing
+        Dim dlg As frmLenses = OpenLenses(tDone)
+        Try
+            Dim tOrder = ColumnTexts(dlg.grdLensesNET, Col(Lenses.LensDataCols.enLDC_PartCode))
+            TheProgram.Raise(dlg.grdLensesNET, "OnColumnHeaderMouseClick", New DataGridViewCellMouseEventArgs(Col(Lenses.LensDataCols.enLDC_Price), -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
+            Assert.Equal(tOrder, ColumnTexts(dlg.grdLensesNET, Col(Lenses.LensDataCols.enLDC_PartCode)))
+        Finally
+            Ui.Run(Sub() dlg.tlbbuClose.PerformClick())
+            WaitDone(tDone)
+        End Try
+    End Sub
 End Class
 
 ''' <summary>
@@ -615,5 +657,23 @@ Public Class PartsCatalogueTests
             End Try
         Next
         Assert.Empty(Ui.mtErrors)
+    End Sub
+
+    <Fact>
+    Public Sub AllStepFilesOffersEveryStandardPartWithAModel()
+        Dim tWant = DataRecords("partslist5.txt").Where(Function(r) r(0) = "1" AndAlso r(5).Trim() <> "").Select(Function(r) r(3).Trim()).ToList()
+        Dim tDone As IAsyncResult = Nothing, tDl As IAsyncResult = Nothing
+        Dim dlg As frmParts = OpenModal(Sub() frm.tlbbuViewParts.PerformClick(), Function(f) TypeOf f Is frmParts, tDone)
+        Try
+            SetIndex(dlg.tlbCmbPartTypes.ComboBox, 1)
+            Dim dl As frmDownload = OpenModal(Sub() dlg.tlbbu3DDownloadStep.PerformClick(), Function(f) TypeOf f Is frmDownload, tDl)
+            Dim tItems = Ui.Run(Function() dl.lst3DItems.Items.Cast(Of Object)().Select(Function(o) CStr(o).Split(" "c)(0)).ToList())
+            Ui.Run(Sub() dl.Close())
+            WaitDone(tDl)
+            Assert.Equal(tWant, tItems)
+        Finally
+            Ui.Run(Sub() dlg.tlbbuClose.PerformClick())
+            WaitDone(tDone)
+        End Try
     End Sub
 End Class

@@ -73,6 +73,28 @@ Public Class FileTests
     End Sub
 
     <Fact>
+    Public Sub SaveAsStartsInUserDataAndCancelWritesNothing()
+        Dim szFile As String = Path.Combine(TheProgram.AppFolder, "UserData", "kept.SPEC")
+        Directory.CreateDirectory(Path.GetDirectoryName(szFile))
+        File.WriteAllText(szFile, "")
+        Try
+            ' A project saved elsewhere first, so the dialog holds a file name.
+            SaveAs(Path.Combine(mszFolder, "elsewhere.SPEC"))
+            Dim asBefore As String() = Directory.GetFiles(TheProgram.AppFolder, "*.SPEC", SearchOption.AllDirectories)
+            Dim tDone As IAsyncResult = Ui.Post(Sub() frm.tlbbuSaveAs.PerformClick())
+            Dim dlg As Form = Ui.WaitForForm(Function(f) f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm")
+            ' The dialog lists the files of UserData, then Cancel.
+            Dim asListed As String() = Ui.Run(Function() AllControls(dlg).OfType(Of ListView)().SelectMany(Function(l) l.Items.Cast(Of ListViewItem)()).Select(Function(t) t.Text).ToArray())
+            Ui.Run(Sub() AllControls(dlg).OfType(Of Button)().First(Function(b) b.Text = "Cancel").PerformClick())
+            Assert.True(tDone.AsyncWaitHandle.WaitOne(60000), "Save As did not finish")
+            Assert.Contains("kept.SPEC", asListed)
+            Assert.Equal(asBefore, Directory.GetFiles(TheProgram.AppFolder, "*.SPEC", SearchOption.AllDirectories))
+        Finally
+            File.Delete(szFile)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RecentFilesItemOpensTheSavedProject()
         TheProgram.EnterText(frm.txtSpecCongVal, "250")
         Dim szFile As String = Path.Combine(mszFolder, "recent.SPEC")

@@ -109,6 +109,15 @@ Public Class StandardSetupTests
         Ui.Run(Sub() dlg.lstLensAll.SelectedIndex = dlg.lstLensAll.Items.IndexOf(szName))
     End Sub
 
+    ''' <summary>Manual camera data and the main form's sensor again, as on opening, then Cancel.</summary>
+    Private Sub CancelWithTheCurrentSensor(ByVal dlg As frmStandardSetup)
+        Ui.Run(Sub()
+                   dlg.cmbCameraType.SelectedIndex = 0
+                   dlg.chkUseCurrSensor.Checked = True
+               End Sub)
+        Press(dlg.comCancel, mtDone)
+    End Sub
+
     Private Function CurvePixels(ByVal szName As String) As PointF()
         Dim aCurves As Array = CType(Field("PlotMagFWDStandard", "mtPlotStandards"), Array)
         For Each o As Object In aCurves
@@ -193,6 +202,16 @@ Public Class StandardSetupTests
         Dim szMag As String = Ui.Run(Function() dlg.txtMag.Text)
         Press(dlg.comCancel, mtDone)
         Assert.Equal("-0.5x", szMag)
+    End Sub
+
+    <Fact>
+    Public Sub CameraChosenInTheDialogShowsItsSensor()
+        Dim dlg = OpenSetup()
+        Ui.Run(Sub() dlg.chkUseCurrSensor.Checked = False)
+        Ui.Run(Sub() dlg.cmbCameraType.SelectedIndex = 2)     ' KV-5000M, 7.1 x 8.4 mm
+        Dim szSensor As String = Ui.Run(Function() dlg.txtSpecImgSizeCustHeight.Text & " x " & dlg.txtSpecImgSizeCustWidth.Text)
+        CancelWithTheCurrentSensor(dlg)
+        Assert.Equal("7.1mm x 8.4mm", szSensor)
     End Sub
 
     <Fact>
@@ -348,11 +367,7 @@ Public Class StandardSetupTests
             dlg = OpenSetup()
             Dim szLens As String = Ui.Run(Function() CStr(dlg.lstLensAll.SelectedItem))
             Dim szCameraAgain As String = Ui.Run(Function() CStr(dlg.cmbCameraType.SelectedItem))
-            Ui.Run(Sub()
-                       dlg.cmbCameraType.SelectedIndex = 0
-                       dlg.chkUseCurrSensor.Checked = True
-                   End Sub)
-            Press(dlg.comCancel, mtDone)
+            CancelWithTheCurrentSensor(dlg)
             Assert.Equal("Rodagon 135", szLens)
             Assert.Equal(szCamera, szCameraAgain)
         Finally

@@ -971,16 +971,16 @@ Module PrintData
             szCaption = "EFL [actual]"
             ' Font weight 0 is FontStyle.Regular. Only columns 1 and 4 carry text in these
             ' result rows.
-            PrintTable4Col(objGraphics, rectMargin, szFontName, sFontSize, 0, sY, szCaption, "", "", Systems.GetDataActual(lSystem, 7))
+            PrintTable4Col(objGraphics, rectMargin, szFontName, sFontSize, 0, sY, szCaption, "", "", VB6.Format(Systems.GetDataActual(lSystem, 7), "0.0#mm"))
         End If
 
         If nLensType <> ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then
 
             szCaption = ValteLixConsts.GetNameSpecObjCong(Requirements.ReqsGetSpecCongType()) & " [actual] "
             If Requirements.ReqsGetSpecCongType() = 0 Then
-                PrintTable4Col(objGraphics, rectMargin, szFontName, sFontSize, 0, sY, szCaption, "", "", Systems.GetDataActual(lSystem, 9))
+                PrintTable4Col(objGraphics, rectMargin, szFontName, sFontSize, 0, sY, szCaption, "", "", VB6.Format(Systems.GetDataActual(lSystem, 9), "0.0#mm"))
             Else
-                PrintTable4Col(objGraphics, rectMargin, szFontName, sFontSize, 0, sY, szCaption, "", "", Systems.GetDataActual(lSystem, 8))
+                PrintTable4Col(objGraphics, rectMargin, szFontName, sFontSize, 0, sY, szCaption, "", "", VB6.Format(Systems.GetDataActual(lSystem, 8), "0.0#mm"))
             End If
 
         End If
@@ -988,13 +988,13 @@ Module PrintData
         If nLensType <> ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then
 
             szCaption = "Flange Focal Distance - F.F.D. [actual] "
-            PrintTable4Col(objGraphics, rectMargin, szFontName, sFontSize, 0, sY, szCaption, "", "", Systems.GetDataActual(lSystem, 19))
+            PrintTable4Col(objGraphics, rectMargin, szFontName, sFontSize, 0, sY, szCaption, "", "", VB6.Format(Systems.GetDataActual(lSystem, 19), "0.0#mm"))
         End If
 
         If nLensType <> ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then
 
             szCaption = "Lens Front to Camera Front Distance"
-            PrintTable4Col(objGraphics, rectMargin, szFontName, sFontSize, 0, sY, szCaption, "", "", Systems.GetDataActual(lSystem, 18))
+            PrintTable4Col(objGraphics, rectMargin, szFontName, sFontSize, 0, sY, szCaption, "", "", VB6.Format(Systems.GetDataActual(lSystem, 18), "0.0#mm"))
         End If
 
         If nLensType = ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then

@@ -8,13 +8,17 @@ Namespace Global.Microsoft.VisualBasic.Compatibility.VB6
 
     Public Module Support
 
-        ''' <summary>VB6 Format: as Strings.Format, with VB6's date words (mmmm, AM/PM).</summary>
+        ''' <summary>
+        ''' VB6 Format: as Strings.Format, with VB6's date words (mmmm, AM/PM); a string that is not a
+        ''' number comes back unchanged.
+        ''' </summary>
         Public Function Format(ByVal Expression As Object, Optional ByVal Style As String = "") As String
             If TypeOf Expression Is Date Then
                 Style = Style.Replace("mmmm", "MMMM").Replace("AM/PM", "tt")
                 If Style.Contains("tt") Then Style = Style.Replace("hh", "h")
                 Return CDate(Expression).ToString(Style)
             End If
+            If TypeOf Expression Is String AndAlso Not IsNumeric(Expression) Then Return CStr(Expression)
             Return Strings.Format(Expression, Style)
         End Function
 

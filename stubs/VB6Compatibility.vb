@@ -117,10 +117,6 @@ Namespace Global.Microsoft.VisualBasic.Compatibility.VB6
                 mszValue = If(value.Length >= mnLength, value.Substring(0, mnLength), value.PadRight(mnLength))
             End Set
         End Property
-
-        Public Overrides Function ToString() As String
-            Return mszValue
-        End Function
     End Class
 
     ''' <summary>A VB6 control array: members by index, their events raised with the member as sender.</summary>

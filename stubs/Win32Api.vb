@@ -137,18 +137,14 @@ Public Module Win32Api
 
     Private Const HWND_TOPMOST As Integer = -1
     Private Const HWND_NOTOPMOST As Integer = -2
-    Private Const SWP_NOSIZE As Integer = 1
-    Private Const SWP_NOMOVE As Integer = 2
     Private Const EM_UNDO As Integer = &H400 + 23
 
-    ''' <summary>Z-order (topmost or not), position and size of the form with that handle.</summary>
+    ''' <summary>Z-order (topmost or not) of the form with that handle; the program never moves or sizes it.</summary>
     Public Function SetWindowPos(ByVal hwnd As Integer, ByVal hWndInsertAfter As Integer, ByVal X As Integer, ByVal Y As Integer, ByVal Cx As Integer, ByVal Cy As Integer, ByVal wFlags As Integer) As Integer
         Dim frm As Form = TryCast(Control.FromHandle(New IntPtr(hwnd)), Form)
         If frm Is Nothing Then Return 0
         If hWndInsertAfter = HWND_TOPMOST Then frm.TopMost = True
         If hWndInsertAfter = HWND_NOTOPMOST Then frm.TopMost = False
-        If (wFlags And SWP_NOMOVE) = 0 Then frm.Location = New Drawing.Point(X, Y)
-        If (wFlags And SWP_NOSIZE) = 0 Then frm.Size = New Drawing.Size(Cx, Cy)
         Return 1
     End Function
 

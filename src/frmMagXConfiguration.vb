@@ -114,13 +114,6 @@ Public Class frmMagXConfiguration
         chkGr4_2DIC.Checked = SystemMagXConfiguration.Gr4ItemsUsed(SystemMagXConfiguration.OrderGr4Misc.ORDER_MISC_2_DIC)
         bAllowDIC = SystemMagXConfiguration.RuleBaseUnitAllowGr4DIC(szBaseUnit, mlSystem, bAllowDICLensOK)
         chkGr4_2DIC.Enabled = bAllowDIC
-        If Not bAllowDICLensOK Then
-            ToolTip1.SetToolTip(chkGr4_2DIC, "DIC only with the 5x objective")
-        ElseIf Not bAllowDIC Then
-            ToolTip1.SetToolTip(chkGr4_2DIC, "DIC only with a compact base unit")
-        Else
-            ToolTip1.SetToolTip(chkGr4_2DIC, "")
-        End If
         chkGr4_3X95Carrier.Checked = SystemMagXConfiguration.Gr4ItemsUsed(SystemMagXConfiguration.OrderGr4Misc.ORDER_MISC_3_X95_CARRIER)
         chkGr4_3X95Carrier.Enabled = SystemMagXConfiguration.RuleBaseUnitAllowGr4X95Carrier(szBaseUnit)
         chkGr4_4X95MountDA.Checked = SystemMagXConfiguration.Gr4ItemsUsed(SystemMagXConfiguration.OrderGr4Misc.ORDER_MISC_4_X95_MOUNT_DA)

@@ -309,18 +309,4 @@ Public Class MagXTests
         Assert.Equal(bPiezo, SystemMagXConfiguration.RuleBaseUnitAllowGr4PiezoUnit(szBaseUnit))
         Assert.Equal(bX95MountDA, SystemMagXConfiguration.RuleBaseUnitAllowGr4X95MountDA(szBaseUnit))
     End Sub
-
-    ''' <summary>DIC needs a compact base unit and the 5x objective; the tip names what is missing.</summary>
-    <Theory>
-    <InlineData(LENS_5X_TUBE_1X, 1, True, "")>
-    <InlineData(LENS_5X_TUBE_1X, 0, False, "DIC only with a compact base unit")>
-    <InlineData(LENS_2X_TUBE_1X, 1, False, "DIC only with the 5x objective")>
-    Public Sub DicNeedsACompactBaseUnitAndTheFiveTimesObjective(ByVal nLens As Integer, ByVal nBaseUnit As Integer, ByVal bAllowed As Boolean, ByVal szTip As String)
-        SetUpMagX(nLens, "C-Mount")
-        Dim dlg As frmMagXConfiguration = ConfigureByMenu()
-        Ui.Run(Sub() dlg.lstGr1BaseUnits.SelectedIndex = nBaseUnit)
-        Assert.Equal(bAllowed, Ui.Run(Function() dlg.chkGr4_2DIC.Enabled))
-        Assert.Equal(szTip, Ui.Run(Function() dlg.ToolTip1.GetToolTip(dlg.chkGr4_2DIC)))
-        Press(dlg.comClose)
-    End Sub
 End Class

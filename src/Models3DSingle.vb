@@ -176,6 +176,27 @@ Module Models3DSingle
         Return t3DModelsReturn
     End Function
 
+    ''' <summary>
+    ''' Adds a grid row's model to t3DModels, the list the download dialog offers, once per model
+    ''' file: col3DModels keys the files already listed by name. A row without a model adds
+    ''' nothing. t3DModels starts as one empty element, which the first model fills. szRemotePath
+    ''' "" leaves the model to the dialog's own server folder.
+    ''' </summary>
+    Public Sub Model3DInfoAdd(ByRef t3DModels() As Models3DMultiple.Model3DInfo, ByVal col3DModels As Collection, ByVal szPartNos As String, ByVal szDesc As String, ByVal sz3DModel As String, ByVal szRemotePath As String)
+        Dim nItem As Integer
+
+        sz3DModel = Trim(sz3DModel)
+        If sz3DModel = "" Then Exit Sub
+        If col3DModels.Contains(sz3DModel) Then Exit Sub
+
+        nItem = col3DModels.Count
+        If nItem > 0 Then
+            ReDim Preserve t3DModels(nItem)
+        End If
+        t3DModels(nItem) = New Models3DMultiple.Model3DInfo(szPartNos, szDesc, sz3DModel, szRemotePath)
+        col3DModels.Add(nItem, sz3DModel)
+    End Sub
+
     Public Function getWebClientWithCredentials() As System.Net.WebClient
 
         Dim client As New Net.WebClient

@@ -495,44 +495,28 @@ NoFile:
     End Sub
 
     ''' <summary>
-    ''' Adds a grid row's model to mt3DModels, the list the download dialog offers, once per model
-    ''' file: mcol3DModels keys the files already listed by name. A row without a model adds
-    ''' nothing. mt3DModels starts as one empty element, which the first model fills. szFile is the
-    ''' name kept in the row's Tag, so Model3DGetStandardSingle finds it from the clicked cell.
+    ''' Lists a grid row's model once in mt3DModels for the download dialog. szFile is the name kept
+    ''' in the row's Tag, so Model3DGetStandardSingle finds it from the clicked cell.
     ''' </summary>
     Private Sub Model3DInfoToDict(ByVal szPartNos As String, ByVal szDesc As String, ByVal sz3DModel As String)
-        Dim nItem As Integer
-
-        sz3DModel = Trim(sz3DModel)
-        If sz3DModel = "" Then Exit Sub
-        If mcol3DModels.Contains(sz3DModel) Then Exit Sub
-
-        nItem = mcol3DModels.Count
-        If nItem > 0 Then
-            ReDim Preserve mt3DModels(nItem)
-        End If
-        mt3DModels(nItem) = New Models3DMultiple.Model3DInfo(szPartNos, szDesc, sz3DModel, Model3DRemotePathOfPart(sz3DModel))
-        mcol3DModels.Add(nItem, sz3DModel)
+        Models3DSingle.Model3DInfoAdd(mt3DModels, mcol3DModels, szPartNos, szDesc, sz3DModel, Model3DRemotePathOfPart(Trim(sz3DModel)))
     End Sub
 
     ''' <summary>
-    ''' The server folder of a parts-list model follows the part's type, as in the parts catalogue:
-    ''' mag.x and Mivanex parts have their own folders. Lens models, which the parts list does not
-    ''' hold, and standard parts give "", so the dialog's standard folder is used.
+    ''' The server folder of a parts-list model follows the part's type, as in the parts catalogue
+    ''' (PartsList.Parts3DModelFile). Lens models, which the parts list does not hold, give "", so
+    ''' the dialog's standard folder is used.
     ''' </summary>
     Private Function Model3DRemotePathOfPart(ByVal sz3DModel As String) As String
         Dim nPart As Short
+        Dim szModel As String = ""
+        Dim szRemotePath As String = ""
 
         For nPart = 0 To PartsList.PartsListNos()
             With PartsList.PartListGet(nPart)
                 If sz3DModel = Trim(.sz3DModelStep) Or sz3DModel = Trim(.sz3DModelPara) Then
-                    Select Case .nPartListTypeU
-                        Case PartsList.PartListTypes.enPLT_MAGX
-                            Return Models3DMultiple.Model3DFilePathRemoteMagX()
-                        Case PartsList.PartListTypes.enPLT_MIVANEX
-                            Return Models3DMultiple.Model3DFilePathRemoteMivanex()
-                    End Select
-                    Return ""
+                    PartsList.Parts3DModelFile(nPart, PartsList.PartListCols.enPLC_3DStep, .nPartListTypeU, szModel, szRemotePath)
+                    Return szRemotePath
                 End If
             End With
         Next nPart

@@ -1971,7 +1971,6 @@ Partial Module SystemMagXConfiguration
 
         Dim vSplit() As String
         Dim szRow(RES_COLS_MAGX.enCC4_SOLIDMODEL) As String
-        Dim nModel As Integer
 
         If Trim(szDesc) <> "" Then
 
@@ -2007,14 +2006,7 @@ Partial Module SystemMagXConfiguration
             End With
 
             'store each model once for the download of one or all files
-            If sz3DModel <> "" Then
-                If Not col3DModels.Contains(sz3DModel) Then
-                    col3DModels.Add(sz3DModel, sz3DModel)
-                    nModel = col3DModels.Count - 1
-                    ReDim Preserve t3DModels(nModel)
-                    t3DModels(nModel) = New Models3DMultiple.Model3DInfo(szRow(RES_COLS_MAGX.enCC1_PARTCODE), szRow(RES_COLS_MAGX.enCC0_COMPONENT), sz3DModel, "")
-                End If
-            End If
+            Models3DSingle.Model3DInfoAdd(t3DModels, col3DModels, szRow(RES_COLS_MAGX.enCC1_PARTCODE), szRow(RES_COLS_MAGX.enCC0_COMPONENT), sz3DModel, "")
 
             nRow = nRow + 1
 

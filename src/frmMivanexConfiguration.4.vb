@@ -811,7 +811,6 @@ Partial Public Class frmMivanexConfiguration
         Dim sWeight As Single
         Dim sLength As Single
         Dim tPartInfo As PartsList.PartListData
-        Dim nModel As Integer
 
         'cost
         sCost = RelCostMivanex.GetCostMivanex(szPartNos) * nQuantity
@@ -837,12 +836,7 @@ Partial Public Class frmMivanexConfiguration
         Else
             szTextForCell(RES_COLS_MIVANEX.RC9_SOLIDMODEL) = "Download"
             'store each model once for the download of one or all files
-            If Not mcol3DModels.Contains(sz3DModel) Then
-                mcol3DModels.Add(sz3DModel, sz3DModel)
-                nModel = mcol3DModels.Count - 1
-                ReDim Preserve mt3DModels(nModel)
-                mt3DModels(nModel) = New Models3DMultiple.Model3DInfo(szTextForCell(RES_COLS_MIVANEX.RC4_PARTCODE), szTextForCell(RES_COLS_MIVANEX.RC2_COMPONENT), sz3DModel, "")
-            End If
+            Models3DSingle.Model3DInfoAdd(mt3DModels, mcol3DModels, szTextForCell(RES_COLS_MIVANEX.RC4_PARTCODE), szTextForCell(RES_COLS_MIVANEX.RC2_COMPONENT), sz3DModel, "")
         End If
 
     End Sub

@@ -122,10 +122,11 @@ Public Class ResultsOptionsTests
 
     <Fact>
     Public Sub WiderEflRangeFindsAtLeastAsManySystems()
-        Dim nGood As Integer = Ui.Run(Function() Systems.TotalSystemsGood())
         SetIndex(frm.cmbResOptEFL, 3)
         Assert.Equal(CShort(3), Requirements.ReqsGetResOptEFL())
-        Assert.True(Ui.Run(Function() Systems.TotalSystemsGood()) >= nGood)
+        ' A lens more than 10% (the default range) from the theory EFL of row 0 is listed.
+        Dim asEFL As List(Of String) = ColumnTexts(frm.grdResNET, Systems.SysResCols.enSR_EFL - 1)
+        Assert.Contains(asEFL.Skip(Systems.EXTR_ROWS), Function(s) Val(s) > 0 AndAlso Math.Abs(Val(s) - Val(asEFL(0))) > 0.1 * Val(asEFL(0)))
     End Sub
 
     <Fact>

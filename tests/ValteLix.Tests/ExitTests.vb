@@ -70,7 +70,7 @@ Public Class ExitTests
     ''' Starts ValteLix.exe from the copy, waits for its main window, closes that window as its
     ''' close box does and waits for the program to end.
     ''' </summary>
-    Private Sub StartAndCloseTheWindow(ByVal szArgs As String)
+    Friend Sub StartAndCloseTheWindow(ByVal szArgs As String)
         Dim pDisplay As IntPtr = XOpenDisplay(IntPtr.Zero)
         Dim tOthers As List(Of IntPtr) = MainWindows(pDisplay)
         Dim tInfo As New ProcessStartInfo("mono", "ValteLix.exe " & szArgs) With {.WorkingDirectory = mszApp, .UseShellExecute = False}
@@ -102,7 +102,7 @@ Public Class ExitTests
         End Try
     End Sub
 
-    Private Function IniSection(ByVal szSection As String) As String()
+    Friend Function IniSection(ByVal szSection As String) As String()
         Dim szINI As String = Path.Combine(mszApp, "ValteLix.INI")
         Assert.True(File.Exists(szINI), "no ValteLix.INI beside the program")
         Return File.ReadAllLines(szINI).SkipWhile(Function(l) l.Trim() <> "[" & szSection & "]").Skip(1).TakeWhile(Function(l) Not l.StartsWith("[")).ToArray()

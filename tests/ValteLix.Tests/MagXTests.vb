@@ -284,17 +284,22 @@ Public Class MagXTests
         dlg = ConfigureByMenu()
         Choose(dlg, {1, 2, 0, 0, 0})
         Press(dlg.comClose)
-        ' Read back (recent-files menu) as at start-up with the file on the command line, before
-        ' any configurator was shown: the lists of allowed base units and fiber adapters are empty.
-        For Each szField As String In {"mcolGr1BaseUnits", "mcolGr2FiberAdapters"}
-            CType(GetType(SystemMagXConfiguration).GetField(szField, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Collection).Clear()
-        Next
+        ' Read back through the recent-files menu.
         Ui.Run(Sub() frm.tlbsplOpen.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = szFile).PerformClick())
 
         dlg = ConfigureByMenu()
         Dim nChoices As Integer() = Choices(dlg)
         Press(dlg.comClose)
         Assert.Equal({4, 0, 1, 2, 1}, nChoices)
+
+        ' Read back at start-up with the file on the command line, before any configurator was
+        ' shown: that start keeps the choices and saves them in its INI when it is closed.
+        Using tStart As New ExitTests()
+            tStart.StartAndCloseTheWindow("""" & szFile & """")
+            Dim szSaved As String() = tStart.IniSection(INICode.INI_SECT_MAGX_CONFIG)
+            Assert.Contains("magxBaseUnit=G192-083-000", szSaved)
+            Assert.Contains("magxLightChainFiberAdapter=G192-043-000", szSaved)
+        End Using
     End Sub
 
     ''' <summary>Which choices each base unit allows (Rule* functions), one row per branch.</summary>

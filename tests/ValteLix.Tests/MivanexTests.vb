@@ -471,17 +471,8 @@ Public Class MivanexTests
     Public Sub ExcelExportWritesThePartsGrid()
         Dim dlg As frmMivanexConfiguration = OpenConfiguratorOnMivanex()
         Dim tRows As List(Of String()) = PartsRows(dlg)
-        Dim dtStart As Date = Now.AddSeconds(-1)
-        Dim szLogPrev As String = Environment.GetEnvironmentVariable("XDG_OPEN_LOG")
-        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", IO.Path.Combine(IO.Path.GetTempPath(), "mivanextests-xdg.log"))
-        Try
-            Ui.Run(Sub() dlg.tlbbuExcel.PerformClick())
-        Finally
-            Environment.SetEnvironmentVariable("XDG_OPEN_LOG", szLogPrev)
-        End Try
-        Dim tFile As IO.FileInfo = New IO.DirectoryInfo(IO.Path.GetTempPath()).GetFiles("Book*_Sheet1_*.txt").Where(Function(f) f.LastWriteTime >= dtStart).OrderBy(Function(f) f.LastWriteTime).LastOrDefault()
-        Assert.NotNull(tFile)
-        Dim szLines As String() = IO.File.ReadAllLines(tFile.FullName)
+        ' The sheet is saved as text and handed to the desktop (the xdg-open stand-in's log).
+        Dim szLines As String() = IO.File.ReadAllLines(LoadPdf(dlg.tlbbuExcel, XdgOpenLog()).Split(ControlChars.Tab).Last())
         Dim szHeader As String() = szLines(0).Split(ControlChars.Tab)
         Assert.Equal({"Section", "Module", "Component", "Part number", "", "Cost [$]", "Weight", "In system length"}, szHeader.Take(8).ToArray())
         Dim tAdapterLine As String() = szLines.First(Function(l) l.Contains("35-08-70-000")).Split(ControlChars.Tab)

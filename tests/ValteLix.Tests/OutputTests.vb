@@ -89,6 +89,14 @@ Public Class OutputTests
                 End Sub)
     End Sub
 
+    ''' <summary>The pixels of a control as it draws itself, row by row.</summary>
+    Private Shared Function Drawn(ByVal ctl As Control) As Integer()
+        Using bmp As New Bitmap(ctl.Width, ctl.Height)
+            ctl.DrawToBitmap(bmp, New Rectangle(Point.Empty, ctl.Size))
+            Return Enumerable.Range(0, bmp.Width * bmp.Height).Select(Function(i) bmp.GetPixel(i Mod bmp.Width, i \ bmp.Width).ToArgb()).ToArray()
+        End Using
+    End Function
+
     ''' <summary>
     ''' Prints through a Print button and the Print dialog's OK to the default printer (the "PDF" printer
     ''' of stubs/pdf-printer.sh) and returns the text (pdftotext) of each page of the PDF it writes to ~/PDF.
@@ -386,11 +394,19 @@ Public Class OutputTests
         PostDropDownClick(frm.tlbdropbuHelp, "About ValteLix")
         Dim dlg As frmAbout = CType(Ui.WaitForForm(Function(f) TypeOf f Is frmAbout), frmAbout)
         Dim asTexts As String() = Ui.Run(Function() New String() {dlg.lblText1.Text, dlg.lblText2.Text, dlg.lblVersion.Text})
-        Dim bMnemonic As Boolean = Ui.Run(Function() dlg.lblText1.UseMnemonic)
+        ' The address label shows its "&" (as in "GmbH & Co. KG"), not as an underlined mnemonic:
+        ' it is drawn as a label on the same spot whose every "&" is doubled, which shows one "&".
+        Dim bAmpersandShown As Boolean = Ui.Run(Function()
+                                                    Dim lbl As New Label With {.Text = dlg.lblText1.Text.Replace("&", "&&"), .Bounds = dlg.lblText1.Bounds, .Font = dlg.lblText1.Font,
+                                                                               .Padding = dlg.lblText1.Padding, .ForeColor = dlg.lblText1.ForeColor, .BackColor = dlg.lblText1.BackColor}
+                                                    dlg.Controls.Add(lbl)
+                                                    Dim bSame As Boolean = Drawn(lbl).SequenceEqual(Drawn(dlg.lblText1))
+                                                    dlg.Controls.Remove(lbl)
+                                                    Return bSame
+                                                End Function)
         Ui.Run(Sub() dlg.OK_Button.PerformClick())
         Assert.StartsWith("Ralvefen Photonics GmbH & Co. KG" & vbCrLf, asTexts(0))
-        ' The address label shows its "&" (as in "GmbH & Co. KG"), not as an underlined mnemonic.
-        Assert.False(bMnemonic)
+        Assert.True(bAmpersandShown)
         Assert.Contains("Sample Street 1" & vbCrLf & "00000 Sampletown", asTexts(0))
         Assert.Contains("Tel:  +49 (0)00/000 000-0" & vbCrLf & "Email:  inspection@lensvendor.example" & vbCrLf & "Web:  www.lensvendor.example/machine-vision", asTexts(1))
         Assert.Contains("Copyright © ", asTexts(1))

@@ -484,11 +484,9 @@ Public Class BasicSetupTests
     <Fact>
     Public Sub OpeningShowsNoDebugMessages()
         ' Every shipped standard lens EFL must fall in an EFL marker range of
-        ' GetLensesSTD_MakeMarkers, or opening the dialog shows "NO Marker" message boxes and the lens
-        ' gets no marker on the plot.
-        ' As on the first opening in a session: the standard lens list is built again.
-        Ui.Run(Sub() GetType(frmMain).Assembly.GetType("ValteLix.SystemStandardBasic").GetField("mnLensesSTD", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, 0))
-        StandardSetupDriver.mszMessages.Clear()
+        ' GetLensesSTD_MakeMarkers, or the first opening in a session shows "NO Marker" message
+        ' boxes and the lens gets no marker on the plot. Every opening goes through
+        ' StandardSetupDriver.Open, which keeps the message boxes of all of them.
         Dim dlg = OpenBasic()
         Press(dlg.comCancel, mtDone)
         Assert.Empty(StandardSetupDriver.mszMessages)

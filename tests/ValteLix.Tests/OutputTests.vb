@@ -1,4 +1,5 @@
 Imports System.Windows.Forms
+Imports System.Drawing
 Imports System.Diagnostics
 Imports System.Net
 Imports System.Net.Sockets

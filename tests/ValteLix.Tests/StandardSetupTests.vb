@@ -604,6 +604,20 @@ Public Class BasicSetupTests
         Assert.True(bUndo)
     End Sub
 
+    ''' <summary>
+    ''' Left-clicks the plot at that point, reads the lens dialog it opens (its grid, and what the
+    ''' program threw meanwhile) and closes it with Cancel.
+    ''' </summary>
+    Private Sub LensDialogAt(ByVal dlg As frmBasicSetup, ByVal pt As Point, ByRef szGrid As String, ByRef szErrors As String)
+        Dim nErrorsBefore As Integer = Ui.Run(Function() Ui.mtErrors.Count)
+        Dim tLenses As IAsyncResult = Ui.Post(Sub() MouseUp(dlg.picSysRes, pt))
+        Dim dlgLenses = CType(Ui.WaitForForm(Function(f) TypeOf f Is frmBasicSetupLenses), frmBasicSetupLenses)
+        szGrid = GridTexts(dlgLenses.grdLensData)
+        szErrors = Ui.Run(Function() String.Join(vbLf, Ui.mtErrors.Skip(nErrorsBefore)))
+        Ui.Run(Sub() dlgLenses.comCancel.PerformClick())
+        Assert.True(tLenses.AsyncWaitHandle.WaitOne(30000))
+    End Sub
+
     ''' <summary>Names of the standard lenses (as listed in the dialog) whose EFL a lens marker
     ''' with that caption covers.</summary>
     Private Function LensesAtMarker(ByVal tMarker As Object) As String()
@@ -670,13 +684,8 @@ Public Class BasicSetupTests
         Dim bListShown As Boolean = Ui.Run(Function() dlg.lstLenses.Visible)
         Dim szCaption As String = Ui.Run(Function() SystemStandardBasic.BLS_HitChkLensCaption)
         ' Left click: the lens dialog.
-        Dim nErrorsBefore As Integer = Ui.Run(Function() Ui.mtErrors.Count)
-        Dim tLenses As IAsyncResult = Ui.Post(Sub() MouseUp(dlg.picSysRes, Centre(rHandle)))
-        Dim dlgLenses = CType(Ui.WaitForForm(Function(f) TypeOf f Is frmBasicSetupLenses), frmBasicSetupLenses)
-        Dim szGrid As String = GridTexts(dlgLenses.grdLensData)
-        Dim szErrors As String = Ui.Run(Function() String.Join(vbLf, Ui.mtErrors.Skip(nErrorsBefore)))
-        Ui.Run(Sub() dlgLenses.comCancel.PerformClick())
-        Assert.True(tLenses.AsyncWaitHandle.WaitOne(30000))
+        Dim szGrid As String = "", szErrors As String = ""
+        LensDialogAt(dlg, Centre(rHandle), szGrid, szErrors)
         Press(dlg.comCancel, mtDone)
         Assert.True(szErrors = "", szErrors)
         Assert.True(aNames.Length > 0)
@@ -723,13 +732,8 @@ Public Class BasicSetupTests
         Dim dlg = OpenBasic(bLenses:=True)
         ' 100mm object on a 20mm sensor at 500mm: EFL 83.3mm, so the two 80mm Rodagons.
         Dim rBlock As Rectangle = Ui.Run(Function() CType(Field("SystemStandardBasic", "mrectSuitableLenses"), Rectangle))
-        Dim nErrorsBefore As Integer = Ui.Run(Function() Ui.mtErrors.Count)
-        Dim tLenses As IAsyncResult = Ui.Post(Sub() MouseUp(dlg.picSysRes, Centre(rBlock)))
-        Dim dlgLenses = CType(Ui.WaitForForm(Function(f) TypeOf f Is frmBasicSetupLenses), frmBasicSetupLenses)
-        Dim szGrid As String = GridTexts(dlgLenses.grdLensData)
-        Dim szErrors As String = Ui.Run(Function() String.Join(vbLf, Ui.mtErrors.Skip(nErrorsBefore)))
-        Ui.Run(Sub() dlgLenses.comCancel.PerformClick())
-        Assert.True(tLenses.AsyncWaitHandle.WaitOne(30000))
+        Dim szGrid As String = "", szErrors As String = ""
+        LensDialogAt(dlg, Centre(rBlock), szGrid, szErrors)
         Press(dlg.comCancel, mtDone)
         Assert.True(szErrors = "", szErrors)
         Assert.Contains("Rodagon-WA 80", szGrid)

@@ -187,6 +187,12 @@ Module PrintData
         Dim penBorder As Pen
 
         objGraphics = e.Graphics
+        ' Mono's printer surface places text and sizes fonts unscaled in Display units; points at 0.72 match Windows.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            objGraphics.PageUnit = GraphicsUnit.Point
+            objGraphics.ResetTransform()
+            objGraphics.ScaleTransform(0.72F, 0.72F)
+        End If
         rectMargin = e.MarginBounds
 
         szFont = "Arial"

@@ -583,7 +583,7 @@ Partial Module SystemMivanexConfiguration
     ''' Draws the two toggle buttons of the configuration drawing, component drawings and info box,
     ''' in the bottom margin under the frame (the frame sits 5 px outside tRectSubWin), and keeps
     ''' their rectangles for DiagHitCheckButton. A button that is on shows a tick and uppercase text.
-    ''' Called after the system is drawn (MX_DrawSystem resets the transform), so the buttons lie over
+    ''' Called after the system is drawn (MX_DrawSystem restores the transform), so the buttons lie over
     ''' the component drawings and the rectangles are in picture pixels.
     ''' </summary>
     Private Sub MX_DrawButtons(ByVal objGraphicsPartsDrg As Graphics, ByVal objFont As Font, ByVal objPen As Pen, ByVal objBrush As Brush, ByVal tRectPict As Rectangle, ByVal tRectSubWin As Rectangle)

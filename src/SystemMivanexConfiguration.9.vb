@@ -78,6 +78,7 @@ Partial Module SystemMivanexConfiguration
         ' This mode affects images drawn later on this Graphics, so it must be set before the
         ' model is drawn.
         objGraphicsPartsDrg.InterpolationMode = InterpolationMode.HighQualityBicubic
+        Dim tTransformPrev As Matrix = objGraphicsPartsDrg.Transform
 
         ' Order matters: the model is set up unscaled, then scaled to the sub-window, and only
         ' then drawn.
@@ -88,9 +89,9 @@ Partial Module SystemMivanexConfiguration
         MX_Model4SysText(objGraphicsPartsDrg, objBrush, objFont, objFontSmall, objPen, tRectSubWin)
 
         MX_Model4Draw(objGraphicsPartsDrg, objBrush, objFont, objFontSmall, objPen, tRectSubWin)
-        ' Restore the identity transform so later drawing on the same Graphics is not affected by
-        ' the scaling.
-        objGraphicsPartsDrg.ResetTransform()
+        ' Restore the caller's transform (the printed page's scale under Mono) so later drawing on
+        ' the same Graphics is not affected by the text shifts.
+        objGraphicsPartsDrg.Transform = tTransformPrev
 
     End Sub
     Private Sub MX_Model3DrawBorder(objGraphicsPartsDrg As Graphics, objPen As Pen, tRectSubWin As Rectangle, bDrawBorder As Boolean)

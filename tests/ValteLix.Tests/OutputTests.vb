@@ -187,7 +187,9 @@ Public Class OutputTests
         Assert.Contains("Free Working Distance - F.W.D", asPages(0))
         Assert.Contains(Ui.Run(Function() frm.txtSpecCongVal.Text), asPages(0))
         Assert.Contains(TheProgram.RowTexts(frm.grdCostsNET, 0)(RelCost.CostCols.enCC0_COMPONENT), asPages(0))
+        Assert.Contains(TheProgram.RowTexts(frm.grdCostsNET, 0)(RelCost.CostCols.enCC1_PARTCODE), asPages(0))
         Assert.Contains("Check the caps on line 4", asPages(0))
+        Assert.Contains("Find out more at www.lensvendor.example/machine-vision", asPages(0))
     End Sub
 
     <Fact>
@@ -217,7 +219,7 @@ Public Class OutputTests
         End Try
         Assert.Equal(3, asPages.Length)
         Assert.Contains(szTubePartNo, asPages(0))
-        Assert.Contains("FOV - ", asPages(0))
+        Assert.Contains("Field of view information", asPages(0))
     End Sub
 
     <Fact>

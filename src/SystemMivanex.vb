@@ -952,10 +952,14 @@ Module SystemMivanex
                 End With
             Next
         End With
-        ' Mono applies neither AutoSizeRowsMode nor the header auto-size after the values are set.
+        ' Mono applies neither AutoSizeRowsMode nor the header auto-size here, and paints 4 px short of them.
         grdLensCombo.AutoResizeColumnHeadersHeight()
         grdLensCombo.AutoResizeRowHeadersWidth(DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders)
         grdLensCombo.AutoResizeRows()
+        grdLensCombo.ColumnHeadersHeight += 4
+        For Each tRow As DataGridViewRow In grdLensCombo.Rows
+            tRow.Height += 4
+        Next
     End Sub
 
     ''' <summary>

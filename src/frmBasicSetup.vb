@@ -185,6 +185,7 @@ Public Class frmBasicSetup
         Me.SMSLSSet(1)
         Me.SyncCtrlsCombo()
         Me.SMSLSSet(0)
+        Me.SyncCtrlsTextResVals()
         Me.DisplayRes()
     End Sub
 

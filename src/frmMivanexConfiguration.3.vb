@@ -108,11 +108,13 @@ Partial Public Class frmMivanexConfiguration
 
     Private Sub ChangeByUndo()
         ' Undo takes no backup of its own. The restored state may differ on either branch, so both
-        ' branches' camera tube items are found again before the full refresh.
+        ' branches' camera tube items and zoom module lists are found again before the full refresh.
         Call SystemMivanexConfigBackup.SysUndoOne()
 
         Call SystemMivanexConfiguration.FindCurrSysItemsCTBr1()
         Call SystemMivanexConfiguration.FindCurrSysItemsCTBr2()
+        Call SystemMivanexConfiguration.Lvl3ZMSetupTypesCol(0, True)
+        Call SystemMivanexConfiguration.Lvl3ZMSetupTypesCol(1, True)
         Call UpdateAfterChgMajor(False)
     End Sub
 
@@ -124,6 +126,8 @@ Partial Public Class frmMivanexConfiguration
 
         Call SystemMivanexConfiguration.FindCurrSysItemsCTBr1()
         Call SystemMivanexConfiguration.FindCurrSysItemsCTBr2()
+        Call SystemMivanexConfiguration.Lvl3ZMSetupTypesCol(0, True)
+        Call SystemMivanexConfiguration.Lvl3ZMSetupTypesCol(1, True)
         Call UpdateAfterChgMajor(False)
     End Sub
 

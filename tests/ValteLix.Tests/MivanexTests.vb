@@ -324,6 +324,22 @@ Public Class MivanexTests
         CloseDialog(Sub() dlg.tlbbuClose.PerformClick())
     End Sub
 
+    ''' <summary>Undo and Redo of a zoom type change offer the restored type's zoom modules, its module selected (issue 22).</summary>
+    <Fact>
+    Public Sub UndoAndRedoOfAZoomTypeChangeOfferThatTypesZoomModules()
+        Dim dlg As frmMivanexConfiguration = OpenConfiguratorOnMivanex()
+        Ui.Run(Sub() dlg.lstConfigTypeZM_Br1.SelectedIndex = 1)
+        Ui.Run(Sub() dlg.tlbbuUndo.PerformClick())
+        Assert.Equal(1, Ui.Run(Function() dlg.lstLvl3ZM_TypesBr1.Items.Count))
+        Assert.Equal(0, Ui.Run(Function() dlg.lstLvl3ZM_TypesBr1.SelectedIndex))
+        Assert.Contains(PartsRows(dlg), Function(r) r(4) = "35-07-20-000")
+        Ui.Run(Sub() dlg.tlbbuRedo.PerformClick())
+        Assert.Equal(3, Ui.Run(Function() dlg.lstLvl3ZM_TypesBr1.Items.Count))
+        Assert.NotEqual(-1, Ui.Run(Function() dlg.lstLvl3ZM_TypesBr1.SelectedIndex))
+        Assert.DoesNotContain(PartsRows(dlg), Function(r) r(4) = "35-07-20-000")
+        CloseDialog(Sub() dlg.tlbbuClose.PerformClick())
+    End Sub
+
     ''' <summary>"New" after a 7:1 zoom gives the fixed magnification with its aperture set (issue 16).</summary>
     <Fact>
     Public Sub NewAfterAZoomGivesTheApertureSet()

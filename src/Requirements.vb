@@ -377,14 +377,12 @@ Module Requirements
 			If mtReqs.sSpecCircOfConf <= 0.0# Then
 				mtReqs.sSpecCircOfConf = ValteLixConsts.CofCPresetValue(ValteLixConsts.CofCValueDefItem())
 			End If
-			ReqsGetSpecCircOfConf = mtReqs.sSpecCircOfConf
-		Else
-			' With camera data, the camera's pixel width is used as the circle of confusion.
-			ReqsGetSpecCircOfConf = mtReqs.DCamera.PixelWidth
 		End If
+		ReqsGetSpecCircOfConf = ReqsGetSpecCircOfConf(mtReqs)
 	End Function
 	Public Function ReqsGetSpecCircOfConf(ByVal tReqs As Reqs) As Single
-		' The rule above for the requirements given; a zero value is returned as it is.
+		' With camera data, the camera's pixel width is used as the circle of confusion; a zero
+		' value is returned as it is.
 		If Not (tReqs.bCD_UsingSpecificCameraData And tReqs.bCD_ActivatedCameraData) Then
 			ReqsGetSpecCircOfConf = tReqs.sSpecCircOfConf
 		Else

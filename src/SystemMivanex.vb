@@ -952,15 +952,32 @@ Module SystemMivanex
                 End With
             Next
         End With
-        ' Mono applies neither AutoSizeRowsMode nor the header auto-size here, and paints 4 px short of them.
+        ' Mono applies neither AutoSizeRowsMode nor the header auto-size here, counts no lines that wrap
+        ' in their column, and paints 4 px short of them.
+        Dim nHeight As Integer
         grdLensCombo.AutoResizeColumnHeadersHeight()
         grdLensCombo.AutoResizeRowHeadersWidth(DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders)
         grdLensCombo.AutoResizeRows()
-        grdLensCombo.ColumnHeadersHeight += 4
+        nHeight = grdLensCombo.ColumnHeadersHeight
+        For Each tCol As DataGridViewColumn In grdLensCombo.Columns
+            nHeight = Math.Max(nHeight, GridCellWrappedHeight(tCol.HeaderCell))
+        Next
+        grdLensCombo.ColumnHeadersHeight = nHeight + 4
         For Each tRow As DataGridViewRow In grdLensCombo.Rows
-            tRow.Height += 4
+            nHeight = tRow.Height
+            For Each tCell As DataGridViewCell In tRow.Cells
+                nHeight = Math.Max(nHeight, GridCellWrappedHeight(tCell))
+            Next
+            tRow.Height = nHeight + 4
         Next
     End Sub
+
+    ''' <summary>Height of a grid cell's text wrapped at its column's width, padding included.</summary>
+    Private Function GridCellWrappedHeight(tCell As DataGridViewCell) As Integer
+        Dim tStyle As DataGridViewCellStyle = tCell.InheritedStyle
+        Dim tSize As New System.Drawing.Size(tCell.OwningColumn.Width - tStyle.Padding.Horizontal, 0)
+        Return TextRenderer.MeasureText(CStr(tCell.Value), tStyle.Font, tSize, TextFormatFlags.WordBreak).Height + tStyle.Padding.Vertical
+    End Function
 
     ''' <summary>
     ''' Cell colour for the combo grid. White when the FOV row is hidden; otherwise the vignetting

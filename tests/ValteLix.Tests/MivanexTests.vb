@@ -252,6 +252,41 @@ Public Class MivanexTests
         CloseDialog(Sub() dlg.comCancel.PerformClick())
     End Sub
 
+    ''' <summary>
+    ''' Under Zoom 12.5:1 with every option ticked, lines wrap in their 100 px columns (the 0.5x
+    ''' lens's DOF, "Coax not recommended"): each row and the column headers are tall enough for them.
+    ''' </summary>
+    <Fact>
+    Public Sub AdvancedChartRowsFitTheirWrappedLines()
+        Dim dlg As frmMivanexSetup = OpenDialog(Of frmMivanexSetup)(MivanexMenu(0))
+        Dim tExtra As CheckBox() = {dlg.chkDispA05, dlg.chkDispB01, dlg.chkDispB05}
+        Ui.Run(Sub()
+                   dlg.lstGridDisplayZoomType.SelectedIndex = 2
+                   For Each tBox As CheckBox In tExtra
+                       tBox.Checked = True
+                   Next
+                   dlg.chkBoxShowChart.Checked = True
+               End Sub)
+        Dim fnWrapped As Func(Of DataGridViewCell, Integer) =
+            Function(c) TextRenderer.MeasureText(CStr(c.Value), c.InheritedStyle.Font, New Size(c.OwningColumn.Width - c.InheritedStyle.Padding.Horizontal, 0), TextFormatFlags.WordBreak).Height
+        Ui.Run(Sub()
+                   For Each tCol As DataGridViewColumn In dlg.grdLensCombo.Columns
+                       Assert.True(dlg.grdLensCombo.ColumnHeadersHeight >= fnWrapped(tCol.HeaderCell), tCol.HeaderText)
+                   Next
+                   For Each tRow As DataGridViewRow In dlg.grdLensCombo.Rows
+                       For Each tCell As DataGridViewCell In tRow.Cells
+                           Assert.True(tRow.Height >= fnWrapped(tCell), CStr(tCell.Value))
+                       Next
+                   Next
+                   dlg.chkBoxShowChart.Checked = False
+                   For Each tBox As CheckBox In tExtra
+                       tBox.Checked = False
+                   Next
+                   dlg.lstGridDisplayZoomType.SelectedIndex = 0
+               End Sub)
+        CloseDialog(Sub() dlg.comCancel.PerformClick())
+    End Sub
+
 #End Region
 
 #Region "J22 Mivanex configurator"

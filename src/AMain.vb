@@ -77,6 +77,7 @@ Module AMain
                     FileClose(nFileNum)
                 End If
             Catch
+                If nFileNum <> 0 Then FileClose(nFileNum)
                 ' Any failure while reading the project re-reads the INI file, so the requirements
                 ' go back to their saved values and startup carries on.
                 INICode.INIReqsRead()

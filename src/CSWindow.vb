@@ -49,9 +49,9 @@ Friend Class CSWindow
             ' Any error while reading the parent area jumps to Skip, which centres on the primary
             ' screen and ignores vBot.
             On Error GoTo Skip
-            rc = frm.FindForm.ClientRectangle
+            rc = frm.MdiParent.ClientRectangle
             lRV = VB6.PixelsToTwipsY((rc.Height))
-            rc = frm.FindForm.ClientRectangle
+            rc = frm.MdiParent.ClientRectangle
             lRH = VB6.PixelsToTwipsX((rc.Width))
         Else
             rc = System.Windows.Forms.Screen.PrimaryScreen.Bounds

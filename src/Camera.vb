@@ -225,6 +225,7 @@ Friend Class Camera
                     PartNos = szFields(8)
                     ' With only 9 fields, DataSheet keeps whatever value it already had.
                     If nFieldsMax = 9 Then DataSheet = szFields(9)
+                    DateOfInfo = dtDate
                     ReadData = True
                 Else
                     ReadData = False

@@ -55,16 +55,16 @@ Module CameraData
                         szOPMsg = "Unable to copy camera CSV file[s] to selected folder"
                         'copy files as new owners
                         CopyCameraFileCSVs(szCSVPathOld, szCSVPathNew)
-                        'data sheet subfolder - to a an updated new name
-                        szDSPathNew = BkupFolderName(szCSVPathNew)
+                        'data sheet subfolder - current ones kept in an updated new name
+                        Dim szDSPathBkup As String = BkupFolderName(szCSVPathNew)
                         'copy existing to new
                         szOPMsg = "Unable to copy camera datasheet file[s] to selected sub folder"
                         szOPDescription = szOPMsg & ": " & vbCrLf
                         szOPDescription = szOPDescription & "Current path: " & szDSPathOld & vbCrLf
                         szOPDescription = szOPDescription & "Desired path: " & szDSPathNew & vbCrLf & vbCrLf
-                        ' This throws when the old path has no datasheet subfolder. The CSVs
-                        ' copied above stay in place, and the path below is not changed or saved.
-                        .CopyDirectory(szDSPathOld, szDSPathNew)
+                        If Not szDSPathBkup.Equals(szDSPathNew) Then .CopyDirectory(szDSPathNew, szDSPathBkup, True)
+                        ' Datasheets are copied only when the old path has a datasheet subfolder.
+                        If .DirectoryExists(szDSPathOld) Then .CopyDirectory(szDSPathOld, szDSPathNew, True)
                         'finally, update path
                         CameraFilePathCSVsSet(szCSVPathNew)
                         'save the new-ish path to the registry
@@ -184,7 +184,7 @@ Module CameraData
         Dim szPDFPath As String
         Dim szPDFpart As String
         Dim szWholePath As String
-        If nPart <= TotalCameras() And nPart >= 0 Then
+        If nPart <= TotalCameras() And nPart >= 1 Then
             Dim oCam As Camera
             oCam = GetCamera(nPart)
             szPDFPath = CameraFilesPathDataSheets()
@@ -205,7 +205,7 @@ Module CameraData
     End Function
     Public Sub CameraPDFLoad(ByVal nPart As Integer)
         Dim app As New CSApplication
-        If nPart <= TotalCameras() And nPart >= 0 Then
+        If nPart <= TotalCameras() And nPart >= 1 Then
             Dim oCam As Camera
             oCam = GetCamera(nPart)
             Dim szPDFPath As String = CameraFilesPathDataSheets()
@@ -216,7 +216,7 @@ Module CameraData
                                 1)
                 ' ShellExecute returns 32 or less on failure. Show flag 1 opens the file normally
                 ' in its associated program.
-                If lRet < 32 Then _
+                If lRet <= 32 Then _
                     MsgBox("unable to load " & oCam.DataSheet & _
                            " from " & szPDFPath, vbInformation)
 
@@ -281,6 +281,7 @@ Module CameraData
         If Dir(szAppPath, FileAttribute.Normal) <> "" Then
             'open camera file and read the first items (for this, in file, all same)
             FileOpen(nFreeFile, szAppPath, OpenMode.Input)
+            Try
             ' The header is a title and a file date, read as delimited fields. LineInput then
             ' drops the rest of that line before the camera records start.
             Input(nFreeFile, szAppTitle)
@@ -294,10 +295,10 @@ Module CameraData
                 ' and reading goes on.
                 If oCam.ReadData(dPCVersion, nFreeFile) Then
                     'ok
-                    mnCamerasForCA(oCam.CameraAdaptor) = mnCamerasForCA(oCam.CameraAdaptor) + 1
                     ' Keys stay unique: a camera key already loaded, from this or an earlier file,
                     ' is skipped, and the first one read is kept.
                     If Not mColCameras.Contains(oCam.CameraKey) Then
+                        mnCamerasForCA(oCam.CameraAdaptor) = mnCamerasForCA(oCam.CameraAdaptor) + 1
                         bDataSheets = bDataSheets Or oCam.HasDataSheet
                         mColCameras.Add(oCam, oCam.CameraKey)
                         'single maker?
@@ -315,10 +316,12 @@ Module CameraData
                 Else
                 End If
             Loop
+            Finally
             'no errors/fails
             Dim lFileNos(0) As Integer
             lFileNos(0) = nFreeFile
             FileClose(lFileNos)
+            End Try
         End If
     End Sub
     Public Function CameraForPartNos(ByVal szCD_PartNos As String, _

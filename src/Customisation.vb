@@ -265,7 +265,7 @@ Module Customisation
 
     Public Function CustCanShowLensesWithNoEquivPartNos(ByVal tLens As Lenses.LensData) As Boolean
         Dim nLensType As ValteLixConsts.CyneTiaLensType = tLens.n_LensFamily
-        Dim szRalvefenPartNos As String = tLens.szPartNos
+        Dim szRalvefenPartNos As String = Trim(tLens.szPartNos)
 
         If Not IsCustomised() Then
             Return True
@@ -547,7 +547,8 @@ Module Customisation
                     nLensType = ValteLixConsts.CyneTiaLensType.enLT_Mivanex Then
                 ' Do nothing leave as is
             Else
-                If Not mdictCustPartNos.ContainsKey(szPartNosRalvefen) Then
+                If Not mdictCustPartNos.ContainsKey(szPartNosRalvefen) AndAlso _
+                        Not mdictLenNosNoCustEquiv.ContainsKey(szPartNosRalvefen) Then
                     mdictLenNosNoCustEquiv.Add(szPartNosRalvefen, CStr(nLens))
                     nLens = nLens + 1
                 End If

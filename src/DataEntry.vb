@@ -5,9 +5,9 @@ Module DataEntry
 
     Private Const WM_USER As Integer = &H400
     ''' <summary>
-    ''' 1024 + 23 = 1047; the value is converted to Integer when it is passed to SendMessage.
+    ''' Edit control undo message (&HC7); the value is converted to Integer when it is passed to SendMessage.
     ''' </summary>
-    Private Const EM_UNDO As Decimal = WM_USER + 23
+    Private Const EM_UNDO As Decimal = &HC7
 
     Public Sub TextSelectAll(ByRef txtBox As System.Windows.Forms.TextBox)
         With txtBox

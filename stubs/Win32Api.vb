@@ -137,7 +137,7 @@ Public Module Win32Api
 
     Private Const HWND_TOPMOST As Integer = -1
     Private Const HWND_NOTOPMOST As Integer = -2
-    Private Const EM_UNDO As Integer = &H400 + 23
+    Private Const EM_UNDO As Integer = &HC7
 
     ''' <summary>Z-order (topmost or not) of the form with that handle; the program never moves or sizes it.</summary>
     Public Function SetWindowPos(ByVal hwnd As Integer, ByVal hWndInsertAfter As Integer, ByVal X As Integer, ByVal Y As Integer, ByVal Cx As Integer, ByVal Cy As Integer, ByVal wFlags As Integer) As Integer

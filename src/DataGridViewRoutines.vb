@@ -157,7 +157,7 @@ Module DataGridViewRoutines
             .Alignment = nAlignment
             .Format = szFormat
             .HeaderText = szHeader
-            .Width = nWidth
+            .Width = If(bVisible, nWidth, 0)
         End With
 
         Return column

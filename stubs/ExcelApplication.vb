@@ -40,6 +40,17 @@ Public Class ExcelApplication
         End Set
     End Property
 
+    ''' <summary>Taken and dropped: the stand-in shows no prompts.</summary>
+    Public WriteOnly Property DisplayAlerts() As Boolean
+        Set(ByVal bValue As Boolean)
+        End Set
+    End Property
+
+    ''' <summary>Closes the workbooks unsaved, as Excel does once its alerts are off.</summary>
+    Public Sub Quit()
+        mWorkbooks.Items.Clear()
+    End Sub
+
 End Class
 
 Public Class ExcelWorkbooks

@@ -396,6 +396,7 @@ Public Module INICode
         Dim szLine As String = ""
         Dim szNote As String = ""
         Dim szLocNotes As String = ""
+        Dim gReq As Requirements.Reqs
         MyFile = FreeFile()
 
         szLocNotes = INIFilePath() & MVNOTES_FILE
@@ -410,6 +411,10 @@ Public Module INICode
             ReDim aryFiles(0)
             aryFiles(0) = MyFile
             FileClose(aryFiles)
+            ' The text read is handed to the requirements as the project notes.
+            gReq = Requirements.ReqsGet
+            gReq.szNotes = szLine
+            Call Requirements.ReqsSet(gReq)
         End If
     End Sub
     ''' <summary>

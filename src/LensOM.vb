@@ -150,7 +150,7 @@ Friend Module LensOM
         End If
         ' Falls back only when neither Hd nor HHd is custom; a lens with only a custom length
         ' still takes the computed path below.
-        If Not tLens.tSpecial.bOMVarTypeUsed(OMVarTypes.enOMVT_HHd) And Not tLens.tSpecial.bOMVarTypeUsed(OMVarTypes.enOMVT_HdFlange) Then
+        If Not tLens.tSpecial.bOMVarTypeUsed(OMVarTypes.enOMVT_HHd) And Not tLens.tSpecial.bOMVarTypeUsed(OMVarTypes.enOMVT_HdFlange) And Not tLens.tSpecial.bOMVarTypeUsed(OMVarTypes.enOMVT_LEN) Then
             Return getOMLensHFrontDef(tLens)
         End If
         ' Each getter falls back to its own default, so custom and catalogue values can be mixed
@@ -285,6 +285,7 @@ Friend Module LensOM
         End If
         ' A missing file has already returned above, leaving every lens at its catalogue values.
         FileOpen(nFF, szName, OpenMode.Input)
+        Try
         'load in the lines of data
         Do While Not EOF(nFF)
             szLineIn = LineInput(nFF)
@@ -303,7 +304,9 @@ Friend Module LensOM
                 End If
             End If
         Loop
+        Finally
         FileClose(nFF)
+        End Try
 
     End Sub
 

@@ -837,6 +837,7 @@ set_fail:
         '-------------------------------------------------------------
         '   for each lens in list
         FileOpen(nFilenumber, szAppPathFull, OpenMode.Input)
+        Try
         ' The first line is a header and is discarded.
         szHeader = LineInput(nFilenumber)
 
@@ -920,9 +921,11 @@ set_fail:
             LensDataReadOneCleanUp(tLensData)
 
         Loop
+        Finally
         ReDim tmpInt(0)
         tmpInt(0) = nFilenumber
         FileClose(tmpInt)
+        End Try
 
         '------------------------------------------------------------------------
         '   read special lens data
@@ -1002,6 +1005,7 @@ set_fail:
         '-------------------------------------------------------------
         '   for each lens in list
         FileOpen(nFilenumber, szAppPathFull, OpenMode.Input)
+        Try
         szHeader = LineInput(nFilenumber)
 
         Do While Not EOF(nFilenumber)
@@ -1046,9 +1050,11 @@ set_fail:
             LensDataReadOneCleanUp(tLensData)
 
         Loop
+        Finally
         ReDim tmpInt(0)
         tmpInt(0) = nFilenumber
         FileClose(tmpInt)
+        End Try
 
 
     End Sub
@@ -1075,6 +1081,7 @@ set_fail:
         '-------------------------------------------------------------
         '   for each lens in list
         FileOpen(nFilenumber, szAppPathFull, OpenMode.Input)
+        Try
         szHeader = LineInput(nFilenumber)
 
         Do While Not EOF(nFilenumber)
@@ -1139,9 +1146,11 @@ set_fail:
             Next
             LensDataReadOneCleanUp(tLensData)
         Loop
+        Finally
         ReDim tmpInt(0)
         tmpInt(0) = nFilenumber
         FileClose(tmpInt)
+        End Try
 
     End Sub
 
@@ -1225,9 +1234,12 @@ set_fail:
     Public Function GetNoOfPagesPDF(ByVal FileName As String) As Integer
         Dim Ret As Integer = 0
         ' The whole file is read into memory as text.
-        Dim s As New System.IO.FileStream(FileName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-        Dim objreader As New System.IO.StreamReader(s)
-        Dim sAll As String = objreader.ReadToEnd()
+        Dim sAll As String
+        Using s As New System.IO.FileStream(FileName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+            Using objreader As New System.IO.StreamReader(s)
+                sAll = objreader.ReadToEnd()
+            End Using
+        End Using
         ' This matches page objects but not the "/Type /Pages" tree nodes, because the
         ' character after Page must not be "s". Objects inside compressed object streams are
         ' not seen, so such files can count fewer pages than they have.

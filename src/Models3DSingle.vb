@@ -238,6 +238,7 @@ Module Models3DSingle
             End If
             client.DownloadFileAsync(uriFileRemote, mszPathFileLocal)
         Catch ex As Exception
+            MsgBox("Unable to download " & szFile & vbCrLf & vbCrLf & ex.Message, vbExclamation, "Download Failed")
             DownloadFileByWebClient = False
             Exit Function
         End Try
@@ -267,6 +268,9 @@ Module Models3DSingle
     Private Sub client_DownloadCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
         ' mnBytesInFile stays 0 if no progress event fired, which also counts as a failure. A
         ' partial file is deleted only when the failure flag is set.
+        If e.Error IsNot Nothing OrElse e.Cancelled Then
+            mbFailedDownload = True
+        End If
         If mbFailedDownload Or mnBytesInFile <= 0 Then
             If mbFailedDownload Then
                 System.IO.File.Delete(mszPathFileLocal)

@@ -496,7 +496,7 @@ Module PartsList
                 szFile = Trim(.szPDF)
                 pathAndFile = path & szFile
 
-                If Dir(pathAndFile) <> "" Then
+                If Trim(szFile) <> "" AndAlso Dir(pathAndFile) <> "" Then
                     ' Opens the file with the shell's default handler for its type; return values
                     ' below 32 are error codes. nShowCmd 1 shows the window normally.
                     nRes = ShellExecute(0, "open", pathAndFile, "", "", 1)
@@ -690,7 +690,12 @@ Module PartsList
             Catch
                 ' After any exception mbHasPartData stays False, and the parts stored before it
                 ' remain in mtPartList and mcolParts.
-                MsgBox(mtPartList(nPartNos).szPartCode & ": duplicate item in file partslist5.txt")
+                FileClose(nFileNumber)
+                If nPartNos = NO_PART Then
+                    MsgBox("unable to read file partslist5.txt")
+                Else
+                    MsgBox(mtPartList(nPartNos).szPartCode & ": duplicate item in file partslist5.txt")
+                End If
             End Try
         End If
 
@@ -763,7 +768,7 @@ Module PartsList
             ' Must run after PartsListDataRead has filled mtPartList, because new indices continue
             ' from the current array length; with three standard parts the first Mivanex part gets
             ' index 3.
-            nPartNos = mtPartList.Count() - 1   ' Last standard data
+            nPartNos = If(mtPartList Is Nothing, NO_PART, mtPartList.Count() - 1)   ' Last standard data
 
             Try
                 FileOpen(nFileNumber, file, OpenMode.Input)
@@ -811,7 +816,12 @@ Module PartsList
 
                 mbHasPartData = True
             Catch
-                MsgBox(mtPartList(nPartNos).szPartCode & ": duplicate item in file partslistMivanex51.txt")
+                FileClose(nFileNumber)
+                If nPartNos = NO_PART Then
+                    MsgBox("unable to read file partslistMivanex51.txt")
+                Else
+                    MsgBox(mtPartList(nPartNos).szPartCode & ": duplicate item in file partslistMivanex51.txt")
+                End If
             End Try
         End If
 

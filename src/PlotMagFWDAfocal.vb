@@ -641,14 +641,14 @@ Partial Module PlotMagFWDAfocal
                     End If
                 Next nCount
 
-                ' The "other" count is the total in limits minus the systems counted toward the
-                ' cap. Example: 7 in limits with 3 counted gives "NB 4 other systems". A
+                ' The "other" count is the total in limits minus the systems listed. Example: 7
+                ' in limits with 3 listed gives "NB 4 other systems". A
                 ' difference of 0 adds no line.
-                Select Case nLastItem - nAfocalsInMaxNosLim
+                Select Case nLastItem - nAfocalsListed
                     Case Is > 1
-                        lstResCurrSys.Items.Add("NB " & nLastItem - nAfocalsInMaxNosLim & " other systems inside limits")
+                        lstResCurrSys.Items.Add("NB " & nLastItem - nAfocalsListed & " other systems inside limits")
                     Case 1
-                        lstResCurrSys.Items.Add("NB " & nLastItem - nAfocalsInMaxNosLim & " other system inside limits")
+                        lstResCurrSys.Items.Add("NB " & nLastItem - nAfocalsListed & " other system inside limits")
                     Case 0
                 End Select
             Else
@@ -779,6 +779,7 @@ NoAfocalSystemsEscape:
 
         brushText = Brushes.Black
         fontForText = New Font("Arial", 8, FontStyle.Regular)
+        fontForText.Dispose()
         fontForText = New Font(FontMV.FontForDrg(), 8, FontStyle.Regular)
         fontForTextSmall = New Font(FontMV.FontForDrg(), 7, FontStyle.Regular)
 
@@ -799,6 +800,8 @@ NoAfocalSystemsEscape:
         graphicsAfocalLims.DrawRectangle(penAfocalLims, rectSubWin)
         picDrawing.Image = bitmapPartsDrg
         fontForText.Dispose()
+        fontForTextSmall.Dispose()
+        penAfocalLims.Dispose()
         graphicsAfocalLims.Dispose()
 
     End Sub
@@ -977,6 +980,7 @@ NoAfocalSystemsEscape:
         ' The pen is shared by later drawing steps, so its style and colour are restored here.
         objPen.DashStyle = Drawing2D.DashStyle.Solid
         objPen.Color = Color.Black
+        stringFormat.Dispose()
     End Sub
 
     Private Sub Plot02bCursor(ByVal objGraphicsAfocalLims As Graphics, ByVal objFontSmall As Font, _
@@ -1007,6 +1011,7 @@ NoAfocalSystemsEscape:
         ' reset to others
         objPen.DashStyle = Drawing2D.DashStyle.Solid
         objPen.Width = 1.0F
+        stringFormat.Dispose()
 
     End Sub
 
@@ -1066,6 +1071,7 @@ NoAfocalSystemsEscape:
         nx1 = tRectPict.Left + (0.75 * sizeOfString.Height)
         objGraphicsAfocalLims.DrawString(szText, objFont, _
                         objBrush, nx1, ny2, stringFormat)
+        stringFormat.Dispose()
 
     End Sub
 
@@ -1125,6 +1131,7 @@ NoAfocalSystemsEscape:
         objGraphicsAfocalLims.DrawString(szText, objFont, _
                         objBrush, tRectSubWin.Left + (tRectSubWin.Width / 2.0), _
                         cnvY(sPlotYMin) + ny3, stringFormat)
+        stringFormat.Dispose()
     End Sub
 
     Private Sub Plot04aLenses(ByVal objGraphicsAfocalLims As Graphics, ByVal objPen As Pen, _
@@ -1194,6 +1201,7 @@ NoAfocalSystemsEscape:
         Plot04dLensMivanex(objGraphicsAfocalLims, objPen, objBrush, PLOT_NO_LENS, sx, sy)
         objGraphicsAfocalLims.DrawString("Mivanex", objFont, _
                         objBrush, sx + 5, sy, stringFormat)
+        stringFormat.Dispose()
 
     End Sub
 
@@ -1277,6 +1285,7 @@ NoAfocalSystemsEscape:
             objGraphicsAfocalLims.DrawString(PlotScaleLimButtonText(nButton), objFontSmall, _
                             objBrush, PlotScaleLimButtonRect(nButton), stringFormat)
         Next nButton
+        stringFormat.Dispose()
 
     End Sub
 

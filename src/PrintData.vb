@@ -245,6 +245,7 @@ Module PrintData
                         e.HasMorePages = False
                     Case ValteLixConsts.CyneTiaLensType.enLT_Mivanex
                         PrintPage02Mivanex(objGraphics, rectMargin, lSystem, szFont, sFontSize, penBorder, szPageNos)
+                        PenDispose(penBorder) 'Last use of border
                         e.HasMorePages = True
                 End Select
             Case 3
@@ -280,6 +281,7 @@ Module PrintData
         If (fontLucidaSans.Name = szFontReqd) Then
             szFontName = szFontReqd
         End If
+        fontLucidaSans.Dispose()
     End Sub
 
     Private Sub PenDispose(ByRef borderPen As System.Drawing.Pen)
@@ -769,6 +771,7 @@ Module PrintData
         PrintRectFill(objGraphics, rectLensFlangeShadow, penBlack, brushFillLens)
 
         penBlack.Dispose()
+        fontFFD.Dispose()
 
     End Sub
 
@@ -1764,6 +1767,7 @@ Module PrintData
             rectFoot, mcolourRalvefenPale, mcolourRalvefenPale, Drawing2D.LinearGradientMode.BackwardDiagonal)
         PrintRectFill(objGraphics, rectFoot, brushLinearGradFootBackground)
         PrintRect(objGraphics, rectFoot, penBorder)
+        brushLinearGradFootBackground.Dispose()
 
         Dim szPrintComp As String
         Dim nSpacerV As Single 'Gap between the top of the footer box and its first line

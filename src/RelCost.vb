@@ -229,6 +229,7 @@ Module RelCost
         Exit Sub
 
 NoFile:
+        FileClose(nFNumber)
         mbHasCostData = False
     End Sub
 
@@ -563,6 +564,7 @@ NoFile:
         ' The component getters return their cost as a string, which each addition turns back into
         ' a number.
         CostSystemStandard = GetCostLens(lSystem, szDesc)
+        CostSystemStandard = CostSystemStandard + GetCostPrismModule(lSystem, szDesc)
         CostSystemStandard = CostSystemStandard + GetCostRetroRing(lSystem, szLensPartNos, szDesc)
         CostSystemStandard = CostSystemStandard + GetCostLensAdapter(lSystem, szDesc)
         CostSystemStandard = CostSystemStandard + GetCostCounterRing(lSystem, szDesc)
@@ -578,6 +580,7 @@ NoFile:
 
         szLensPartNos = Systems.GetSysDataLensPartNos(lSystem)
         CostSystemM72 = GetCostLens(lSystem, szDesc)
+        CostSystemM72 = CostSystemM72 + GetCostPrismModule(lSystem, szDesc)
         CostSystemM72 = CostSystemM72 + GetCostRetroRing(lSystem, szLensPartNos, szDesc)
         CostSystemM72 = CostSystemM72 + GetCostLensAdapter(lSystem, szDesc)
         CostSystemM72 = CostSystemM72 + GetCostFocuser(lSystem, szDesc)

@@ -346,6 +346,23 @@ Public Class BrowseSolutionsTests
     End Sub
 
     <Fact>
+    Public Sub TotalOfAPrismLensSystemIncludesItsPrismModule()
+        ' A 3x magnification at 150 mm lists the prism lens, which is used with a prism module.
+        SetChecked(frm.chkResLensFlag_Prism, True)
+        SetIndex(frm.cmbSpecObjType, 1)
+        TheProgram.EnterText(frm.txtSpecObjSizeVal, "-3")
+        TheProgram.EnterText(frm.txtSpecCongVal, "150")
+        Dim nRank As Integer = Enumerable.Range(1, Ui.Run(Function() Systems.TotalSystemsGood())).First( _
+            Function(n) Ui.Run(Function() Systems.GetSysHasPrismModule(Systems.FindSystemForItem(n))))
+        SelectRank(nRank)
+        ' The rows above the spacer and the total add up to the total, prism module included.
+        Dim asCosts As List(Of String) = ColumnTexts(frm.grdCostsNET, RelCost.CostCols.enCC3_COST)
+        Dim fCost As Func(Of String, Single) = Function(s) CSng(Val(New String(s.Where(Function(c) Char.IsDigit(c) Or c = "."c).ToArray())))
+        Assert.Contains("0703-107-824-00", ColumnTexts(frm.grdCostsNET, RelCost.CostCols.enCC1_PARTCODE))
+        Assert.Equal(asCosts.Take(asCosts.Count - 2).Sum(fCost), fCost(asCosts.Last()))
+    End Sub
+
+    <Fact>
     Public Sub RowHeaderClickShowsThatSolution()
         ' Under Mono a row-header click raises only the grid's MouseClick.
         ClickCell(frm.grdResNET, 1, Systems.EXTR_ROWS)

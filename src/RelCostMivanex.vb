@@ -29,6 +29,7 @@ Public Sub CostDataReadMivanex()
 	szFile = Dir(szPath, FileAttribute.Normal)
 	If szFile = PRICES_FILE Then
 		FileOpen(nHand, szPath, OpenMode.Input)
+		Try
 		' The first line is always read as the header. The currency symbol is only its last
 		' character.
 		sData = LineInput(nHand)
@@ -46,7 +47,9 @@ Public Sub CostDataReadMivanex()
 			n = n + 1
 			AddCostForItem(szPartNos, sTotalIncrimTime)
 		End While
-		FileClose(nHand)
+		Finally
+			FileClose(nHand)
+		End Try
 		' This is set only when the file is found, so HasCostsMivanex stays False otherwise.
 		mbHasCostData = True
 	End If
@@ -93,11 +96,11 @@ End Sub
 
 ''==========================================Comparitive String Functions===================
 Private Function CNM(ByVal szIn As String) As String
-	' The input must not be empty, since one character is always dropped.
+	' One character is always dropped from a non-empty input; an empty input stays empty.
 	Dim sKeyLen As Integer = Len(szIn)
 	Dim szTrimmedKey As String = ""
 
-	szTrimmedKey = Left(szIn, sKeyLen - 1)
+	szTrimmedKey = Left(szIn, Math.Max(0, sKeyLen - 1))
 
 	Return szTrimmedKey
 

@@ -1526,7 +1526,10 @@ Partial Module SystemMagXConfiguration
 
         rectPictDrawing = picDrawing.ClientRectangle
         'Exit sub if no height and width received (zero because of scaling is used)
-        If rectPictDrawing.Width <= 0 Or rectPictDrawing.Height <= 0 Then Exit Sub
+        If rectPictDrawing.Width <= 0 Or rectPictDrawing.Height <= 0 Then
+            objFont.Dispose()
+            Exit Sub
+        End If
 
 
         ' The bitmap goes back to the caller ByRef and is also shown in the picture box.
@@ -3465,10 +3468,10 @@ Partial Module SystemMagXConfiguration
         If sSFHeight >= 1 Then
             If sSFWidth >= 1 Then
                 sSF = 1
-                nYTop = CInt((nPicBoxHeight - nHeightText - sSF * nHeightAll) / 2)
+                nYTop = CInt((nPicBoxHeight - nHeightText - sSF * (nHeightAll - nHeightText)) / 2)
             Else
                 sSF = sSFWidth
-                nYTop = CInt((nPicBoxHeight - nHeightText - sSF * nHeightAll) / 2)
+                nYTop = CInt((nPicBoxHeight - nHeightText - sSF * (nHeightAll - nHeightText)) / 2)
             End If
         Else
             If sSFWidth >= 1 Then

@@ -171,9 +171,9 @@ Module SystemMivanex
         Dim tCompDataCT As TempLensDataMivanexComp
 
         If nBranch = 0 Then
-            tCompDataCT = MivanexCompCamTube(CType(tLensTypesNums.nItemCT_Br1, MIVANEX_SETUP_TYPE_ROW_CAM_TUBE), tLensTypesNums.nItemCT_Br1)
+            tCompDataCT = MivanexCompCamTube(CType(tLensTypesNums.nTypeCT_Br1, MIVANEX_SETUP_TYPE_ROW_CAM_TUBE), tLensTypesNums.nItemCT_Br1)
         Else
-            tCompDataCT = MivanexCompCamTube(CType(tLensTypesNums.nItemCT_Br2, MIVANEX_SETUP_TYPE_ROW_CAM_TUBE), tLensTypesNums.nItemCT_Br2)
+            tCompDataCT = MivanexCompCamTube(CType(tLensTypesNums.nTypeCT_Br2, MIVANEX_SETUP_TYPE_ROW_CAM_TUBE), tLensTypesNums.nItemCT_Br2)
         End If
 
         szCamTube = tCompDataCT.szPartNos & " cam tube"
@@ -1066,7 +1066,7 @@ Module SystemMivanex
             With .Columns
                 For i = 0 To nCol
                     szTextForCell(i) = szTextForCell2(i, 0)
-                    If nRowResize = 0 Then
+                    If .Count <= i Then
                         szColName = "colSelSys" & CStr(i)
 
                         .Add(szColName, szTextForCell(i))

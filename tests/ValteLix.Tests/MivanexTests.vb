@@ -185,6 +185,10 @@ Public Class MivanexTests
         Assert.Equal(0, Ui.Run(Function() dlg.lstLowerLenses.SelectedIndex))
         Assert.Equal(0, Ui.Run(Function() dlg.lstCameraTubes.SelectedIndex))
         Assert.Contains("35-00-10-000", TheProgram.RowTexts(dlg.grdSelSystem, 0)(0))
+        ' Refilling the system data grid for the standard sensors keeps its four columns.
+        Ui.Run(Sub() dlg.chkBoxShowStandardSensors.Checked = Not dlg.chkBoxShowStandardSensors.Checked)
+        Ui.Run(Sub() dlg.chkBoxShowStandardSensors.Checked = Not dlg.chkBoxShowStandardSensors.Checked)
+        Assert.Equal(4, Ui.Run(Function() dlg.grdSelSystem.ColumnCount))
         CloseDialog(Sub() dlg.comCancel.PerformClick())
     End Sub
 

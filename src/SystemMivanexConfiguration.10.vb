@@ -94,7 +94,7 @@ Partial Module SystemMivanexConfiguration
                     bFirstItem = True
                     lLensTypeIdx = 1
                 Case MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM
-                    bFirstItem = False
+                    bFirstItem = True
                     lLensTypeIdx = 0
             End Select
         End If

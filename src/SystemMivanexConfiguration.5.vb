@@ -561,7 +561,6 @@ Partial Module SystemMivanexConfiguration
                 If ConfigTypeAnalysis = MIVANEX_CONFIG_TYPE_ANALYSIS.FLUORESCENSE Then
                 End If
             Case MIVANEX_CONFIG_TYPE_LIGHTING.COAX_AND_RINGLIGHT
-            Case MIVANEX_CONFIG_TYPE_LIGHTING.RINGLIGHT
             ' Any lighting without coax, including NONE, cannot carry the polarisation analyzer
             ' modules, so polarisation is stepped down to standard analysis.
             Case Else

@@ -431,6 +431,13 @@ Public Class MivanexTests
         Dim tRows As List(Of String()) = PartsRows(dlg)
         Assert.Contains(tRows, Function(r) r(0) = "Branch 2")
         Assert.Contains(tRows, Function(r) r(0) = "Path splitter")
+        ' Polarisation needs the coax light, so a ring light alone steps it down to standard.
+        Ui.Run(Sub()
+                   dlg.lstConfigTypeAnalysis.SelectedIndex = SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_ANALYSIS.POLARISATION
+                   dlg.lstConfigTypeLighting.SelectedIndex = SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.RINGLIGHT
+               End Sub)
+        Assert.Equal(SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_ANALYSIS.STANDARD, Ui.Run(Function() SystemMivanexConfiguration.ConfigTypeAnalysis))
+        Assert.Equal(0, Ui.Run(Function() dlg.lstConfigTypeAnalysis.SelectedIndex))
         CloseDialog(Sub() dlg.tlbbuClose.PerformClick())
     End Sub
 

@@ -132,8 +132,8 @@ Partial Module SystemMivanexConfiguration
 
         If HasSysGotLighting() And Not SysLightUserSuppliedKit(MIVANEX_SYS_LIGHT.COAXIAL) Then
             szTextLine = MX_SysTextPrepLight(nTextAmount, MIVANEX_SYS_LIGHT.COAXIAL)
-            If Not szCtrl = "" And Not szTextLine = "" Then
-                szCtrl = szCtrl & vbCrLf & vbCrLf
+            If Not szTextLine = "" Then
+                If Not szCtrl = "" Then szCtrl = szCtrl & vbCrLf & vbCrLf
                 szTextLine = Chr(Asc("A") + nIndex) & ") " & szTextLine
                 nIndex += 1
             End If
@@ -142,8 +142,8 @@ Partial Module SystemMivanexConfiguration
 
         If HasSysGotLighting() And Not SysLightUserSuppliedKit(MIVANEX_SYS_LIGHT.RING) Then
             szTextLine = MX_SysTextPrepLight(nTextAmount, MIVANEX_SYS_LIGHT.RING)
-            If Not szCtrl = "" And Not szTextLine = "" Then
-                szCtrl = szCtrl & vbCrLf & vbCrLf
+            If Not szTextLine = "" Then
+                If Not szCtrl = "" Then szCtrl = szCtrl & vbCrLf & vbCrLf
                 szTextLine = Chr(Asc("A") + nIndex) & ") " & szTextLine
                 nIndex += 1
             End If

@@ -166,6 +166,9 @@ Partial Module SystemMivanexVignet
             nY += nW + 10
         Next
         sY += FOV_HGT
+        objFont.Dispose()
+        objFontSmall.Dispose()
+        objPen.Dispose()
     End Sub
 
     Public Sub PlotVignetInPrintoutOneConfig(ByVal objGraphicsFOV As Graphics, ByVal objFont As Font, ByVal objFontSmall As Font, ByVal objPen As Pen, ByVal objBrush As Brush, ByVal rectPictOuter As Rectangle, ByVal rectPictMid As Rectangle, ByRef sY As Single, ByRef lSystem As Integer, ByVal nBranch As Integer)
@@ -221,33 +224,38 @@ Partial Module SystemMivanexVignet
         If picDrawing.ClientRectangle.Width <= 0 Or picDrawing.ClientRectangle.Height <= 0 Then Exit Sub
 
         PlotVignetPrepFontsPenBrush(objFont, objFontSmall, objPen, objBrush)
-        rectPictOuter = Plot02aRectOuter(picDrawing)
-        rectPictInner = Plot02bRectMid(picDrawing)
-        ' Each call creates a new bitmap and returns it through bitmapFOV as well as
-        ' picDrawing.Image.
-        bitmapFOV = New Bitmap(picDrawing.ClientRectangle.Width, picDrawing.ClientRectangle.Height)
-        objGraphicsFOV = Graphics.FromImage(bitmapFOV)
-        objGraphicsFOV.Clear(Color.White)
+        Try
+            rectPictOuter = Plot02aRectOuter(picDrawing)
+            rectPictInner = Plot02bRectMid(picDrawing)
+            ' Each call creates a new bitmap and returns it through bitmapFOV as well as
+            ' picDrawing.Image.
+            bitmapFOV = New Bitmap(picDrawing.ClientRectangle.Width, picDrawing.ClientRectangle.Height)
+            objGraphicsFOV = Graphics.FromImage(bitmapFOV)
+            objGraphicsFOV.Clear(Color.White)
 
-        ' Outside the setup dialog, bDisplayCoax stays False, so coax is never shown there. The
-        ' zoom button choice still applies.
-        If bInSetupDialog Then
-            bDisplayCoax = mbDisplayCoax
-            nDisplayConfigTypeZoom = mnDisplayConfigTypeZoom
-            tLensTypesNums = SystemMivanex.getVigFOVDrgInfo()
-        Else
-            lSystem = Systems.FindSystemForItem(nSelectedSys)
-            tLensTypesNums = SystemMivanexConfiguration.getVigFOVDrgInfo(lSystem)
-            nDisplayConfigTypeZoom = mnDisplayConfigTypeZoom
-        End If
-        Plot01Draw(objGraphicsFOV, objFont, objFontSmall, objPen, objBrush, False, rectPictOuter, rectPictInner, tLensTypesNums, 0, nDisplayConfigTypeZoom, bDisplayCoax, mtDrawScales)
-        picDrawing.Image = bitmapFOV
-
-        objFont.Dispose()
-        objFontSmall.Dispose()
-        ' The graphics object can be disposed after assignment, since the bitmap holds the drawn
-        ' pixels.
-        objGraphicsFOV.Dispose()
+            ' Outside the setup dialog, bDisplayCoax stays False, so coax is never shown there. The
+            ' zoom button choice still applies.
+            If bInSetupDialog Then
+                bDisplayCoax = mbDisplayCoax
+                nDisplayConfigTypeZoom = mnDisplayConfigTypeZoom
+                tLensTypesNums = SystemMivanex.getVigFOVDrgInfo()
+            Else
+                lSystem = Systems.FindSystemForItem(nSelectedSys)
+                tLensTypesNums = SystemMivanexConfiguration.getVigFOVDrgInfo(lSystem)
+                nDisplayConfigTypeZoom = mnDisplayConfigTypeZoom
+            End If
+            Plot01Draw(objGraphicsFOV, objFont, objFontSmall, objPen, objBrush, False, rectPictOuter, rectPictInner, tLensTypesNums, 0, nDisplayConfigTypeZoom, bDisplayCoax, mtDrawScales)
+            Dim imageOld As Image = picDrawing.Image
+            picDrawing.Image = bitmapFOV
+            If imageOld IsNot Nothing AndAlso imageOld IsNot bitmapFOV Then imageOld.Dispose()
+        Finally
+            objFont.Dispose()
+            objFontSmall.Dispose()
+            objPen.Dispose()
+            ' The graphics object can be disposed after assignment, since the bitmap holds the drawn
+            ' pixels.
+            If objGraphicsFOV IsNot Nothing Then objGraphicsFOV.Dispose()
+        End Try
 
     End Sub
 
@@ -420,9 +428,11 @@ Partial Module SystemMivanexVignet
         If Not bForPrintout Then
             brushGapHatch = New HatchBrush(System.Drawing.Drawing2D.HatchStyle.BackwardDiagonal, Color.FromArgb(25, 0, 0, 0), Color.FromArgb(255, 255, 255, 255))
             objGraphicsFOV.FillRectangle(brushGapHatch, rectPictInner)
+            brushGapHatch.Dispose()
         Else
             brushGap = New SolidBrush(SystemMivanexConfiguration.MIVANEX_GREEN_LITE)
             objGraphicsFOV.FillRectangle(brushGap, rectPictInner)
+            brushGap.Dispose()
         End If
         brushCircle = New SolidBrush(SystemMivanexConfiguration.MIVANEX_BLUE_LITE)
         penCircle = New Pen(Color.DarkGray, 2)
@@ -461,7 +471,10 @@ Partial Module SystemMivanexVignet
                 objGraphicsFOV.DrawEllipse(penCircle, rectCirc)
                 objGraphicsFOV.DrawRectangle(objPen, rectSensor)
             End If
+            brushHatch.Dispose()
         End If
+        brushCircle.Dispose()
+        penCircle.Dispose()
 
     End Sub
 
@@ -506,6 +519,7 @@ Partial Module SystemMivanexVignet
 
         penVignet = New Pen(colorBar, 4)
         objGraphicsFOV.DrawLine(penVignet, cnvX(0), cnvY(0), nXPos, nYPos)
+        penVignet.Dispose()
         Return sVigFracVal
     End Function
 

@@ -49,7 +49,7 @@ Partial Module SystemStandardBasic
 
 			' Keeps the header line and the "... more lenses ..." line within nLinesMax. With
 			' nLinesMax 10 and 9 lenses, 8 names are listed.
-			If nLens + 2 >= nLinesMax Then
+			If nLens + 2 > nLinesMax Then
 				nLens = nLinesMax - 2 'TWO BLANK SPACES IN THE sOUT FOR ANY 'line first and last
 				bLensNosLinit = True
 			End If

@@ -157,7 +157,7 @@ Partial Module SystemStandardBasic
 
         ' A box hit lists every sensor in the box. The region runs from the first sensor's full
         ' size to the last one's. With sizes 4.8, 6.4 and 8.8 in that order, YMin is 4.8 and YMax
-        ' is 8.8. With a single sensor only YMin is set, and YMax keeps its previous value.
+        ' is 8.8. With a single sensor both YMin and YMax take that sensor's size.
         If bOutcome = BasicHitChkOptions.SENSOR_NAMES_BOX Then
             mcolSensorInListHitChk.Clear()
             nSensorInCollCount = mtSensorBoxes(nPlot).tSensorBoxes(nBox).colKeysToSensorsOrdered.Count
@@ -167,7 +167,8 @@ Partial Module SystemStandardBasic
                 nRunPosition = nSensor
                 If nRunPosition = 1 Then
                     msSensorHitRegionYMin = mtSensorsCameras(nSensorNo).sSizeFullSize(nPlot)
-                ElseIf nRunPosition = nSensorInCollCount Then
+                End If
+                If nRunPosition = nSensorInCollCount Then
                     msSensorHitRegionYMax = mtSensorsCameras(nSensorNo).sSizeFullSize(nPlot)
                 End If
             Next nSensor

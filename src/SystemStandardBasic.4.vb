@@ -312,6 +312,7 @@ Partial Module SystemStandardBasic
 
         objBrush = System.Drawing.Brushes.Black
         objFont = New System.Drawing.Font("Arial", 8, FontStyle.Regular)
+        objFont.Dispose()
         objFont = New System.Drawing.Font(FontMV.FontForDrg(), 8, FontStyle.Regular)
         objFontSmall = New System.Drawing.Font(FontMV.FontForDrg(), 7, FontStyle.Regular)
         objPen = New System.Drawing.Pen(Color.Black, 1)
@@ -363,6 +364,7 @@ Partial Module SystemStandardBasic
             .AddRectangle(tRectPlot)
         End With
         objRegion = New System.Drawing.Region(objGraphicsPath)
+        objGraphicsPath.Dispose()
 
         Plot12LensClipPrep = objRegion
     End Function
@@ -797,6 +799,7 @@ Partial Module SystemStandardBasic
         penRangeSize.EndCap = System.Drawing.Drawing2D.LineCap.Round
         penRangeSize.Width = 4
         Call Plot05xAxisLog_1bRangeSize(objGraphics, penRangeSize, nPlot, nAxis, nXPix, nYPixMin, nYPixMax, sObjSizeMax, Color.Chartreuse)
+        penRangeSize.Dispose()
 
         Return
     End Sub

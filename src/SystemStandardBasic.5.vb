@@ -91,6 +91,7 @@ Partial Module SystemStandardBasic
         ' third line goes from maximum resolution limited by pupil to 50% MTF at pupil
         objPenBack.Color = Color.Red
         objGraphics.DrawLine(objPenBack, nXPixTrack, nY40MaxTelescopeObjFoc, nXPixTrack, nY20MaxTelescopeObjFoc)
+        objPenBack.Dispose()
     End Sub
 
     ''' <summary>
@@ -143,6 +144,7 @@ Partial Module SystemStandardBasic
             Plot05zAxisLog_3bRangeLensMagSeg(objGraphics, objPenTrack, nPlot, nXPixTrack, nYPixMin, nYPixMax, mtLensesSTD(nLens).tMagInfo(LensMagRange.enLMV_2IN_RANGE_REV), Color.Chartreuse)
 
         End If
+        objPenTrack.Dispose()
 
     End Sub
 

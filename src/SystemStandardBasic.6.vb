@@ -328,7 +328,7 @@ Partial Module SystemStandardBasic
                                      ByRef szFontName As String, ByRef nFontsize As Integer, ByRef nFontStyle As FontStyle)
 
         bVisible = True : nAlignment = DataGridViewContentAlignment.MiddleRight : bFloatPoint = False : szFormat = ""
-        nWidth = SensorsGridColWidth(nCol) : szFontName = "Arial" : nFontsize = 8 : nFontStyle = FontStyle.Regular
+        nWidth = LensesGridColWidth(CShort(nCol)) : szFontName = "Arial" : nFontsize = 8 : nFontStyle = FontStyle.Regular
 
     End Sub
 

@@ -207,6 +207,7 @@ Partial Module SystemStandardBasic
             End With
 
         Next ixx
+        szFormat.Dispose()
 
 
     End Sub
@@ -363,6 +364,7 @@ Partial Module SystemStandardBasic
             End With
             '----------------------------------------------------------------------------------
         Next ixxx
+        objSensorPen.Dispose()
 
 
     End Sub
@@ -618,6 +620,7 @@ Partial Module SystemStandardBasic
             .tRectTextM = tRectSensor
             .tRectPointerM = tRectPointer
         End With
+        pnMarkerLine.Dispose()
 
     End Sub
 

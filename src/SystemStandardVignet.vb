@@ -52,6 +52,9 @@ Module SystemStandardVignet
         ' Passing the module field mtDrawScales ByRef lets the scale setup write straight into
         ' the state that cnvX and cnvY read.
         Plot01Draw(objGraphicsFOV, objFont, objFontSmall, objPen, objBrush, True, rectPrintBorder, rectPlot, vignetFOVData, mtDrawScales)
+        objFont.Dispose()
+        objFontSmall.Dispose()
+        objPen.Dispose()
         sY += FOV_GAP_Y 'just a small gap between pages
     End Sub
     ''' <summary>
@@ -61,6 +64,7 @@ Module SystemStandardVignet
     Private Sub PlotVignetPrepFontsPenBrush(ByRef objFont As Font, ByRef objFontSmall As Font, ByRef objPen As Pen, ByRef objBrush As Brush)
         objBrush = Brushes.Black
         objFont = New Font("Arial", 8, FontStyle.Regular)
+        objFont.Dispose()
         objFont = New Font(FontMV.FontForDrg(), 8, FontStyle.Regular)
         objFontSmall = New Font(FontMV.FontForDrg(), 7, FontStyle.Regular)
 
@@ -126,6 +130,9 @@ Module SystemStandardVignet
             objFontSmall.Dispose()
             objFontSmall = Nothing
 
+            objPen.Dispose()
+            objPen = Nothing
+
             objGraphicsFOV.Dispose()
             objGraphicsFOV = Nothing
 
@@ -163,6 +170,7 @@ Module SystemStandardVignet
         mRectSubWinHitChk = rectPictInner
 
         '-----------------------------------------------
+        If tLensFOVData.sMag = 0 Then Exit Sub
         Plot03SetupScales(tLensFOVData, sFOVToUse, sSensorHeight, sSensorWidth, sSensorDia, bFOVCoaxNotRecom, _
                 sFOVMax, sMaxFOV_X, sMaxFOV_Y, rectPictInner, tDrawScales)
 
@@ -336,6 +344,7 @@ Module SystemStandardVignet
         If bForPrintout = False Then
             Dim myHatchBrush As HatchBrush = New HatchBrush(HatchStyle.BackwardDiagonal, Color.FromArgb(25, 0, 0, 0), Color.FromArgb(255, 255, 255, 255))
             objGraphicsFOV.FillRectangle(myHatchBrush, rectInner)
+            myHatchBrush.Dispose()
         End If
 
         Dim objBrushBlue As New SolidBrush(SystemMivanexConfiguration.MIVANEX_BLUE_LITE)
@@ -372,8 +381,11 @@ Module SystemStandardVignet
             objGraphicsFOV.DrawEllipse(objPenCirc, rectCirc)
 
             objGraphicsFOV.DrawRectangle(objPen, rectSensor)
+            myHatchBrushRed.Dispose()
 
         End If
+        objBrushBlue.Dispose()
+        objPenCirc.Dispose()
     End Sub
     ''' <summary>
     ''' Draws a line from the centre to the sensor corner, right-edge midpoint or top-edge
@@ -424,6 +436,7 @@ Module SystemStandardVignet
 
         penBlue = New Pen(ColorToUse, 4)
         objGraphicsFOV.DrawLine(penBlue, cnvX(0), cnvY(0), sX, sY)
+        penBlue.Dispose()
         Return sKeyDimFrac
     End Function
 

@@ -1488,6 +1488,7 @@ Module Systems
             End If
 
             pnLensFrame.Dispose()
+            imgDrg.Dispose()
 
         Else
             Dim pn As New Pen(Drawing.Color.DarkRed, 1)
@@ -1542,6 +1543,7 @@ Module Systems
                 imgDrg.RotateFlip(RotateFlipType.RotateNoneFlipX)
                 objGraphicsPartsDrg.DrawImage(imgDrg, lXDraw, lYMid - lHeightDiv2)
             End If
+            imgDrg.Dispose()
 
         Else
             Dim pn As New Pen(Drawing.Color.DarkRed, 1)

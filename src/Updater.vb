@@ -34,7 +34,7 @@ Module Updater
             bDownload = True
         Else
             ' File exists, but check it's most recent version.
-            If getFileVersion(szPathFileLoc_Updater) < szUpdaterVerNew Then
+            If compareVersions(getFileVersion(szPathFileLoc_Updater), szUpdaterVerNew) < 0 Then
                 deleteFile(szPathFileLoc_Updater)
                 bDownload = True
             End If
@@ -121,6 +121,20 @@ Module Updater
         End Try
     End Function
 
+    Private Function compareVersions(ByVal szA As String, ByVal szB As String) As Integer
+        Dim aA() As String = szA.Split("."c)
+        Dim aB() As String = szB.Split("."c)
+        Dim i As Integer, nA As Long, nB As Long
+        For i = 0 To Math.Max(aA.Length, aB.Length) - 1
+            nA = 0
+            nB = 0
+            If i < aA.Length Then Long.TryParse(aA(i).Trim(), nA)
+            If i < aB.Length Then Long.TryParse(aB(i).Trim(), nB)
+            If nA <> nB Then Return nA.CompareTo(nB)
+        Next i
+        Return 0
+    End Function
+
     Private Function deleteFile(ByVal szFileName As String) As Boolean
         Try
             IO.File.Delete(szFileName)
@@ -155,7 +169,7 @@ Module Updater
         szMsg = "No update is currently listed for " & szTitle & "."
         szMsg2 = "You already have the latest version of " & szTitle & "."
 
-        If imax < 3 And (Not aFileLines(0).ToLower = szGUIDofApp.ToLower) Then
+        If imax < 3 OrElse (Not aFileLines(0).ToLower = szGUIDofApp.ToLower) Then
             MsgBox(szMsg, MsgBoxStyle.Information, szTitleVer & ": Update not available")
             chkFileGetContents = False
             Exit Function
@@ -188,7 +202,7 @@ Module Updater
             Exit Function
         End If
 
-        If szVerNew <= szVerCurr Then
+        If compareVersions(szVerNew, szVerCurr) <= 0 Then
             ' the file listed is the same as the one they have.
             MsgBox(szMsg2, MsgBoxStyle.Information, szTitleVer & " is current version.")
             chkFileGetContents = False

@@ -1657,7 +1657,7 @@ Module ValteLixConsts
         If bLensHasPrism = True Then
             Return "0703-107-824-00"
         Else
-            Return False
+            Return ""
         End If
     End Function
     Public Function GetPrismModuleLen(ByVal bLensHasPrism As Boolean) As Single

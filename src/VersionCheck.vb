@@ -40,6 +40,15 @@ Module VersionCheck
 
     End Function
 
+    Private Function IsVersionNotNewer(ByVal szVerNew As String, ByVal szVerCurr As String) As Boolean
+        Dim vNew As System.Version = Nothing
+        Dim vCurr As System.Version = Nothing
+        If System.Version.TryParse(szVerNew, vNew) AndAlso System.Version.TryParse(szVerCurr, vCurr) Then
+            Return vNew <= vCurr
+        End If
+        Return szVerNew <= szVerCurr
+    End Function
+
     Private Sub client_DownloadStringCompleted(ByVal sender As Object, ByVal e As System.Net.DownloadStringCompletedEventArgs)
         Dim szPromptTitle As String
 
@@ -54,7 +63,7 @@ Module VersionCheck
 
             aFileLines = szContents.Split(":")
             szApp = aFileLines(0)
-            szVerNew = aFileLines(1)   ' Version number of newer version
+            szVerNew = aFileLines(1).Trim()   ' Version number of newer version
 
             If szApp.Trim().ToUpper <> "ValteLix".ToUpper Or Len(szVerNew) > 10 Then
                 ' Access OK, but info is not like ValteLix verison info
@@ -67,7 +76,7 @@ Module VersionCheck
                 cApp = New CSApplication()
                 szVerCurr = cApp.Version
 
-                If szVerNew <= szVerCurr Then
+                If IsVersionNotNewer(szVerNew, szVerCurr) Then
                     szMsg2 = "Congratulations!" & vbCrLf & vbCrLf & _
                              "You already have v" & szVerNew & " - the most recent version of ValteLix." & vbCrLf & vbCrLf & _
                              "Please do check again for updates every few months."

@@ -19,6 +19,7 @@ Public Class frmAfocalLimits
         ' Set again so that combo events raised while the dialog opens are ignored until Load has
         ' synced the controls.
         mbDuringLoad = True
+        mbUpdate = False
         msMagTarg = sMagTarg
         msFWDTarg = sFWDTarg
         mtAfocalLimits = PlotMagFWDAfocal.LimValues

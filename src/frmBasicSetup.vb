@@ -438,7 +438,7 @@ Public Class frmBasicSetup
         'load it into the parameter setup
 
         If SMSLSGet() = 1 Then
-            Call Me.DisplayKeyParamValDimObj()
+            Call Me.DisplayKeyParamValDistFWD()
             Me.SMSLSSet(0)
             Exit Sub
         End If

@@ -73,8 +73,8 @@ Public Class frmBasicSetupSensors
 
         With grdCameraType
             nHeightDGVSpacePreRow = .Rows.GetRowsHeight(DataGridViewElementStates.Displayed)
-            ' This needs at least two rows, or it throws.
-            nRowHeight = .Rows(1).Height  'as all rows are the same height, choose an arbitrary visible one
+            ' This needs at least one row, or it throws.
+            nRowHeight = .Rows(0).Height  'as all rows are the same height, choose an arbitrary visible one
             ' The grid is only resized when every sensor already fits. Otherwise only the width
             ' changes.
             If nNosRows = nSensorNos Then
@@ -165,7 +165,7 @@ Public Class frmBasicSetupSensors
         Dim nSensorNos As Integer
         ' This fires for every cell entered, so moving between columns of one row tries that
         ' sensor again and raises the count. RowIndex -1 is skipped.
-        If e.RowIndex >= 0 Then
+        If e.RowIndex >= 0 AndAlso Not mbDuringLoad Then
             nSensorNos = CurrentCameraNos()
             UpdateWithSensor(nSensorNos)
         End If

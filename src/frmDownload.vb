@@ -135,13 +135,16 @@ Public Class frmDownload
                 AddressOf client_ProgressChanged
             AddHandler wc.DownloadFileCompleted, _
                 AddressOf client_DownloadCompleted
-            Dim uri As New Uri(szSrcPath)
             Try
+                Dim uri As New Uri(szSrcPath)
                 ' The catch only covers errors raised while starting the download. Later outcomes
                 ' arrive through DownloadFileCompleted.
                 wc.DownloadFileAsync(uri, szLocalPath)
             Catch ex As Exception
                 MsgBox(ex.ToString & vbCrLf & ex.Message)
+                FailedDownload()
+                prgFilesTotal.Value += 1
+                StartNextDownload()
             End Try
         Else
             prgFileOneFrac.Value = 0
@@ -212,9 +215,9 @@ Public Class frmDownload
                 Dim dblPercentage As Double = 100 * dblFileReceived / dblFileTotal
                 ' Show in UI thread and update progress only by full number 
                 prgFileOneFrac.Value = Int32.Parse(Truncate(dblPercentage).ToString())
-            Else
-                ' A total of 0 or less is treated as failure. The Contains check in FailedDownload
-                ' keeps repeated events from adding the file twice.
+            ElseIf dblFileTotal = 0 Then
+                ' A total of 0 is treated as failure; a negative total means the size is unknown.
+                ' The Contains check in FailedDownload keeps repeated events from adding the file twice.
                 FailedDownload()
             End If
         Catch ex As Exception
@@ -226,9 +229,9 @@ Public Class frmDownload
 
         ' Counts every finished file, failed or not.
         prgFilesTotal.Value += 1
-        ' Holds the last reported total size, so a file with no usable size reported counts as
-        ' failed.
-        If mnBytesInFile <= 0 Then
+        ' Holds the last reported total size, so a file reported as empty counts as failed, as
+        ' does one whose download ended with an error.
+        If mnBytesInFile = 0 OrElse e.Error IsNot Nothing Then
             FailedDownload()
         End If
 

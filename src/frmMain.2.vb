@@ -838,8 +838,14 @@ ErrorHandler:
 		' FreeFile gives an unused channel. It is closed right after FileReadData and before the
 		' path joins the recent-file list.
 		nChannel = FreeFile()
-		FileOpen(nChannel, sPath & sFileTitle, OpenMode.Input)
-		Call FileReadData(nChannel, sFileTitle)
+		Try
+			FileOpen(nChannel, sPath & sFileTitle, OpenMode.Input)
+			Call FileReadData(nChannel, sFileTitle)
+		Catch
+			Call FileClose(nChannel)
+			Call SMSet(0)
+			Throw
+		End Try
 		ReDim arraychFileHandle(0)
 		arraychFileHandle(0) = nChannel
 		Call FileClose(arraychFileHandle)

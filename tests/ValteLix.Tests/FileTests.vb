@@ -139,6 +139,18 @@ Public Class FileTests
         Assert.Equal(nSensor + 1S, Ui.Run(Function() Requirements.ReqsGetSpecImgSizeType()))
     End Sub
 
+    <Fact>
+    Public Sub DamagedFileStillLetsTheSpecificationBeChanged()
+        Dim szFile As String = Path.Combine(mszFolder, "damaged.SPEC")
+        SaveAs(szFile)
+        ' The file ends after the working distance's key, before its value.
+        File.WriteAllLines(szFile, File.ReadAllLines(szFile).TakeWhile(Function(l) Not l.StartsWith("""SpecCongVal.""")).Concat({"""SpecCongVal."""}).ToArray())
+        WithFileDialog(Sub() frm.tlbsplOpen.PerformButtonClick(), szFile)
+        Ui.mtErrors.Clear()     ' the read error itself still goes up, as before
+        TheProgram.EnterText(frm.txtSpecCongVal, "250")
+        Assert.Equal(250.0!, CongVal())
+    End Sub
+
     ''' <summary>Issue 12: the keys after the Mivanex block are requirements again.</summary>
     <Fact>
     Public Sub MivanexConfigurationAndTheRequirementsAfterItAreRead()

@@ -93,8 +93,12 @@ Partial Friend Class frmMain
 
         FileSaveData(nFileToSave, szFileName)
 
-        ShowFileTitle(szFileName)
         FileClose(nFileToSave)
+        If Err.Number <> 0 Then
+            MsgBox("The file could not be saved.", vbExclamation)
+            Exit Sub
+        End If
+        ShowFileTitle(szFileName)
 
         ' Add the file to the recently opened file list and sync file menus
         mcFileMenu.AddFile(szDirectory & szFileName)
@@ -476,7 +480,7 @@ notuse:
         Return szBody & szTemp & vbCrLf
     End Function
 
-    Private Sub PrintmagXPrepArrays(ByVal szPartNos() As String, ByVal szItemName() As String, ByVal sCost() As Single)
+    Private Sub PrintmagXPrepArrays(ByRef szPartNos() As String, ByRef szItemName() As String, ByRef sCost() As Single)
         ReDim szPartNos(0)
         ReDim szItemName(0)
         ReDim sCost(0)

@@ -81,19 +81,21 @@ Public Class frmMivanexAccessories
         '    passed back to invoking module
         '-----------------------------------------------------------------------
         mbDuringLoad = True
+        mbUpdate = False
+        mbChangeMade = False
 
         mnCurrSelItemOptions = -1       'indicates that nothing currently selected
-        If listAccessOptions.Count = 0 Then
-            mnCurrSelItem = -1
-        Else
-            mnCurrSelItem = 0          'within the list of accessories chosen
-        End If
         mlistAccessOptions = listAccessOptions
         mszDesc = szDesc
 
         ' Edits go to what OClone returns, and listAccess itself is only reassigned after OK.
         mlistAccess = SystemMivanexConfiguration.OClone(listAccess)
         mlistAccessBkup = SystemMivanexConfiguration.OClone(listAccess)
+        If mlistAccess.Count = 0 Then
+            mnCurrSelItem = -1
+        Else
+            mnCurrSelItem = 0          'within the list of accessories chosen
+        End If
 
         ' Blocks until the form closes. Load and every edit run inside this call.
         Me.ShowDialog()

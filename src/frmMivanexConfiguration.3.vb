@@ -293,6 +293,7 @@ Partial Public Class frmMivanexConfiguration
 
             Call UpdateCurrSysData()
             Call UpdateResults(False)
+            ChangePartLvl = True
         End If
     End Function
 

@@ -65,7 +65,7 @@ Partial Class frmOptions
         '
         'comDefault
         '
-        Me.comDefault.AccessibleRole = System.Windows.Forms.AccessibleRole.ScrollBar
+        Me.comDefault.AccessibleRole = System.Windows.Forms.AccessibleRole.PushButton
         Me.comDefault.Anchor = System.Windows.Forms.AnchorStyles.None
         Me.comDefault.Location = New System.Drawing.Point(8, 5)
         Me.comDefault.Name = "comDefault"

@@ -430,6 +430,7 @@ Public Class frmStandardSetup
         Call SLS_SyncLensInfo(lblLensCurr)
         Call DisplayFWD()
         Call DisplayMag()
+        Call DisplayRetro()
         Call DisplayCameraAdapter(True)
         Call UpdateGraphics()
         Call SMSLSSet(0)
@@ -489,7 +490,7 @@ Public Class frmStandardSetup
         szMagTyped = Trim(txtMag.Text)
 
         If StateMachine.SMGet() = 1 Then
-            Call SMSLSSet(0)
+            Call DisplayMag()
             Exit Sub
         End If
         Call StateMachine.SMSet(1)

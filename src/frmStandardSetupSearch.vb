@@ -15,10 +15,13 @@ Public Class frmStandardSetupSearch
 
         ' Marks the form as loading until the Load handler finishes populating the controls.
         mbDuringLoad = True
+        mbUpdate = False
         mtStandardLensSearch = SLS_SearchParamsGet()
+        mtStandardLensSearch.bShowSubType = mtStandardLensSearch.bShowSubType.Clone()
         ' Snapshot taken before the dialog opens, so Reset can return to the criteria the caller
         ' started with.
         mtStandardLensSearchBkup = mtStandardLensSearch
+        mtStandardLensSearchBkup.bShowSubType = mtStandardLensSearch.bShowSubType.Clone()
 
         Me.ShowDialog()
         ' True only after OK. Cancel, Esc (the CancelButton) and the window's close box all leave
@@ -77,6 +80,7 @@ Public Class frmStandardSetupSearch
         SMSLSSet(1)
         ' Restores the snapshot taken in Display.
         mtStandardLensSearch = mtStandardLensSearchBkup
+        mtStandardLensSearch.bShowSubType = mtStandardLensSearchBkup.bShowSubType.Clone()
         SetupDisplay()
         SMSLSSet(0)
     End Sub
@@ -139,7 +143,7 @@ Public Class frmStandardSetupSearch
         If Not TestTxtAsValidFloat(txtMagMostNeg, False, False) Then SyncMagMostNeg() : Exit Sub
         s = Trim$(txtMagMostNeg.Text)
         If SMGet() = 1 Then
-            SMSLSSet(0)
+            SyncMagMostNeg()
             Exit Sub
         End If
         SMSet(1)
@@ -182,7 +186,7 @@ Public Class frmStandardSetupSearch
         If Not TestTxtAsValidFloat(txtMagLeastNeg, False, False) Then SyncMagLeastNeg() : Exit Sub
         s = Trim$(txtMagLeastNeg.Text)
         If SMGet() = 1 Then
-            SMSLSSet(0)
+            SyncMagLeastNeg()
             Exit Sub
         End If
         SMSet(1)

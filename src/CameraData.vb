@@ -210,7 +210,7 @@ Module CameraData
             oCam = GetCamera(nPart)
             Dim szPDFPath As String = CameraFilesPathDataSheets()
             Dim szWholePath As String = szPDFPath & Trim(oCam.DataSheet)
-            If Dir$(szWholePath, FileAttribute.Normal) <> "" Then
+            If Trim(oCam.DataSheet) <> "" AndAlso Dir$(szWholePath, FileAttribute.Normal) <> "" Then
                 Dim lRet As Integer
                 lRet = ShellExecute(0, "open", szWholePath, "", "", _
                                 1)

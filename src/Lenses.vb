@@ -1357,8 +1357,8 @@ set_fail:
         If Trim(szPF) <> "" Then
             szF = szDirDatasheet & szPF
             nVal = ShellExecute(0, "open", szDirDatasheet & szPF, "", "", 1)
-            ' Return values below 32 are ShellExecute error codes.
-            If nVal < 32 Then ' error condition
+            ' Return values of 32 or less are ShellExecute error codes.
+            If nVal <= 32 Then ' error condition
                 Call MsgBox("Unable to load " & szPF & " from " & szDirDatasheet, MsgBoxStyle.Information)
             End If
         Else

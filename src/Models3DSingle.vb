@@ -294,7 +294,7 @@ Module Models3DSingle
         ' Show command 1 opens a normal window. hwnd 0 means the browser has no owner window.
         Ret = ShellExecute(hwnd, "open", szPathFileRemote, "", "", 1)
 
-        If Ret < 32 Then
+        If Ret <= 32 Then
             MsgBox("unable to download " & szPathFileRemote, vbInformation)
         End If
 

@@ -497,10 +497,10 @@ Module PartsList
                 pathAndFile = path & szFile
 
                 If Trim(szFile) <> "" AndAlso Dir(pathAndFile) <> "" Then
-                    ' Opens the file with the shell's default handler for its type; return values
-                    ' below 32 are error codes. nShowCmd 1 shows the window normally.
+                    ' Opens the file with the shell's default handler for its type; return values of
+                    ' 32 or less are error codes. nShowCmd 1 shows the window normally.
                     nRes = ShellExecute(0, "open", pathAndFile, "", "", 1)
-                    If nRes < 32 Then
+                    If nRes <= 32 Then
                         MsgBox("unable to load " & .szPDF & " from " & path, MsgBoxStyle.Information)
                     End If
                 Else
@@ -607,7 +607,7 @@ Module PartsList
         If Trim(sz) <> "" Then
             pathAndFile = path & sz
             nRes = ShellExecute(0, "open", path & sz, "", "", 1)
-            If nRes < 32 Then
+            If nRes <= 32 Then
                 MsgBox("unable to load " & sz & " from " & path, MsgBoxStyle.Information)
             End If
         Else

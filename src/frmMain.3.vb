@@ -35,10 +35,16 @@ Partial Friend Class frmMain
         If Dir(szFilePathTitle) <> "" Then
             'opening reqs
             nFileToLoad = FreeFile
-            FileOpen(nFileToLoad, szFilePathTitle, OpenMode.Input)
+            Try
+                FileOpen(nFileToLoad, szFilePathTitle, OpenMode.Input)
 
-            'main reading sub
-            FileReadData(nFileToLoad, sFileName)
+                'main reading sub
+                FileReadData(nFileToLoad, sFileName)
+            Catch
+                FileClose(nFileToLoad)
+                StateMachine.SMSet(0)
+                Throw
+            End Try
             FileClose(nFileToLoad)
             mcFileMenu.AddFile(szFilePathTitle) 'add the open file to the list of recently opened files
             ' Lists are synced before controls, because SyncCtrls reads the selections the lists

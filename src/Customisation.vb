@@ -635,6 +635,7 @@ Module Customisation
         szFilePath = app.Path & MVCustom_FILE
         If Dir(szFilePath) <> "" Then
             FileOpen(nFree, szFilePath, OpenMode.Input)
+            Try
             Do While Not EOF(nFree)
                 ' Each Input call reads one comma- or line-delimited field, so the file is read as
                 ' key, value pairs. An unrecognised key does not consume its value, and that value
@@ -710,7 +711,9 @@ Module Customisation
                         mbHasCustData = True
                 End Select
             Loop
+            Finally
             FileClose(nFree)
+            End Try
 
         End If
     End Sub

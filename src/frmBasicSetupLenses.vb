@@ -363,7 +363,7 @@ Public Class frmBasicSetupLenses
         Dim nLensNo As Integer
 
         ' Negative row indexes come from header cells, which carry no lens number.
-        If e.RowIndex < 0 Then Exit Sub
+        If e.RowIndex < 0 OrElse mbDuringLoad Then Exit Sub
 
         ' Obtain the hit checking lens number associated with this row
         '  and display it in the hit checking table on the parent form

@@ -79,6 +79,10 @@ Module ExcelExport
 
         Catch ex As Exception
             ' Could not start excel.
+            If Not ExcelApp Is Nothing Then
+                ExcelApp.DisplayAlerts = False
+                ExcelApp.Quit()
+            End If
             MsgBox("Unable to launch Excel" & vbCrLf & ex.Message, Microsoft.VisualBasic.MsgBoxStyle.Information, "Export Mivanex configuration to Excel")
         End Try
         '=========================================================================================

@@ -798,7 +798,9 @@ NoAfocalSystemsEscape:
 
         ' draw outer perimeter box for graphic
         graphicsAfocalLims.DrawRectangle(penAfocalLims, rectSubWin)
+        Dim imageOld As Image = picDrawing.Image
         picDrawing.Image = bitmapPartsDrg
+        If imageOld IsNot Nothing AndAlso imageOld IsNot bitmapPartsDrg Then imageOld.Dispose()
         fontForText.Dispose()
         fontForTextSmall.Dispose()
         penAfocalLims.Dispose()

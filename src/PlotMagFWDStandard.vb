@@ -112,7 +112,9 @@ Public Sub PlotMagFWD(ByVal picDrawing As PictureBox, ByRef bitmapPartsDrg As Bi
    Plot01Draw(picDrawing, objGraphics, objFont, objFontSmall, objPen, objBrush, rectPict, rectSubWin _
          , mtDrawScales, sMagTarg, sFWDTarg, tAfocalLims)
    objGraphics.DrawRectangle(objPen, rectSubWin)
+   Dim imageOld As Image = picDrawing.Image
    picDrawing.Image = bitmapPartsDrg
+   If imageOld IsNot Nothing AndAlso imageOld IsNot bitmapPartsDrg Then imageOld.Dispose()
    ' objBrush is the shared Brushes.Black and is not disposed with the rest.
    objFont.Dispose() : objFontSmall.Dispose() : objPen.Dispose() : objGraphics.Dispose()
 End Sub
@@ -364,6 +366,7 @@ Private Sub Plot00SetupGraphicsObjects(ByVal picDrawing As PictureBox, ByRef bit
    '----------------------------------------
    objBrush = Brushes.Black
    objFont = New Font("Arial", 8.0!, FontStyle.Regular)
+   objFont.Dispose()
    objFont = New Font(FontMV.FontForDrg, 8.0!, FontStyle.Regular)
    objFontSmall = New Font(FontMV.FontForDrg, 7.0!, FontStyle.Regular)
    objPen = New Pen(Color.Black, 1.0!)
@@ -502,6 +505,7 @@ Private Sub Plot03GridMag(ByVal objGraphics As Graphics, ByVal objFont As Font, 
    objGraphics.DrawString(szOutMag, objFont, objBrush, CSng(nXLabel), CSng(nYMiddle), objStringFormat)
    objPen.Color = Color.Black
    '=================================
+   objStringFormat.Dispose()
 End Sub
 
 Private Sub Plot03GridFWD(ByVal objGraphics As Graphics, ByVal objFont As Font, ByVal objFontSmall As Font _
@@ -561,6 +565,7 @@ Private Sub Plot03GridFWD(ByVal objGraphics As Graphics, ByVal objFont As Font, 
          , CSng(tRectSubWin.Left + tRectSubWin.Width / 2), cnvY(sPlotYMin) + sYPos, objStringFormat)
    objPen.Color = Color.Black
    '=================================
+   objStringFormat.Dispose()
 End Sub
 
 Private Sub Plot03cLensesSel(ByVal objGraphics As Graphics, ByVal objFontSmall As Font _
@@ -620,6 +625,7 @@ Private Sub Plot03cLensesSel(ByVal objGraphics As Graphics, ByVal objFontSmall A
    objGraphics.ResetClip()  'now restricted to grid area
    objPenMounts.Dispose()
    '=================================
+   objStringFormat.Dispose()
 End Sub
 
 Private Sub Plot03dCursor(ByVal objGraphics As Graphics, ByVal objFontSmall As Font _
@@ -653,6 +659,7 @@ Private Sub Plot03dCursor(ByVal objGraphics As Graphics, ByVal objFontSmall As F
    objPen.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
    objPen.Width = 1
    '=================================
+   objStringFormat.Dispose()
 End Sub
 
 Private Sub Plot04LensCurr(ByVal objGraphics As Graphics _
@@ -796,6 +803,7 @@ Private Sub Plot05ScaleLimButtons(ByVal objGraphics As Graphics, ByVal objFontSm
       objGraphics.DrawString(PlotScaleLimButtonText(btnOption), objFontSmall, objBrush, PlotScaleLimButtonRect(btnOption), objStringFormat)
    Next
    '=================================
+   objStringFormat.Dispose()
 End Sub
 
 Private Sub PlotScaleLimMinDecr(ByVal nScaleLimMin As PlotButOptions, ByVal nMin As Integer, ByVal nMinFull As Integer, ByVal nIncr As Integer)

@@ -725,6 +725,7 @@ Partial Module SystemMivanexConfiguration
                         rectAspect.Inflate(0, nInflateY)
                     End If
                     objGraphicsPartsDrg.DrawImage(objImagetGraphic, rectAspect)
+                    objImagetGraphic.Dispose()
                 End If
             End If
         End If

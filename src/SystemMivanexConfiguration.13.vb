@@ -400,6 +400,7 @@ Partial Module SystemMivanexConfiguration
                 lWidthPx = .Width
 
             End With
+            imDraw.Dispose()
             ' The picture's own pixel size is used as is, with no scaling to the 175 px unit
             ' width.
             Return True

@@ -306,6 +306,7 @@ Partial Module SystemMivanexVignet
         'Amount of vignetting text
         Plot06bTextVig(objGraphicsFOV, objFontSmall, objBrush, bForPrintout, rectPictOuter, rectPictMid, rectOverall, sSensorHeight, sSensorWidth, sSensorDia, _
             sFOVToUse, bDisplayCoax, bFOVCoaxNotRecom, sVigFracTot, strFormat0, bTextOverDrg)
+        strFormat0.Dispose()
 
         If Not bForPrintout Then
             Plot07CoaxZoomTypeDrawButtons(objGraphicsFOV, objFontSmall, objPen, objBrush, rectPictMid, rectOverall, nDisplayConfigTypeZoom, bDisplayCoax)

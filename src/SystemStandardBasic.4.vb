@@ -292,7 +292,9 @@ Partial Module SystemStandardBasic
         Plot00SetupGraphicsObjects(picDrawing, bitmapPartsDrg, objGraphics, objFont, objFontSmall, objPen, objBrush)
         Plot01Draw(picDrawing, objGraphics, objFont, objFontSmall, objPen, objBrush, tRectPlot, tRectSensor)
 
+        Dim imageOld As Image = picDrawing.Image
         picDrawing.Image = bitmapPartsDrg
+        If imageOld IsNot Nothing AndAlso imageOld IsNot bitmapPartsDrg Then imageOld.Dispose()
         ' objBrush is the shared system black brush and is left undisposed.
         objFont.Dispose()
         objFontSmall.Dispose()
@@ -416,6 +418,7 @@ Partial Module SystemStandardBasic
         objFontBold.Dispose()
         objBrushPrimary.Dispose()
         objBrushSec.Dispose()
+        stringFormat.Dispose()
 
         Return
     End Sub
@@ -717,6 +720,7 @@ Partial Module SystemStandardBasic
         End If
 
         objPen.Color = System.Drawing.Color.Black
+        stringFormatJustification.Dispose()
 
 
         Return

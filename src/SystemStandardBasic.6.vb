@@ -636,6 +636,7 @@ Partial Module SystemStandardBasic
             End Select
         Next nBox
         objGraphics.ResetClip()
+        tSFTemp.Dispose()
         Exit Sub
     End Sub
 

@@ -102,6 +102,7 @@ Partial Module SystemStandardBasic
             Plot06DiffractionLimitLadder(objGraphics, objFontSmall, objPen, objBrush, nXPixR, sFNos, nYPix, False, sizeOfString, rectClip)
 
         End With
+        stringFormat.Dispose()
 
     End Sub
 
@@ -216,6 +217,7 @@ Partial Module SystemStandardBasic
         objGraphics.DrawString(strText, objFontSmall, brushTextCutoff, nTextR, nYText, stringFormat)
 
         objGraphics.ResetClip()
+        stringFormat.Dispose()
 
     End Sub
 
@@ -394,6 +396,7 @@ Partial Module SystemStandardBasic
 
             Next nAxisType
         Next nPlotType
+        stringFormat.Dispose()
 
     End Sub
 

@@ -122,7 +122,9 @@ Module SystemStandardVignet
 
             Plot01Draw(objGraphicsFOV, objFont, objFontSmall, objPen, objBrush, False, rectBorderMid, rectBorderInner, tVignetFOVData, mtDrawScales)
 
+            Dim imageOld As Image = picDrawing.Image
             picDrawing.Image = bitmapFOV
+            If imageOld IsNot Nothing AndAlso imageOld IsNot bitmapFOV Then imageOld.Dispose()
 
             objFont.Dispose()
             objFont = Nothing
@@ -193,6 +195,7 @@ Module SystemStandardVignet
         '-----------------------------------------------
         Plot06bTextVig(objGraphicsFOV, objFontSmall, objBrush, bForPrintout, rectPictOuter, rectPictInner, _
          tLensFOVData, sSensorHeight, sSensorWidth, sSensorDia, sFOVToUse, bFOVCoaxNotRecom, sKeyDimFrac, objStringFormat, bTextOverDrg)
+        objStringFormat.Dispose()
 
         '-----------------------------------------------
     End Sub

@@ -165,7 +165,9 @@ Partial Public Class frmMivanexConfiguration
 				
 				' When no picture is found, the picture cell keeps whatever it held.
 				If bHasPicture Then
-					imgPart = SystemConfigDrgs.ScaleImage(imgPart, 90)
+					Dim imgOrig As Image = imgPart
+					imgPart = SystemConfigDrgs.ScaleImage(imgOrig, 90)
+					imgOrig.Dispose()
 					If SystemMivanexConfiguration.CompDrgShowInSpreadGet() = SystemMivanexConfiguration.DrgShowCompsInSpread.PICS_MIN_HEIGHT Then
 						' Under PICS_MIN_HEIGHT a portrait picture is given a quarter turn so the
 						' row stays low; a 60 x 90 image becomes 90 x 60. Landscape and square

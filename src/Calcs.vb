@@ -323,7 +323,7 @@ Err_CalcRes:
         CalcRes_afocal.sImgDist = tLens.tAfocal.sEFL_tube
 
 
-        CalcRes_afocal.sTrack = tLens.tAfocal.sFWD + tLens.sLenn + tLens.tAfocal.sFFD
+        CalcRes_afocal.sTrack = tLens.tAfocal.sFWD + tLens.sLensLength + tLens.tAfocal.sFFD
 
         CalcRes_afocal.bCalcValid = True
 

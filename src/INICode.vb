@@ -616,7 +616,7 @@ Public Module INICode
         Dim bVersLEq22 As Boolean
         Dim bNetUseFocusUnitSoln As Boolean
         Dim szTmp As String
-        Dim sUMC As Short
+        Dim nCofCDefItem As Short
         Dim nTmp As Integer
         Dim netAfocal As PlotMagFWDAfocal.AfocalConstraints
 
@@ -653,9 +653,9 @@ Public Module INICode
             gReq.sImgDimDiaCust = CSng(Math.Sqrt(gReq.sImgDimHeightCust ^ 2 + gReq.sImgDimWidthCust ^ 2))
 
             gReq.bSpecImgIsLineScan = CBool(ReadFromINIString(INI_SECT_REQ, INI_REQ_SPEC_IMG_LINE_SENSOR, INIBoolToIntStr(False)))
-            sUMC = ValteLixConsts.CofCValueDefItem()
+            nCofCDefItem = ValteLixConsts.CofCValueDefItem()
             gReq.sSpecCircOfConf = CSng(ReadFromINIString(INI_SECT_REQ, INI_REQ_SPEC_CIRC_OF_CONFUSE, _
-                                                              CStr(ValteLixConsts.CofCPresetValue(sUMC))))  ' 09/17/2009 standard value is now 0.25 mm, not 0.5
+                                                              CStr(ValteLixConsts.CofCPresetValue(nCofCDefItem))))  ' 09/17/2009 standard value is now 0.25 mm, not 0.5
 
             gReq.nLINOCameraAdapter = CShort(ReadFromINIInt(INI_SECT_REQ, INI_REQ_CAMERA_ADAPT_TYPE))
             gReq.sLINOCamBodyCustLen = CSng(ReadFromINIString(INI_SECT_REQ, INI_REQ_CAMERA_BODY_CUST_LEN_VAL, CStr(17.5)))

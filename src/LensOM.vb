@@ -168,7 +168,7 @@ Friend Module LensOM
 #End If
 
     Public Function getOMLensLenDef(ByRef tLens As LensData) As Single
-        getOMLensLenDef = tLens.sLenn
+        getOMLensLenDef = tLens.sLensLength
     End Function
 
     Public Function getOMLensLen(ByRef tLens As LensData, ByVal sMag As Single) As Single

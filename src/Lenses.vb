@@ -96,7 +96,7 @@ Module Lenses
         Dim s_HFront As Single
         Dim sFNosInfin As Single
         Dim sMOD As Single ' @ Mag=0
-        Dim sLenn As Single
+        Dim sLensLength As Single
         Dim sHdRange As Single
         Dim sHdFrig0809 As Single
         Dim s_Back As Single
@@ -887,7 +887,7 @@ set_fail:
             Input(nFilenumber, tLensData.s_FocalLen)
             Input(nFilenumber, tLensData.sFNosInfin)
             Input(nFilenumber, tLensData.sMOD)
-            Input(nFilenumber, tLensData.sLenn)
+            Input(nFilenumber, tLensData.sLensLength)
             Input(nFilenumber, tLensData.s_HdMagOptimal)
             Input(nFilenumber, tLensData.sImgSizeDesign)
             Input(nFilenumber, tLensData.s_Back)
@@ -1032,7 +1032,7 @@ set_fail:
             Input(nFilenumber, tLensData.tAfocal.sFFD)
             Input(nFilenumber, tLensData.tAfocal.sNA_tube)
 
-            Input(nFilenumber, tLensData.sLenn)  ' used as FWDInfin eff 0
+            Input(nFilenumber, tLensData.sLensLength)  ' used as FWDInfin eff 0
             Input(nFilenumber, tLensData.sImgSizeDesign)
             ' This must follow the EFL reads above, because CalcMagAfocal uses
             ' tAfocal.sEFL_tube and sEFL_obj. Min and max are set equal, so Mag mid and Mag
@@ -1109,7 +1109,7 @@ set_fail:
             Input(nFilenumber, tLensData.tAfocal.sFFD)
             Input(nFilenumber, tLensData.tAfocal.sNA_tube)
 
-            Input(nFilenumber, tLensData.sLenn)  ' used as FWDInfin eff 0
+            Input(nFilenumber, tLensData.sLensLength)  ' used as FWDInfin eff 0
             Input(nFilenumber, tLensData.sImgSizeDesign)
             tLensData.sMagMin = CalcMagAfocal(tLensData)
             tLensData.sMagMax = tLensData.sMagMin

@@ -1789,19 +1789,19 @@ Module PrintData
         PrintText(objGraphics, rectMargin, szFontName, sFontSize, fontStyle, H1_TXT_LEFT, sY, StringAlignment.Near, szPrintComp)
 
         'Footer notes box below the two lines of contact data
-        Dim rectFootSal As Rectangle
+        Dim rectFootMessage As Rectangle
         Dim nYNotesTop As Integer
 
         ' The message box starts below the two contact lines: 12 + 2 line heights. Both lines
         ' are assumed to be as tall as the first.
         nYNotesTop = CInt(nSpacerV + (nHeightTextLine * 2))
-        rectFootSal = rectFoot
-        rectFootSal.Width = rectFootSal.Width - (2 * H1_TXT_LEFT)
-        rectFootSal.Height = rectFootSal.Height - nYNotesTop
-        rectFootSal.X += H1_TXT_LEFT
-        rectFootSal.Y += nYNotesTop
+        rectFootMessage = rectFoot
+        rectFootMessage.Width = rectFootMessage.Width - (2 * H1_TXT_LEFT)
+        rectFootMessage.Height = rectFootMessage.Height - nYNotesTop
+        rectFootMessage.X += H1_TXT_LEFT
+        rectFootMessage.Y += nYNotesTop
         szPrintComp = Customisation.CustomForPrintGet(Customisation.CustomData.CD_CustPrintMessage) ' Salutory Statements
-        PrintTextIntoBox(objGraphics, rectFootSal, szFontName, sFontSize, fontStyle, StringAlignment.Near, szPrintComp)
+        PrintTextIntoBox(objGraphics, rectFootMessage, szFontName, sFontSize, fontStyle, StringAlignment.Near, szPrintComp)
 
     End Sub
 #End Region
@@ -1878,14 +1878,14 @@ Module PrintData
                                            ByVal lTxtHgt As Integer, _
                                            ByVal nFontWeight As FontStyle)
 
-        Dim bIsCompJoy As Boolean
+        Dim bHasSysCtrlFocus As Boolean
         Dim nCountComponents As Integer
         Dim tList As List(Of String) = New List(Of String) From {}
         Dim tListCont As List(Of String) = New List(Of String) From {}
         Dim caption As String
         Dim nMultQuant As Integer
 
-        SystemMivanexConfiguration.SysCtrlPartsAllGet(tList, tListCont, bIsCompJoy, nCountComponents)
+        SystemMivanexConfiguration.SysCtrlPartsAllGet(tList, tListCont, bHasSysCtrlFocus, nCountComponents)
         caption = ""
 
         ' With no control components the section is omitted. Counts other than 0 to 2 leave
@@ -1900,7 +1900,7 @@ Module PrintData
         End Select
         PrintPage02ConfigMivanexSubHeader(objGraphics, rectMargin, szFontName, sFontSize, sY, lTxtHgt, "Stepper control sub-system")
         ' The joystick-related list is printed first, always with quantity 1.
-        If bIsCompJoy Then
+        If bHasSysCtrlFocus Then
             PrintPage02ConfigMivanexList(objGraphics, rectMargin, _
                                        szFontName, _
                                        sFontSize, nFontWeight, sY, lTxtHgt, _

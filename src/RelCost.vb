@@ -719,14 +719,14 @@ NoFile:
         Dim nLens As Short
         Dim nFocusAxis As Short
         Dim sCost As Single
-        Dim szKembo As String = ""
+        Dim szFocusType As String = ""
         Dim szPartNos As String = ""
         Dim szUiPartNos As String = ""
 
         nLens = Systems.GetSysDataLensFamily(lSystem)
         nFocusAxis = Systems.GetSysDataFocusType(lSystem)
         If Requirements.ReqsUseLINOFocuser(nLens, nFocusAxis) Then
-            Systems.SysCaptionFocuserPartNos(lSystem, nLens, nFocusAxis, szKembo, szPartNos)
+            Systems.SysCaptionFocuserPartNos(lSystem, nLens, nFocusAxis, szFocusType, szPartNos)
             szUiPartNos = Customisation.CustomPartNos_UIOnly(szPartNos)
             sCost = GetCost(szPartNos)
             szDesc = szDesc & szUiPartNos & vbTab & "Focuser" & vbTab & "1x" & vbTab & GetCurrSymb() & CStr(sCost) & vbCrLf

@@ -76,10 +76,10 @@ End Function
 
 Private Sub AddCostForItem(ByRef szKeyPartNos As String, ByRef sCost As Single)
 
-	Dim szTrimmedKey As String = CNM(szKeyPartNos)
+	Dim szTrimmedKey As String = PartNosLessLastChar(szKeyPartNos)
 
-	If szTrimmedKey = CNM("28-21-02-001") OrElse szTrimmedKey = CNM("28-21-05-001") OrElse szTrimmedKey = CNM("28-21-11-001") _
-	OrElse szTrimmedKey = CNM("28-21-50-001") Then
+	If szTrimmedKey = PartNosLessLastChar("28-21-02-001") OrElse szTrimmedKey = PartNosLessLastChar("28-21-05-001") OrElse szTrimmedKey = PartNosLessLastChar("28-21-11-001") _
+	OrElse szTrimmedKey = PartNosLessLastChar("28-21-50-001") Then
 
 		' The comparison ignores the last character, so "28-21-02-000" matches and is stored as
 		' "28-21-02-001". The key is ByRef, so the caller's string changes too.
@@ -95,7 +95,7 @@ Private Sub AddCostForItem(ByRef szKeyPartNos As String, ByRef sCost As Single)
 End Sub
 
 ''==========================================Comparitive String Functions===================
-Private Function CNM(ByVal szIn As String) As String
+Private Function PartNosLessLastChar(ByVal szIn As String) As String
 	' One character is always dropped from a non-empty input; an empty input stays empty.
 	Dim sKeyLen As Integer = Len(szIn)
 	Dim szTrimmedKey As String = ""

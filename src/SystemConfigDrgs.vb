@@ -16,7 +16,7 @@ Friend Module SystemConfigDrgs
 
         Dim szDrgKey As String
 
-        szDrgKey = MX_DrgKeyEleGIndiv(szPartNos)
+        szDrgKey = MX_DrgKeyEleIndiv(szPartNos)
         ' A Nothing or empty key compares equal to Nothing here, so it goes straight to the
         ' placeholder without trying the grouped key.
         If szDrgKey <> Nothing Then

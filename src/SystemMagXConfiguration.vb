@@ -1963,14 +1963,14 @@ Partial Module SystemMagXConfiguration
 
     ''' <summary>
     ''' Writes the one line the MX_GetCost call before it appended to szDesc (part code,
-    ''' description, quantity and cost split by tabs) as a grid row in the group colour bColOek,
+    ''' description, quantity and cost split by tabs) as a grid row in the group colour lColourGroup,
     ''' then clears szDesc so the next MX_GetCost call starts empty. A part with a 3D model gets
     ''' "Download" in the solid model column, the model name in that cell's Tag, and is listed once
     ''' in col3DModels (keyed by model name) and t3DModels for the download dialog. Caller resets
     ''' both before the first row: col3DModels empty, t3DModels with one empty element 0, which the
     ''' first model fills.
     ''' </summary>
-    Private Sub MX_SplitCost(ByRef nRow As Short, ByRef grdCostsNet As DataGridView, ByRef szDesc As String, ByVal sz3DModel As String, ByVal bColOek As Color, ByRef t3DModels() As Models3DMultiple.Model3DInfo, ByRef col3DModels As Collection)
+    Private Sub MX_SplitCost(ByRef nRow As Short, ByRef grdCostsNet As DataGridView, ByRef szDesc As String, ByVal sz3DModel As String, ByVal lColourGroup As Color, ByRef t3DModels() As Models3DMultiple.Model3DInfo, ByRef col3DModels As Collection)
 
         Dim vSplit() As String
         Dim szRow(RES_COLS_MAGX.enCC4_SOLIDMODEL) As String
@@ -1994,7 +1994,7 @@ Partial Module SystemMagXConfiguration
             With grdCostsNet.Rows
                 .Add()
                 With .Item(nRow)
-                    .DefaultCellStyle.BackColor = bColOek
+                    .DefaultCellStyle.BackColor = lColourGroup
                     .SetValues(szRow)
                     With .Cells.Item(RES_COLS_MAGX.enCC4_SOLIDMODEL)
                         If sz3DModel = "" Then
@@ -2022,10 +2022,10 @@ Partial Module SystemMagXConfiguration
     Public Sub MX_GridPartsCAToObj(lSystem As Long, ByRef grdCostsNet As DataGridView, ByRef nRow As Short, ByRef sCostCuml As Single, ByRef szDesc As String, ByRef t3DModels() As Models3DMultiple.Model3DInfo, ByRef col3DModels As Collection, Optional ByRef sz3DModel As String = "")
 
         Dim szLens As String = ""
-        Dim bColOek As Color
+        Dim lColourGroup As Color
 
         szLens = Systems.GetSysDataLensPartNos(lSystem)
-        bColOek = Color.AliceBlue
+        lColourGroup = Color.AliceBlue
 
         'reset row pointer for the grid
         grdCostsNet.Rows.Clear()
@@ -2035,34 +2035,34 @@ Partial Module SystemMagXConfiguration
 
         '=========================================
         MX_GetCostGr5CA(lSystem, sCostCuml, szDesc, sz3DModel)
-        MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, bColOek, t3DModels, col3DModels)
+        MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, lColourGroup, t3DModels, col3DModels)
 
         MX_GetCostTubeLens(lSystem, szLens, sCostCuml, szDesc, sz3DModel)
-        MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, bColOek, t3DModels, col3DModels)
+        MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, lColourGroup, t3DModels, col3DModels)
 
         MX_GetCostGr1BaseUnit(lSystem, sCostCuml, szDesc, sz3DModel)
-        MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, bColOek, t3DModels, col3DModels)
+        MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, lColourGroup, t3DModels, col3DModels)
 
         'dic
         If RuleBaseUnitAllowGr4DIC(Gr1BaseUnit, szLens) And Gr4ItemsUsed(OrderGr4Misc.ORDER_MISC_2_DIC) Then
             MX_GetCostGr4Item(lSystem, OrderGr4Misc.ORDER_MISC_2_DIC, sCostCuml, szDesc, sz3DModel)
-            MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, bColOek, t3DModels, col3DModels)
+            MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, lColourGroup, t3DModels, col3DModels)
         End If
 
         'piezo
         If RuleBaseUnitAllowGr4PiezoUnit(Gr1BaseUnit) And Gr4ItemsUsed(OrderGr4Misc.ORDER_MISC_0_PIEZO) Then
             MX_GetCostGr4Item(lSystem, OrderGr4Misc.ORDER_MISC_0_PIEZO, sCostCuml, szDesc, sz3DModel)
-            MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, bColOek, t3DModels, col3DModels)
+            MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, lColourGroup, t3DModels, col3DModels)
 
         End If
 
         MX_GetCostObjective(lSystem, szLens, sCostCuml, szDesc, sz3DModel)
-        MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, bColOek, t3DModels, col3DModels)
+        MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, lColourGroup, t3DModels, col3DModels)
 
         'dark and darkfield
         If RuleBaseUnitAllowGr4DarkField(Gr1BaseUnit) And Gr4ItemsUsed(OrderGr4Misc.ORDER_MISC_1_DARKFIELD) Then
             MX_GetCostGr4Item(lSystem, OrderGr4Misc.ORDER_MISC_1_DARKFIELD, sCostCuml, szDesc, sz3DModel)
-            MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, bColOek, t3DModels, col3DModels)
+            MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, lColourGroup, t3DModels, col3DModels)
         End If
 
 
@@ -2071,14 +2071,14 @@ Partial Module SystemMagXConfiguration
     Public Sub MX_GridPartsGr2LightChain(lSystem As Long, ByRef grdCostsNet As DataGridView, ByRef nRow As Short, ByRef sCostCuml As Single, ByRef szDesc As String, ByRef t3DModels() As Models3DMultiple.Model3DInfo, ByRef col3DModels As Collection, Optional ByRef sz3DModel As String = "")
 
         Dim bUseExtra As Boolean
-        Dim bColOek As Color
+        Dim lColourGroup As Color
         Dim nItemChk As Integer
         Dim bComp As OrderGr2LightSourceOptions
         Dim bChkItem As Boolean
 
         If RuleBaseUnitAllowLightChain(Gr1BaseUnit) Then      'not needed as string match covers it, but report if not to screen
 
-            bColOek = Color.Cornsilk
+            lColourGroup = Color.Cornsilk
 
             bComp = Gr2LightSourceOption
             bUseExtra = RuleBaseUnitAllowIllumTubeInLightChain(Gr1BaseUnit)
@@ -2086,7 +2086,7 @@ Partial Module SystemMagXConfiguration
 
                 Case OrderGr2LightSourceOptions.ORDER_LSOP_2_XCITE, OrderGr2LightSourceOptions.ORDER_LSOP_1_FIBER_ONLY
                     MX_GetCostGr2LightSourceOption(lSystem, sCostCuml, szDesc, sz3DModel)
-                    MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, bColOek, t3DModels, col3DModels)
+                    MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, lColourGroup, t3DModels, col3DModels)
 
             End Select
 
@@ -2098,7 +2098,7 @@ Partial Module SystemMagXConfiguration
                 If nItemChk = OrderGr2LightChain.ORDER_LS_3_ILLUM_TUBE Then bChkItem = bChkItem And bUseExtra
                 If bChkItem Then
                     MX_GetCostGr2LightChain(lSystem, nItemChk, sCostCuml, szDesc, sz3DModel)
-                    MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, bColOek, t3DModels, col3DModels)
+                    MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModel, lColourGroup, t3DModels, col3DModels)
                 End If
 
             Next nItemChk
@@ -2109,24 +2109,24 @@ Partial Module SystemMagXConfiguration
 
     Public Sub MX_GridPartsGr3FilterPair(lSystem As Long, ByRef grdCostsNet As DataGridView, ByRef nRow As Short, ByRef sCostCuml As Single, ByRef szDesc As String, ByRef t3DModels() As Models3DMultiple.Model3DInfo, ByRef col3DModels As Collection, Optional ByRef sz3DModelA As String = "", Optional ByRef sz3DModelB As String = "")
 
-        Dim bColOek As Color
+        Dim lColourGroup As Color
 
-        bColOek = Color.MintCream
+        lColourGroup = Color.MintCream
 
         If RuleBaseUnitAllowFilterPair(Gr1BaseUnit) Then
 
             If Gr3FilterPair <> MAGX_FILTERS_POL.FPP2_PD Then
                 'if have identical items
                 MX_GetCostGr3FilterPairMatchedItems(lSystem, Gr3FilterA, sCostCuml, szDesc, sz3DModelA)
-                MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModelA, bColOek, t3DModels, col3DModels)
+                MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModelA, lColourGroup, t3DModels, col3DModels)
 
             Else
                 'if have non identical items
                 zMX_GetCostGr3FilterPairItem(lSystem, Gr3FilterA, sCostCuml, szDesc, sz3DModelA)
-                MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModelA, bColOek, t3DModels, col3DModels)
+                MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModelA, lColourGroup, t3DModels, col3DModels)
 
                 zMX_GetCostGr3FilterPairItem(lSystem, Gr3FilterB, sCostCuml, szDesc, sz3DModelB)
-                MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModelB, bColOek, t3DModels, col3DModels)
+                MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModelB, lColourGroup, t3DModels, col3DModels)
 
             End If
 
@@ -2136,18 +2136,18 @@ Partial Module SystemMagXConfiguration
 
     Public Sub MX_GridPartsGr4X95(lSystem As Long, ByRef grdCostsNet As DataGridView, ByRef nRow As Short, ByRef sCostCuml As Single, ByRef szDesc As String, ByRef t3DModels() As Models3DMultiple.Model3DInfo, ByRef col3DModels As Collection, Optional ByRef sz3DModelA As String = "", Optional ByRef sz3DModelB As String = "")
 
-        Dim bColOek As Color
-        bColOek = Color.MistyRose
+        Dim lColourGroup As Color
+        lColourGroup = Color.MistyRose
 
         'X95
         If RuleBaseUnitAllowGr4X95MountDA(Gr1BaseUnit) And Gr4ItemsUsed(OrderGr4Misc.ORDER_MISC_4_X95_MOUNT_DA) Then
             MX_GetCostGr4Item(lSystem, OrderGr4Misc.ORDER_MISC_4_X95_MOUNT_DA, sCostCuml, szDesc, sz3DModelA)
-            MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModelA, bColOek, t3DModels, col3DModels)
+            MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModelA, lColourGroup, t3DModels, col3DModels)
         End If
 
         If RuleBaseUnitAllowGr4X95Carrier(Gr1BaseUnit) And Gr4ItemsUsed(OrderGr4Misc.ORDER_MISC_3_X95_CARRIER) Then
             MX_GetCostGr4Item(lSystem, OrderGr4Misc.ORDER_MISC_3_X95_CARRIER, sCostCuml, szDesc, sz3DModelA)
-            MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModelA, bColOek, t3DModels, col3DModels)
+            MX_SplitCost(nRow, grdCostsNet, szDesc, sz3DModelA, lColourGroup, t3DModels, col3DModels)
         End If
 
     End Sub

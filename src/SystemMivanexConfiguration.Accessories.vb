@@ -385,13 +385,13 @@ Partial Module SystemMivanexConfiguration
         ' Does nothing before AccessoriesSetupLists has run or while the list is empty.
         If listLvl3ZM Is Nothing Then Exit Sub
         If listLvl3ZM.Count = 0 Then Exit Sub
-        Dim bHaveFose As Boolean = AccessoryListContains(mListAccessLvl(MIVANEX_LEVEL.LVL3_ZOOM_MODULE), OPTM_GR4_LFMOD_FLUOR_HOLDER_UPPER)
+        Dim bHaveFluorHolder As Boolean = AccessoryListContains(mListAccessLvl(MIVANEX_LEVEL.LVL3_ZOOM_MODULE), OPTM_GR4_LFMOD_FLUOR_HOLDER_UPPER)
         If ConfigTypeAnalysis = MIVANEX_CONFIG_TYPE_ANALYSIS.FLUORESCENSE Then
-            If Not bHaveFose Then
+            If Not bHaveFluorHolder Then
                 AccessoryListAdd(listLvl3ZM, OPTM_GR4_LFMOD_FLUOR_HOLDER_UPPER, MIVANEX_ACCESS_HANDEDNESS.NONE, True)
             End If
         Else
-            If bHaveFose Then
+            If bHaveFluorHolder Then
                 AccessoryListRemove(listLvl3ZM, OPTM_GR4_LFMOD_FLUOR_HOLDER_UPPER)
             End If
         End If

@@ -551,7 +551,7 @@ Partial Module SystemMivanexConfiguration
     '   Version: V4.9.0   27th September 2011
 
     Private Sub MX_Model4Draw_PartAsMirrorCube(ByRef tPart As DrawItem, objGraphicsPartsDrg As System.Drawing.Graphics, objBrush As Brush, objFont As Font, objPen As Pen, bTextInRect As Boolean, ByRef bFirstItem As Boolean)
-        Dim bDMA0Base As Boolean
+        Dim bDrawMirrorSolid As Boolean
         Dim bGreen As Boolean
         Dim nMirrorDirn As DrawMirrorDirn
         Dim szPartName As String
@@ -583,7 +583,7 @@ Partial Module SystemMivanexConfiguration
                 End Select
             End If
 
-            bDMA0Base = True
+            bDrawMirrorSolid = True
 
             szPartName = tPart.szPartNos
             szPart = Customisation.CustomPartNos_UIOnly(szPartName)
@@ -592,7 +592,7 @@ Partial Module SystemMivanexConfiguration
             ' The 50/50 cube is shown as a dotted diagonal only, with no box, part number or
             ' description.
             If tPart.szPartNos = OPTM_ACCESSORY_50_50_CUBE Then
-                bDMA0Base = False
+                bDrawMirrorSolid = False
                 szPartName = ""
                 szDesc = ""
                 bGreen = True
@@ -604,10 +604,10 @@ Partial Module SystemMivanexConfiguration
             End If
             If tPart.szPartNos <> OPTM_ACCESSORY_50_50_CUBE Then
 
-                MX_Model4Draw_Rect(objGraphicsPartsDrg, objPen, tPart.tSCRect, szPartName, tPart.tDirnEnd, tPart.nHand, bGreen, nMirrorDirn, bDMA0Base, tPart.lColour)
+                MX_Model4Draw_Rect(objGraphicsPartsDrg, objPen, tPart.tSCRect, szPartName, tPart.tDirnEnd, tPart.nHand, bGreen, nMirrorDirn, bDrawMirrorSolid, tPart.lColour)
                 If Not InDiagCompDrgsShowGet() Then MX_Model4Draw_TextForRect(objGraphicsPartsDrg, objBrush, objFont, objPen, tPart.tSCRect, szPart, szDesc, bTextInRect)
             Else
-                MX_Model4Draw_Mirror(objGraphicsPartsDrg, objPen, tPart.tSCRect, nMirrorDirn, bDMA0Base)
+                MX_Model4Draw_Mirror(objGraphicsPartsDrg, objPen, tPart.tSCRect, nMirrorDirn, bDrawMirrorSolid)
             End If
         End If
 
@@ -762,14 +762,13 @@ Partial Module SystemMivanexConfiguration
             Dim szLine As String = szText1 & " " & szText2
             MX_DrawText(szLine, objGraphicsPartsDrg, objFont, objBrush, rect, StringAlignment.Center, StringAlignment.Center)
         Else
-            Dim nMidY As Integer
+            Dim nMidX As Integer
             Dim nBottY As Integer
             Dim nPosx, nPosY As Integer
 
             nBottY = rect.Bottom
-            ' nMidY holds the horizontal centre of the box, not a Y value.
-            nMidY = rect.Left + rect.Width / 2
-            nPosx = CInt(nMidY)
+            nMidX = rect.Left + rect.Width / 2
+            nPosx = CInt(nMidX)
             nPosY = nBottY + 3
             MX_DrawText(szText1, objGraphicsPartsDrg, objFont, objBrush, nPosx, nPosY, StringAlignment.Center)
             ' The second line is placed 12 pixels below the first.

@@ -435,9 +435,9 @@ Partial Module SystemMivanexConfiguration
         szFontFace = FontMV.FontForDrg
         Dim fontPartLabel As Font = New Font(szFontFace, 8, FontStyle.Regular)
         Dim fontTypeLabel As Font = New Font(szFontFace, 7, FontStyle.Regular)
-        Dim penLKWFrameSystem As Pen = New Pen(Color.CadetBlue, 2)
-        penLKWFrameSystem.DashStyle = Drawing2D.DashStyle.Solid
-        penLKWFrameSystem.LineJoin = Drawing2D.LineJoin.Round
+        Dim penFrameSystem As Pen = New Pen(Color.CadetBlue, 2)
+        penFrameSystem.DashStyle = Drawing2D.DashStyle.Solid
+        penFrameSystem.LineJoin = Drawing2D.LineJoin.Round
         Dim objGraphicsPartsDrg As Graphics
         ' A new bitmap is handed back through bitmapPartsDrg and shown in picDrawing. The caller
         ' owns it, and it must stay undisposed while the picture box displays it.
@@ -450,15 +450,15 @@ Partial Module SystemMivanexConfiguration
         ' For example, a 400x300 picture gives an active area of 370x265 at (15,15).
         rectActive = New Rectangle(15, 15, rectPic.Width - 30, rectPic.Height - 30 - 5)
 
-        MX_DrawSystem(lSystem, objGraphicsPartsDrg, brushBlack, fontPartLabel, fontTypeLabel, penLKWFrameSystem, rectPic, rectActive, True)
+        MX_DrawSystem(lSystem, objGraphicsPartsDrg, brushBlack, fontPartLabel, fontTypeLabel, penFrameSystem, rectPic, rectActive, True)
 
-        MX_DrawButtons(objGraphicsPartsDrg, fontTypeLabel, penLKWFrameSystem, brushBlack, rectPic, rectActive)
+        MX_DrawButtons(objGraphicsPartsDrg, fontTypeLabel, penFrameSystem, brushBlack, rectPic, rectActive)
         picDrawing.Image = bitmapPartsDrg
 
         'Dispose
         fontPartLabel.Dispose()
         fontTypeLabel.Dispose()
-        penLKWFrameSystem.Dispose()
+        penFrameSystem.Dispose()
         ' The Graphics is disposed, but the bitmap stays alive as the picture's image.
         objGraphicsPartsDrg.Dispose()
 
@@ -468,9 +468,9 @@ Partial Module SystemMivanexConfiguration
         Dim brushBlack As Brush = Brushes.Black
         Dim fontPartLabel As Font = New Font(FontMV.FontForDrg, 8, FontStyle.Regular)
         Dim fontTypeLabel As Font = New Font(FontMV.FontForDrg, 7, FontStyle.Regular)
-        Dim penLKWFrameSystem As Pen = New Pen(Color.CadetBlue, 2)
-        penLKWFrameSystem.DashStyle = Drawing2D.DashStyle.Solid
-        penLKWFrameSystem.LineJoin = Drawing2D.LineJoin.Round
+        Dim penFrameSystem As Pen = New Pen(Color.CadetBlue, 2)
+        penFrameSystem.DashStyle = Drawing2D.DashStyle.Solid
+        penFrameSystem.LineJoin = Drawing2D.LineJoin.Round
         Dim nHeightOthers As Integer
         Dim tRectActive As Rectangle
         tRectActive = Nothing
@@ -482,12 +482,12 @@ Partial Module SystemMivanexConfiguration
         tRectActive.Height = tRectPict.Height - nHeightOthers
         tRectActive.Y = tRectPict.Top + nHeightHeader + nSmallGap
 
-        MX_DrawSystem(lSystem, objGraphicsPartsDrg, brushBlack, fontPartLabel, fontTypeLabel, penLKWFrameSystem, tRectPict, tRectActive, False)
+        MX_DrawSystem(lSystem, objGraphicsPartsDrg, brushBlack, fontPartLabel, fontTypeLabel, penFrameSystem, tRectPict, tRectActive, False)
 
         'Dispose
         fontPartLabel.Dispose()
         fontTypeLabel.Dispose()
-        penLKWFrameSystem.Dispose()
+        penFrameSystem.Dispose()
     End Sub
 #End Region
 

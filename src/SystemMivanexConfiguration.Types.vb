@@ -249,9 +249,9 @@ Partial Module SystemMivanexConfiguration
         ''' <summary>
         ''' bDefined stays False and all sizes stay 0; only the two graphic keys are set.
         ''' </summary>
-        Public Sub New(ByVal szUfdef As String)
-            szGraphicKeyGrouped = szUfdef
-            szGraphicKeyIndiv = szUfdef
+        Public Sub New(ByVal szGraphicKey As String)
+            szGraphicKeyGrouped = szGraphicKey
+            szGraphicKeyIndiv = szGraphicKey
         End Sub
     End Structure
 
@@ -526,7 +526,7 @@ Partial Module SystemMivanexConfiguration
         Return MX_DrawGetDrgDim(szPartNos).szGraphicKeyGrouped
     End Function
 
-    Public Function MX_DrgKeyEleGIndiv(ByVal szPartNos As String) As String
+    Public Function MX_DrgKeyEleIndiv(ByVal szPartNos As String) As String
         Return MX_DrawGetDrgDim(szPartNos).szGraphicKeyIndiv
     End Function
 

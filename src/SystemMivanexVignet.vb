@@ -357,14 +357,14 @@ Partial Module SystemMivanexVignet
         Dim sMaxFOV_YTMP As Single
         Dim szCoaxRecomPrec As String = ""
 
-        SystemMivanex.getFOVData(tLensTypesNums, nBranch, nDisplayConfigTypeZoom, sSensorHeight, sSensorWidth, sSensorDia, sFOVCoax, sFOVNonCoax, szCoaxRecomPrec)
+        SystemMivanex.getFOVData(tLensTypesNums, nBranch, nDisplayConfigTypeZoom, sSensorHeight, sSensorWidth, sSensorDia, sFOVNonCoax, sFOVCoax, szCoaxRecomPrec)
         ' Only the exact code "NR" marks coax as not recommended. Anything else leaves the flag as
         ' the caller set it.
         If szCoaxRecomPrec = "NR" Then bFOVCoaxNotRecom = True
         If Not bDisplayCoax Then
-            sFOVToUse = sFOVCoax
-        Else
             sFOVToUse = sFOVNonCoax
+        Else
+            sFOVToUse = sFOVCoax
         End If
         ' Both half-extents take the larger of sensor and field circle, so whichever is bigger
         ' sets the drawing size. For example, a sensor of 8 x 6 with a field of 10 gives 5 and 5.

@@ -457,7 +457,7 @@ Partial Module SystemStandardBasic
         Dim nYMin As Int32, nYMax As Int32, nYMinP As Int32, nYMaxM As Int32, nIntY As Int32
         Dim nPlot As Int32, nAx As Int32
         Dim nPlotRI As Int32, nAxRI As Int32
-        Dim bHitMouseOverOuank As Boolean, bHitMouseOverAxis As Boolean
+        Dim bHitMouseOverOutline As Boolean, bHitMouseOverAxis As Boolean
         Dim sngYVal As Single
         Dim nHitCode As BasicHitChkOptions
         Dim sensorHitChkOptions As BasicHitChkOptions
@@ -470,8 +470,8 @@ Partial Module SystemStandardBasic
 
         For nPlotType = PlotType.DIMENSIONS To PlotType.DISTANCES
 
-            bHitMouseOverOuank = mtPlotData(nPlotType).tOutlineRect.Contains(CInt(nX), CInt(nY))
-            If bHitMouseOverOuank Then
+            bHitMouseOverOutline = mtPlotData(nPlotType).tOutlineRect.Contains(CInt(nX), CInt(nY))
+            If bHitMouseOverOutline Then
                 For nAxisIndex = AxisTypeLocation.LEFT To AxisTypeLocation.RIGHT
 
                     bHitMouseOverAxis = mtPlotData(nPlotType).tPlotDataAxis(nAxisIndex).tOutlineRectAxis.Contains(CInt(nX), CInt(nY))

@@ -676,14 +676,14 @@ Module Systems
         Dim lFFD As Long
         Dim lBFD As Long
         sToFFD = tSystem.tLens.s_Back
-        sHalfWidth = tSystem.tLens.sLenn
+        sHalfWidth = tSystem.tLens.sLensLength
         lEFD = CLng(X_MID - lWidth / 2)
         lFFD = CLng(X_MID + lWidth / 2)
         lBFD = 0
         If sHalfWidth <> 0 Then
-            ' The image-side arrow start is scaled from the lens's s_Back against sLenn over the
-            ' drawn lens width. E.g. width 100, s_Back 20 and sLenn 50 give 40 pixels. A zero
-            ' sLenn gives 0.
+            ' The image-side arrow start is scaled from the lens's s_Back against sLensLength over the
+            ' drawn lens width. E.g. width 100, s_Back 20 and sLensLength 50 give 40 pixels. A zero
+            ' sLensLength gives 0.
             lBFD = CLng(CSng(lWidth * sToFFD / sHalfWidth))
         End If
 

@@ -828,25 +828,24 @@ Module ValteLixConsts
                 End If
             End If
         Else
-            ' Despite its name, this flag is set for M72, M90 and M95, and those adapters get one
-            ' tube.
-            Dim bM72orM58 As Boolean
+            ' M72, M90 and M95 adapters get one tube.
+            Dim bM72M90orM95 As Boolean
             If (nCameraAdapter = CyneTiaCameraAdapt.enCA_M72 Or nCameraAdapter = CyneTiaCameraAdapt.enCA_M90 Or nCameraAdapter = CyneTiaCameraAdapt.enCA_M95) Then
-                bM72orM58 = True
+                bM72M90orM95 = True
             Else
-                bM72orM58 = False
+                bM72M90orM95 = False
             End If
 
             ' enFT_NotNeeded and any value not listed leave the count at 0.
             Select Case nFocusType
                 Case CyneTiaFocusType.enFT_ModularFocus
-                    If bM72orM58 = False Then
+                    If bM72M90orM95 = False Then
                         nExtTubeOptionsNos = 3
                     Else
                         nExtTubeOptionsNos = 1
                     End If
                 Case CyneTiaFocusType.enFT_SmartFocus
-                    If bM72orM58 = False Then
+                    If bM72M90orM95 = False Then
                         nExtTubeOptionsNos = 4
                     Else
                         nExtTubeOptionsNos = 1

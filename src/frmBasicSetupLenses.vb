@@ -107,7 +107,7 @@ Public Class frmBasicSetupLenses
         Dim nWidthVisibleCols As Integer
         Dim nRowHeight As Integer
         Dim nRowsHeight As Integer
-        Dim nColHeadersHeight As Integer
+        Dim nRowHeadersWidth As Integer
         Dim nExcessWidth As Integer
 
         Dim nRowNo As Integer
@@ -133,10 +133,9 @@ Public Class frmBasicSetupLenses
             '   is the width of the horizontal outer border of the form (usually 2 pixels)
             '    plus the width of the vertical column headers (RowHeadersWdith)
             nExcessWidth = Me.Width - .Width
-            ' This holds the row header width, despite the name.
-            nColHeadersHeight = .RowHeadersWidth
+            nRowHeadersWidth = .RowHeadersWidth
 
-            nColWidth = nColHeadersHeight
+            nColWidth = nRowHeadersWidth
 
             ' GetLastRow (DataGridViewElementStates.Displayed) gives the index of the last
             '  displayed row, which is 1 less than the number of rows displayed

@@ -20,6 +20,7 @@ Partial Class frmMain
 	Private components As System.ComponentModel.IContainer
 	Public ToolTip1 As System.Windows.Forms.ToolTip
 	Public WithEvents imlToolbar As System.Windows.Forms.ImageList
+	Public WithEvents pctLINOS_CBDMsg As System.Windows.Forms.PictureBox
 	Public WithEvents picSchematicSimple As System.Windows.Forms.PictureBox
 	Public WithEvents picPartsDrgPrint As System.Windows.Forms.PictureBox
 	Public WithEvents picSchematicOrig As System.Windows.Forms.PictureBox

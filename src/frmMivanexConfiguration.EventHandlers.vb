@@ -468,7 +468,7 @@ Partial Public Class frmMivanexConfiguration
 
   End Sub
 
-  Private Sub lstLvl3ZT_TypesBr1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstLvl3ZM_TypesBr1.SelectedIndexChanged
+  Private Sub lstLvl3ZM_TypesBr1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstLvl3ZM_TypesBr1.SelectedIndexChanged
     'Prevent undefined events from being fired in this control
     If SMMivanexGet() = 1 Then Exit Sub
     SMMivanexSet(1)
@@ -490,7 +490,7 @@ Partial Public Class frmMivanexConfiguration
 
   End Sub
 
-  Private Sub llbLvl3ZM_AccessBr1_Click(sender As Object, e As EventArgs) Handles lblLvl3ZM_AccessBr1.Click
+  Private Sub lblLvl3ZM_AccessBr1_Click(sender As Object, e As EventArgs) Handles lblLvl3ZM_AccessBr1.Click
     'Prevent undefined events from being fired in this control
     If SMMivanexGet() = 1 Then Exit Sub
     SMMivanexSet(1)
@@ -501,7 +501,7 @@ Partial Public Class frmMivanexConfiguration
 
   End Sub
 
-  Private Sub llbLvl3ZM_AccessBr2_Click(sender As Object, e As EventArgs) Handles lblLvl3ZM_AccessBr2.Click
+  Private Sub lblLvl3ZM_AccessBr2_Click(sender As Object, e As EventArgs) Handles lblLvl3ZM_AccessBr2.Click
     'Prevent undefined events from being fired in this control
     If SMMivanexGet() = 1 Then Exit Sub
     SMMivanexSet(1)
@@ -536,7 +536,7 @@ Partial Public Class frmMivanexConfiguration
 
   End Sub
 
-  Private Sub chkLvl4LF_Autofocus_CheckedChanged(sender As Object, e As EventArgs) Handles chkLvl4LF_TunableLensFocusModule.CheckedChanged
+  Private Sub chkLvl4LF_TunableLensFocusModule_CheckedChanged(sender As Object, e As EventArgs) Handles chkLvl4LF_TunableLensFocusModule.CheckedChanged
     'Prevent undefined events from being fired in this control
     If SMMivanexGet() = 1 Then Exit Sub
     SMMivanexSet(1)
@@ -739,7 +739,7 @@ Partial Public Class frmMivanexConfiguration
     UpdateResults(True)
   End Sub
 
-  Private Sub lstSysLightCoax_Type_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstSysLight_FormatCoax.SelectedIndexChanged
+  Private Sub lstSysLight_FormatCoax_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstSysLight_FormatCoax.SelectedIndexChanged
     'Prevent undefined events from being fired in this control
     If SMMivanexGet() = 1 Then Exit Sub
     SMMivanexSet(1)
@@ -761,7 +761,7 @@ Partial Public Class frmMivanexConfiguration
 
   End Sub
 
-  Private Sub lstSysLightRing_Type_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstSysLight_FormatRing.SelectedIndexChanged
+  Private Sub lstSysLight_FormatRing_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstSysLight_FormatRing.SelectedIndexChanged
     'Prevent undefined events from being fired in this control
     If SMMivanexGet() = 1 Then Exit Sub
     SMMivanexSet(1)

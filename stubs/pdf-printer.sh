@@ -1,5 +1,5 @@
 #!/bin/sh
-# Stand-in for a printer (J9 Print, the Mivanex configurator's Print): Debian's CUPS with the
+# Stand-in for a printer (Print, and the Mivanex configurator's Print): Debian's CUPS with the
 # cups-pdf backend, set up as the printer "PDF" and made the default. Every page printed to it is
 # written as a PDF file into ~/PDF of the user who printed (cups-pdf's "Out ${HOME}/PDF").
 # Run as root; it installs the packages when missing and starts the scheduler when no service

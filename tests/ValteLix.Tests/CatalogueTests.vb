@@ -97,7 +97,7 @@ Friend Module CatalogueUi
 End Module
 
 ''' <summary>
-''' J2: the Results tab options (EFL range, mag-range scaling, extra solutions, column groups, lens
+''' The Results tab options (EFL range, mag-range scaling, extra solutions, column groups, lens
 ''' type flags, DOF F/No, circle of confusion).
 ''' </summary>
 Public Class ResultsOptionsTests
@@ -222,7 +222,7 @@ Public Class ResultsOptionsTests
 End Class
 
 ''' <summary>
-''' J3: a camera from the camera list (CameraList.csv) through the combo and through frmCamera.
+''' A camera from the camera list (CameraList.csv) through the combo and through frmCamera.
 ''' </summary>
 Public Class CameraChoiceTests
 
@@ -307,7 +307,7 @@ Public Class CameraChoiceTests
 End Class
 
 ''' <summary>
-''' J12: browsing the solutions: a row selects a system, which redraws the schematic, the component
+''' Browsing the solutions: a row selects a system, which redraws the schematic, the component
 ''' drawing, the data label and the cost grid; the Summary check and the Step/Parasolid combo.
 ''' </summary>
 Public Class BrowseSolutionsTests
@@ -374,7 +374,7 @@ Public Class BrowseSolutionsTests
 
     <Fact>
     Public Sub ComponentDrawingOfEveryListedSystemDrawsWithoutError()
-        ' Issue 9: the drawing takes each part's picture from My.Resources (placeholders); a
+        ' The drawing takes each part's picture from My.Resources (placeholders); a
         ' missing picture must not stop the drawing.
         For nRank As Integer = 1 To Ui.Run(Function() Systems.TotalSystemsGood())
             SelectRank(nRank)
@@ -428,7 +428,7 @@ Public Class BrowseSolutionsTests
 End Class
 
 ''' <summary>
-''' J14: the PDF preview of the selected system's data sheet (frmPDFPreview with a WebBrowser).
+''' The PDF preview of the selected system's data sheet (frmPDFPreview with a WebBrowser).
 ''' </summary>
 Public Class PdfPreviewTests
 
@@ -483,7 +483,7 @@ Public Class PdfPreviewTests
 End Class
 
 ''' <summary>
-''' J16: the lens catalogue (frmLenses) from the Lenses toolbar button.
+''' The lens catalogue (frmLenses) from the Lenses toolbar button.
 ''' </summary>
 Public Class LensCatalogueTests
 
@@ -611,7 +611,7 @@ Public Class LensCatalogueTests
 End Class
 
 ''' <summary>
-''' J17: the parts catalogue (frmParts) from the Parts toolbar button.
+''' The parts catalogue (frmParts) from the Parts toolbar button.
 ''' </summary>
 Public Class PartsCatalogueTests
 

@@ -2,7 +2,7 @@ Imports System.Runtime.InteropServices
 Imports System.Threading
 
 ''' <summary>
-''' J29 exit and issue 4. frmMain_FormClosing writes ValteLix.INI and then ends the process, so a
+''' Exit. frmMain_FormClosing writes ValteLix.INI and then ends the process, so a
 ''' copy of the program is started as a user starts it, and its main window is closed the way the
 ''' window's close box does it (the X11 WM_DELETE_WINDOW message, sent through libX11, which Mono's
 ''' Windows Forms already needs; no extra package).

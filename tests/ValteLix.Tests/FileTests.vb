@@ -1,8 +1,8 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J7/J8 (open and save a .SPEC project, the recent-files drop-down), J24 (project notes and
-''' designer), J25 (options) and J28 (demo mode), driven through frmMain's own controls and the
+''' Opening and saving a .SPEC project, the recent-files drop-down, project notes and designer,
+''' options and demo mode, driven through frmMain's own controls and the
 ''' file dialogs the program shows.
 ''' </summary>
 Public Class FileTests
@@ -151,7 +151,7 @@ Public Class FileTests
         Assert.Equal(250.0!, CongVal())
     End Sub
 
-    ''' <summary>Issue 12: the keys after the Mivanex block are requirements again.</summary>
+    ''' <summary>The keys after the Mivanex block are requirements again.</summary>
     <Fact>
     Public Sub MivanexConfigurationAndTheRequirementsAfterItAreRead()
         TheProgram.EnterText(frm.txtSpecCongVal, "165")

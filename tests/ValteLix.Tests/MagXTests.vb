@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J20 (mag.x setup and configurator), J13 (right-click on the selected row), the choices kept in
+''' The mag.x setup and configurator, the right-click on the selected row, the choices kept in
 ''' the INI and the .SPEC file, and the rules the configurator rests on, driven through frmMain's
 ''' mag.x drop-down, its results grid and the two dialogs. Prices are those of src/Data/prices.txt.
 ''' </summary>
@@ -68,7 +68,7 @@ Public Class MagXTests
         Return Open(Of frmMagXConfiguration)(Sub() frm.tlbdropbuSystemMagX.DropDownItems(1).PerformClick())
     End Function
 
-    ''' <summary>Selects the rank 1 row, then right-clicks it (J13).</summary>
+    ''' <summary>Selects the rank 1 row, then right-clicks it.</summary>
     Private Function ConfigureByRightClick() As frmMagXConfiguration
         Dim nRow As Integer = Systems.EXTR_ROWS
         Ui.Run(Sub() frm.grdResNET.CurrentCell = frm.grdResNET.Rows(nRow).Cells(1))

@@ -2,9 +2,9 @@ Imports System.Drawing
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J21 (Mivanex set-up dialog: lens grid and lists, FWD-vs-mag chart, vignetting plot), J22 (Mivanex
-''' configurator: choices, parts grid, undo/redo/new, drawing, Excel and quote) and J23
-''' (afocal limits), driven through the Mivanex drop-down of frmMain, its results grid and the
+''' The Mivanex set-up dialog (lens grid and lists, FWD-vs-mag chart, vignetting plot), the Mivanex
+''' configurator (choices, parts grid, undo/redo/new, drawing, Excel and quote) and the afocal
+''' limits, driven through the Mivanex drop-down of frmMain, its results grid and the
 ''' dialogs' own controls.
 ''' </summary>
 Public Class MivanexTests
@@ -57,7 +57,7 @@ Public Class MivanexTests
         Return Sub() frm.tlbdropbuSystemMivanex.DropDownItems(nItem).PerformClick()
     End Function
 
-    ''' <summary>J21 as a user does it: C-Mount, the standard lens classes, one lower lens and one camera tube, OK.</summary>
+    ''' <summary>The Mivanex set-up as a user does it: C-Mount, the standard lens classes, one lower lens and one camera tube, OK.</summary>
     Private Sub SetupMivanexSpecs(ByVal nLowerLens As Integer, ByVal nCamTube As Integer)
         Dim dlg As frmMivanexSetup = OpenDialog(Of frmMivanexSetup)(MivanexMenu(0))
         Ui.Run(Sub()
@@ -85,7 +85,7 @@ Public Class MivanexTests
         Return Trim(TheProgram.RowTexts(frm.grdResNET, Systems.EXTR_ROWS + nRank - 1)(Systems.SysResCols.enSR_LensName - 1))
     End Function
 
-    ''' <summary>Selects the results row of that rank, then right-clicks it (J13), which opens the configurator.</summary>
+    ''' <summary>Selects the results row of that rank, then right-clicks it, which opens the configurator.</summary>
     Private Function OpenConfiguratorByRightClick(ByVal nRank As Integer) As frmMivanexConfiguration
         Dim nRow As Integer = Systems.EXTR_ROWS + nRank - 1
         Ui.Run(Sub() frm.grdResNET.CurrentCell = frm.grdResNET(1, nRow))
@@ -146,7 +146,7 @@ Public Class MivanexTests
 
 #End Region
 
-#Region "J21 Mivanex set-up"
+#Region "Mivanex set-up"
 
     <Fact>
     Public Sub SetupOkSetsTheSpecsOfTheChosenCombinationAndRanksItFirst()
@@ -293,7 +293,7 @@ Public Class MivanexTests
 
 #End Region
 
-#Region "J22 Mivanex configurator"
+#Region "Mivanex configurator"
 
     ''' <summary>
     ''' The parts grid lists the default configuration with the shipped prices (pricesMivanex.txt)
@@ -324,8 +324,8 @@ Public Class MivanexTests
     End Sub
 
     ''' <summary>
-    ''' Undo steps back over one change at a time, Redo steps forward again, and New can be undone
-    ''' (issue 6): X95 stand, then coaxial lighting, then fluorescence analysis.
+    ''' Undo steps back over one change at a time, Redo steps forward again, and New can be undone:
+    ''' X95 stand, then coaxial lighting, then fluorescence analysis.
     ''' </summary>
     <Fact>
     Public Sub UndoRedoAndNewStepThroughEarlierConfigurations()
@@ -363,7 +363,7 @@ Public Class MivanexTests
         CloseDialog(Sub() dlg.tlbbuClose.PerformClick())
     End Sub
 
-    ''' <summary>Undo and Redo of a zoom type change offer the restored type's zoom modules, its module selected (issue 22).</summary>
+    ''' <summary>Undo and Redo of a zoom type change offer the restored type's zoom modules, its module selected.</summary>
     <Fact>
     Public Sub UndoAndRedoOfAZoomTypeChangeOfferThatTypesZoomModules()
         Dim dlg As frmMivanexConfiguration = OpenConfiguratorOnMivanex()
@@ -379,7 +379,7 @@ Public Class MivanexTests
         CloseDialog(Sub() dlg.tlbbuClose.PerformClick())
     End Sub
 
-    ''' <summary>"New" after a 7:1 zoom gives the fixed magnification with its aperture set (issue 16).</summary>
+    ''' <summary>"New" after a 7:1 zoom gives the fixed magnification with its aperture set.</summary>
     <Fact>
     Public Sub NewAfterAZoomGivesTheApertureSet()
         Dim dlg As frmMivanexConfiguration = OpenConfiguratorOnMivanex()
@@ -394,7 +394,7 @@ Public Class MivanexTests
 
     ''' <summary>
     ''' The first branch's camera tube list changes the configuration, its parts and its drawing
-    ''' (issue 12). NB the list is shown disabled ("branch one [fixed]", UpdateCtrlVis), so only the
+    ''' NB the list is shown disabled ("branch one [fixed]", UpdateCtrlVis), so only the
     ''' program sets it; this drives its handler as a selection would.
     ''' </summary>
     <Fact>
@@ -443,7 +443,7 @@ Public Class MivanexTests
 
     ''' <summary>
     ''' A second branch's camera tube shows in that branch's overview, and the 7:1 zoom stepper's
-    ''' controller shows on the Control System tab (issue 16).
+    ''' controller shows on the Control System tab.
     ''' </summary>
     <Fact>
     Public Sub TubeAndZoomStepperChoicesUpdateTheOverviewAndControlTab()
@@ -577,7 +577,7 @@ Public Class MivanexTests
 
 #End Region
 
-#Region "J23 afocal limits"
+#Region "Afocal limits"
 
     ''' <summary>
     ''' A wider magnification tolerance lets more Mivanex systems in, and the maximum number of

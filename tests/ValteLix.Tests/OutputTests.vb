@@ -5,8 +5,8 @@ Imports System.Net
 Imports System.Net.Sockets
 
 ''' <summary>
-''' J9 (print), J10 (quote e-mail), J11 (custom-lens enquiry), J15 (3D model downloads), J26 (about,
-''' company web page) and J27 (check for update), driven through frmMain's own controls. Links the
+''' Print, the quote e-mail, the custom-lens enquiry, 3D model downloads, About, the company web
+''' page and the check for update, driven through frmMain's own controls. Links the
 ''' program hands to the desktop are read from the log of the xdg-open stand-in (stubs/); the web
 ''' servers are a local server on 127.0.0.1 reached as the default proxy, which the program's
 ''' WebClient uses.
@@ -176,7 +176,7 @@ Public Class OutputTests
     End Sub
 #End Region
 
-#Region "J9 Print"
+#Region "Print"
     <Fact>
     Public Sub PrintOfAStandardLensGivesOneDataSheetPage()
         Assert.True(SelectedFamily() < ValteLixConsts.CyneTiaLensType.enLT_MagX)
@@ -232,7 +232,7 @@ Public Class OutputTests
     End Sub
 #End Region
 
-#Region "J10 Quote, J11 enquiry"
+#Region "Quote, enquiry"
     <Fact>
     Public Sub QuoteMailsThePartsOfTheCostGridAndTheRequirements()
         TheProgram.Click(frm.tlbbuQuote)
@@ -286,7 +286,7 @@ Public Class OutputTests
     End Sub
 #End Region
 
-#Region "J15 3D models"
+#Region "3D models"
     ''' <summary>The model names behind the Download cells of the cost grid's part rows.</summary>
     Private Function GridModels() As List(Of String)
         Return Ui.Run(Function()
@@ -391,7 +391,7 @@ Public Class OutputTests
     End Sub
 #End Region
 
-#Region "J26 About, web page"
+#Region "About, web page"
     <Fact>
     Public Sub AboutShowsAddressContactsCopyrightYearAndVersion()
         PostDropDownClick(frm.tlbdropbuHelp, "About ValteLix")
@@ -441,7 +441,7 @@ Public Class OutputTests
     End Sub
 #End Region
 
-#Region "J27 Check for update"
+#Region "Check for update"
     Private Function CheckForUpdate(ByVal szReply As String, Optional ByVal nAnswer As DialogResult = DialogResult.OK) As String
         ServeWww("valtelix/version_info/valtelix_versioninfo.txt", szReply)
         PostDropDownClick(frm.tlbdropbuHelp, "Check for update")

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J1 (specification and ranked solutions), J4 (undo), J5 (recall), J6 (new), and the camera
+''' The specification and its ranked solutions, undo, recall, new, and the camera
 ''' body depth warning, driven through frmMain's own controls.
 ''' </summary>
 Public Class SpecificationTests

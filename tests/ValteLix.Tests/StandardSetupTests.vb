@@ -82,7 +82,7 @@ Friend Module StandardSetupDriver
 End Module
 
 ''' <summary>
-''' J18 "Setup specific lens" (Standard▼ item 1 → frmStandardSetup): lens, magnification, FWD/mag
+''' "Setup specific lens" (Standard▼ item 1 → frmStandardSetup): lens, magnification, FWD/mag
 ''' plot and its hit tests, lens filter, INI persistence, and OK writing the main specification.
 ''' </summary>
 Public Class StandardSetupTests
@@ -377,7 +377,7 @@ Public Class StandardSetupTests
 End Class
 
 ''' <summary>
-''' J19 "Setup from basics" (Standard▼ item 0 → frmBasicSetup, shown only with INI [JallelixOnly]
+''' "Setup from basics" (Standard▼ item 0 → frmBasicSetup, shown only with INI [JallelixOnly]
 ''' SystemSetupBasic=Show): key-parameter combination and values, undo/redo, the interactive plot
 ''' (axes, scale buttons, sensor and lens markers, suitable lenses) and OK writing the main
 ''' specification.

@@ -763,7 +763,6 @@ Public Module INICode
     Public Function ReadFromINIString(ByRef szSectionName As String, _
                                         ByRef szKeyName As String, _
                                        Optional ByRef szDefOpt As String = "") As String
-        Dim MyAppSGR As New CSApplication
         Dim sLen As Integer
         Dim sT As Short
         Dim szDefault As New Compatibility.VB6.FixedLengthString(DEF_STRING_SIZE)
@@ -802,7 +801,6 @@ Public Module INICode
     ''' </summary>
     Public Function ReadFromINIInt(ByRef szSectionName As String, _
                                    ByRef szKeyName As String) As Integer
-        Dim MyAppSGR As New CSApplication
         Dim nDef As Integer
         Dim nRead As Integer
         Dim szFile As String
@@ -819,7 +817,6 @@ Public Module INICode
     End Function
 
     Public Sub WriteToINIString(ByRef szSectionName As String, ByRef szKeyName As String, ByRef szToWrite As String)
-        Dim MyAppSGR As New CSApplication
         Dim sReturn As Short
         Dim szFile As String
 

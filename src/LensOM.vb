@@ -338,7 +338,7 @@ Friend Module LensOM
                 'set up the tLensSpecial for that line item
                 bInlens = True
 
-                szCode = CStr(szVal)
+                szCode = szVal
                 If IsLensWithPartCode(szCode) Then
 
                     nLensID = LensGetSeqNos(szCode)

@@ -952,7 +952,7 @@ Module PrintData
             ' A clipped drawing starts 5 in from the margin so it fits. Otherwise it starts at
             ' the usual 25 text indent.
             If rectVignet.Width > sLensWidth Then
-                rectVignet.Width = CSng(sLensWidth)
+                rectVignet.Width = sLensWidth
                 rectVignet.X += 5.0
             Else
                 rectVignet.X += H1_TXT_LEFT

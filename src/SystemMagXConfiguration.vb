@@ -742,26 +742,26 @@ Partial Module SystemMagXConfiguration
     Public Sub FileSaveDataMagX(ByVal nFreeFile As Integer)
 
         'config
-        WriteLine(CInt(nFreeFile), "magxBaseUnit", Gr1BaseUnit)
+        WriteLine(nFreeFile, "magxBaseUnit", Gr1BaseUnit)
 
-        WriteLine(CInt(nFreeFile), "magxLightChainItem", Gr2ItemsUsed(OrderGr2LightChain.ORDER_LS_0_SOURCE), Gr2ItemsUsed(OrderGr2LightChain.ORDER_LS_1_FIBERGUIDE),
+        WriteLine(nFreeFile, "magxLightChainItem", Gr2ItemsUsed(OrderGr2LightChain.ORDER_LS_0_SOURCE), Gr2ItemsUsed(OrderGr2LightChain.ORDER_LS_1_FIBERGUIDE),
                   Gr2ItemsUsed(OrderGr2LightChain.ORDER_LS_2_FIBER_ADAPTER_CHOICE), Gr2ItemsUsed(OrderGr2LightChain.ORDER_LS_3_ILLUM_TUBE))
 
-        WriteLine(CInt(nFreeFile), "magxLightChainFiberAdapter", Gr2FiberAdapter)
-        WriteLine(CInt(nFreeFile), "magxLightSourceOption", CInt(Gr2LightSourceOption))
+        WriteLine(nFreeFile, "magxLightChainFiberAdapter", Gr2FiberAdapter)
+        WriteLine(nFreeFile, "magxLightSourceOption", CInt(Gr2LightSourceOption))
 
         ' The filter pair is saved as its enum number 0 to 2 and read back by the magxFilterPairv5
         ' case.
-        WriteLine(CInt(nFreeFile), "magxFilterPairv5", Gr3FilterPair)
+        WriteLine(nFreeFile, "magxFilterPairv5", Gr3FilterPair)
 
-        WriteLine(CInt(nFreeFile), "magxMiscv5", Gr4ItemsUsed(OrderGr4Misc.ORDER_MISC_0_PIEZO), Gr4ItemsUsed(OrderGr4Misc.ORDER_MISC_1_DARKFIELD),
+        WriteLine(nFreeFile, "magxMiscv5", Gr4ItemsUsed(OrderGr4Misc.ORDER_MISC_0_PIEZO), Gr4ItemsUsed(OrderGr4Misc.ORDER_MISC_1_DARKFIELD),
                   Gr4ItemsUsed(OrderGr4Misc.ORDER_MISC_2_DIC), Gr4ItemsUsed(OrderGr4Misc.ORDER_MISC_3_X95_CARRIER), Gr4ItemsUsed(OrderGr4Misc.ORDER_MISC_4_X95_MOUNT_DA))
 
         'only CA used in solution
-        WriteLine(CInt(nFreeFile), "magxCAItem", Gr5CATypePartCode())
+        WriteLine(nFreeFile, "magxCAItem", Gr5CATypePartCode())
 
         'end of item
-        WriteLine(CInt(nFreeFile), "MagXConfigDataEnd", "-1")
+        WriteLine(nFreeFile, "MagXConfigDataEnd", "-1")
 
     End Sub
 

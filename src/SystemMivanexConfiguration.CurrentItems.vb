@@ -5,8 +5,8 @@ Partial Module SystemMivanexConfiguration
         '' make configs 
         '' -- to set motor content of part
         '' -- if part change then log a change happened
-        Dim nBranch As Integer = 0 ' no system level branch 
-        Dim nLevel As Integer = 3 '   mivanex level 3 = lower module
+        Dim nBranch As Integer = MIVANEX_BRANCH_1 ' no system level branch 
+        Dim nLevel As Integer = MIVANEX_LEVEL.LVL4_LOWER_MODULE
         Dim szPart As String = GetPartCodeForListItem(nBranch, nLevel, nItem)
         Dim szPartOLD As String = LvlPartNosZ(nBranch, nLevel)
         ' Reselecting the part already in place returns before the backup and the resync, so no

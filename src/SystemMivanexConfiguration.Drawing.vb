@@ -768,7 +768,7 @@ Partial Module SystemMivanexConfiguration
 
             nBottY = rect.Bottom
             nMidX = rect.Left + rect.Width / 2
-            nPosx = CInt(nMidX)
+            nPosx = nMidX
             nPosY = nBottY + 3
             MX_DrawText(szText1, objGraphicsPartsDrg, objFont, objBrush, nPosx, nPosY, StringAlignment.Center)
             ' The second line is placed 12 pixels below the first.

@@ -312,7 +312,7 @@ Partial Module SystemStandardBasic
             objGraphics.SetClip(mtPlotData(i).tOutlineRect, System.Drawing.Drawing2D.CombineMode.Replace)
             ' Axis values 0 to 2 are used as point indices, so LEFT, MID and RIGHT must be 0, 1
             ' and 2. A fourth axis would need a larger points array.
-            For nAxisType = 0 To 2
+            For nAxisType = AxisTypeLocation.LEFT To AxisTypeLocation.RIGHT
                 nAxisScaleType = mtPlotData(i).tPlotDataAxis(nAxisType).axisScaleType
                 sngScaleSetting = PlotKeyParamVal(i, nAxisType)
                 points(nAxisType) = PlotCurvePrepPoint(i, nAxisType, sngScaleSetting, nAxisScaleType)

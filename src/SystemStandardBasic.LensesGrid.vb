@@ -409,7 +409,6 @@ Partial Module SystemStandardBasic
         Dim tDimRect As Rectangle
         Dim tPDAX As PlotDataAxis, sPlotLog10YInc As Single
 
-        Dim tSFTemp As New StringFormat : tSFTemp.LineAlignment = StringAlignment.Near
         ' "1000x" serves as the reference text size for marker captions.
         TEMPsizeObj = objGraphics.MeasureString("1000x", objFontSmall)
 

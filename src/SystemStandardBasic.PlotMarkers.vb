@@ -288,8 +288,6 @@ Partial Module SystemStandardBasic
 
         Dim sfLens As SizeF
         ' Initialise format of string drawing commands
-        Dim sfmt As New StringFormat
-        sfmt.LineAlignment = StringAlignment.Near
         ' The width of "1000x" in the small font sizes the boxes in steps 03 to 05.
         sfLens = objGraphics.MeasureString("1000x", objFontSmall)
 
@@ -392,8 +390,6 @@ Partial Module SystemStandardBasic
         Dim sfLens As SizeF
 
         ' Initialise format of string drawing commands
-        Dim sfmt As New StringFormat
-        sfmt.LineAlignment = StringAlignment.Near
         sfLens = objGraphics.MeasureString("1000x", objFontSmall)
 
         lSensorMin = 0 ' mAryLoVals.lSensorMin

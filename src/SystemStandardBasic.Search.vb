@@ -499,8 +499,8 @@ ENTRY_APPLIED:
 			For lPtrCamera = 1 To lCameras
 				tCamera = CameraData.GetCamera(CInt(lPtrCamera))
 				If tCamera.IsLineScan = bLineScan Then
-					' A CA type of -1 accepts cameras with any adaptor.
-					If BLS_SensorOptions_CAType = -1 Or BLS_SensorOptions_CAType = tCamera.CameraAdaptor Then
+					' The CA type SENSOR_CHOICE_CA_TYPE_ALL accepts cameras with any adaptor.
+					If BLS_SensorOptions_CAType = SENSOR_CHOICE_CA_TYPE_ALL Or BLS_SensorOptions_CAType = tCamera.CameraAdaptor Then
 						lPtrSensor = lPtrSensor + 1
 						ReDim Preserve mtSensorsCameras(lPtrSensor)
 						nPtrSensor = CInt(lPtrSensor)
@@ -790,7 +790,7 @@ exit_SensorInBoxAddOrdered:
 
 
 		nBoxes = mtSensorBoxes(nPlot).nBoxes - 1
-		nBoxHit = -1
+		nBoxHit = HIT_CHK_NO_BOX
 
 		' Finds the first visible box whose outline spans nY; X is tested only inside the box
 		' checks.
@@ -803,7 +803,7 @@ exit_SensorInBoxAddOrdered:
 			End If
 		Next nBox
 
-		If nBoxHit = -1 Then
+		If nBoxHit = HIT_CHK_NO_BOX Then
 			Return BasicHitChkOptions.MISSED
 		Else
 			szDebug = ""

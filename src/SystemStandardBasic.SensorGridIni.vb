@@ -232,9 +232,9 @@ Partial Module SystemStandardBasic
                         Case CameraDataCols.enCDC_PartCode
                             nAlignment = DataGridViewContentAlignment.MiddleLeft
                         Case CameraDataCols.enCDC_CameraAdaptor
-                            ' The CA column is shown only for CA type -1, which is the INI
-                            ' default.
-                            If BLS_SensorOptions_CAType = -1 Then
+                            ' The CA column is shown only for CA type SENSOR_CHOICE_CA_TYPE_ALL,
+                            ' which is the INI default.
+                            If BLS_SensorOptions_CAType = SENSOR_CHOICE_CA_TYPE_ALL Then
                                 bVisible = True
                             Else
                                 bVisible = False
@@ -488,7 +488,7 @@ Partial Module SystemStandardBasic
         mbFlagShowCameraSensors = CType(INICode.ReadFromINIString(szDummy, "STDBASFlagShowCameraSensors", "0"), Boolean)
         mbFlagShowLenses = CType(INICode.ReadFromINIString(szDummy, "STDBASFlagShowLenses", "0"), Boolean)
         ' The default -1 makes the CA column visible in SensorsGridDisplay.
-        BLS_SensorOptions_CAType = CType(INICode.ReadFromINIString(szDummy, "STDBASSensorCAType", CStr(-1)), Integer)
+        BLS_SensorOptions_CAType = CType(INICode.ReadFromINIString(szDummy, "STDBASSensorCAType", CStr(SENSOR_CHOICE_CA_TYPE_ALL)), Integer)
 
 
     End Sub

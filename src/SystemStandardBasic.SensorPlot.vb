@@ -316,7 +316,6 @@ Partial Module SystemStandardBasic
         Dim ixxx As Integer
         Dim tItemCoords As SensorItemDrgCoords
         nLastBox = mtSensorBoxes(nPlot).nBoxes - 1
-        Dim objSensorPen As Pen = New Pen(Color.Red, 2)
 
         For ixxx = 0 To nLastBox
 
@@ -364,7 +363,6 @@ Partial Module SystemStandardBasic
             End With
             '----------------------------------------------------------------------------------
         Next ixxx
-        objSensorPen.Dispose()
 
 
     End Sub

@@ -2843,7 +2843,7 @@ Module Systems
         i = mtSystems(nCurr).nExtTubesTotal 'exttubetypes
         szCode = szCode & CStr(i)
         For j = 1 To i
-            szCode = szCode & mtSystems(nCurr).szExtTubes(CInt(j))
+            szCode = szCode & mtSystems(nCurr).szExtTubes(j)
         Next j
         mtSystems(nCurr).szSystemCode = szCode
 
@@ -2892,7 +2892,7 @@ Module Systems
             If i Mod 25 = 0 Then
                 SystemsShowStatus("extra solutions: " & CStr(i), Cursors.WaitCursor)
             End If
-            lSystem = colGoodAll.Item(CInt(i))
+            lSystem = colGoodAll.Item(i)
             With mtSystems(lSystem)
                 szKey = .tLens.szName
                 szTemp = " ##" & CStr(.nSys2FocusType)
@@ -2958,7 +2958,7 @@ Module Systems
         Dim szAdd As String
         cSystemsAll = colGoodAll.Count
         For i = 1 To cSystemsAll
-            lSystem = colGoodAll.Item(CInt(i))
+            lSystem = colGoodAll.Item(i)
             j = lSystem
             szKey = mtSystems(j).tLens.szName
             szAdd = " ##" & CStr(mtSystems(j).nSys2FocusType)

@@ -798,9 +798,7 @@ NoAfocalSystemsEscape:
 
         ' draw outer perimeter box for graphic
         graphicsAfocalLims.DrawRectangle(penAfocalLims, rectSubWin)
-        Dim imageOld As Image = picDrawing.Image
-        picDrawing.Image = bitmapPartsDrg
-        If imageOld IsNot Nothing AndAlso imageOld IsNot bitmapPartsDrg Then imageOld.Dispose()
+        SystemConfigDrgs.PictureImageReplace(picDrawing, bitmapPartsDrg)
         fontForText.Dispose()
         fontForTextSmall.Dispose()
         penAfocalLims.Dispose()

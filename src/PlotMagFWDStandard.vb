@@ -112,9 +112,7 @@ Public Sub PlotMagFWD(ByVal picDrawing As PictureBox, ByRef bitmapPartsDrg As Bi
    Plot01Draw(picDrawing, objGraphics, objFont, objFontSmall, objPen, objBrush, rectPict, rectSubWin _
          , mtDrawScales, sMagTarg, sFWDTarg, tAfocalLims)
    objGraphics.DrawRectangle(objPen, rectSubWin)
-   Dim imageOld As Image = picDrawing.Image
-   picDrawing.Image = bitmapPartsDrg
-   If imageOld IsNot Nothing AndAlso imageOld IsNot bitmapPartsDrg Then imageOld.Dispose()
+   SystemConfigDrgs.PictureImageReplace(picDrawing, bitmapPartsDrg)
    ' objBrush is the shared Brushes.Black and is not disposed with the rest.
    objFont.Dispose() : objFontSmall.Dispose() : objPen.Dispose() : objGraphics.Dispose()
 End Sub

@@ -85,6 +85,31 @@ Friend Module SystemConfigDrgs
 
     End Function
 
+    ''' <summary>Shows imageNew in the picture box and frees the picture it showed before.</summary>
+    Public Sub PictureImageReplace(ByVal picDrawing As PictureBox, ByVal imageNew As Image)
+        Dim imageOld As Image = picDrawing.Image
+        picDrawing.Image = imageNew
+        If imageOld IsNot Nothing AndAlso imageOld IsNot imageNew Then imageOld.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Empties a chart's popup menu and frees its old items, and the font each hosted title had.
+    ''' </summary>
+    Public Sub PopupMenuItemsClear(ByVal mnuPopup As ContextMenuStrip)
+        Dim oldItems(mnuPopup.Items.Count - 1) As ToolStripItem
+        mnuPopup.Items.CopyTo(oldItems, 0)
+        mnuPopup.Items.Clear()
+        For Each oldItem As ToolStripItem In oldItems
+            If TypeOf oldItem Is ToolStripControlHost Then
+                Dim oldFont As Font = DirectCast(oldItem, ToolStripControlHost).Control.Font
+                oldItem.Dispose()
+                oldFont.Dispose()
+            Else
+                oldItem.Dispose()
+            End If
+        Next
+    End Sub
+
     Public Function MX_DrawEleGraphicFindSize(ByVal szDrgKey As String, ByRef objCompPic As Image, _
     ByRef lWidth As Integer, ByRef lHeight As Integer) As Boolean
         'Gets graphic object. Returns False if not found.

@@ -245,9 +245,7 @@ Partial Module SystemMivanexVignet
                 nDisplayConfigTypeZoom = mnDisplayConfigTypeZoom
             End If
             Plot01Draw(objGraphicsFOV, objFont, objFontSmall, objPen, objBrush, False, rectPictOuter, rectPictInner, tLensTypesNums, 0, nDisplayConfigTypeZoom, bDisplayCoax, mtDrawScales)
-            Dim imageOld As Image = picDrawing.Image
-            picDrawing.Image = bitmapFOV
-            If imageOld IsNot Nothing AndAlso imageOld IsNot bitmapFOV Then imageOld.Dispose()
+            SystemConfigDrgs.PictureImageReplace(picDrawing, bitmapFOV)
         Finally
             objFont.Dispose()
             objFontSmall.Dispose()

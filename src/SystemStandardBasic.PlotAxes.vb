@@ -292,9 +292,7 @@ Partial Module SystemStandardBasic
         Plot00SetupGraphicsObjects(picDrawing, bitmapPartsDrg, objGraphics, objFont, objFontSmall, objPen, objBrush)
         Plot01Draw(picDrawing, objGraphics, objFont, objFontSmall, objPen, objBrush, tRectPlot, tRectSensor)
 
-        Dim imageOld As Image = picDrawing.Image
-        picDrawing.Image = bitmapPartsDrg
-        If imageOld IsNot Nothing AndAlso imageOld IsNot bitmapPartsDrg Then imageOld.Dispose()
+        SystemConfigDrgs.PictureImageReplace(picDrawing, bitmapPartsDrg)
         ' objBrush is the shared system black brush and is left undisposed.
         objFont.Dispose()
         objFontSmall.Dispose()

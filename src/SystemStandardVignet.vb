@@ -122,9 +122,7 @@ Module SystemStandardVignet
 
             Plot01Draw(objGraphicsFOV, objFont, objFontSmall, objPen, objBrush, False, rectBorderMid, rectBorderInner, tVignetFOVData, mtDrawScales)
 
-            Dim imageOld As Image = picDrawing.Image
-            picDrawing.Image = bitmapFOV
-            If imageOld IsNot Nothing AndAlso imageOld IsNot bitmapFOV Then imageOld.Dispose()
+            SystemConfigDrgs.PictureImageReplace(picDrawing, bitmapFOV)
 
             objFont.Dispose()
             objFont = Nothing

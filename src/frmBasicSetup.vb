@@ -1053,18 +1053,7 @@ Public Class frmBasicSetup
                 szFont = .Name
                 nFont = CInt(.Size)
             End With
-            Dim oldItems(.Items.Count - 1) As ToolStripItem
-            .Items.CopyTo(oldItems, 0)
-            .Items.Clear()
-            For Each oldItem As ToolStripItem In oldItems
-                If TypeOf oldItem Is ToolStripControlHost Then
-                    Dim oldFont As Drawing.Font = DirectCast(oldItem, ToolStripControlHost).Control.Font
-                    oldItem.Dispose()
-                    oldFont.Dispose()
-                Else
-                    oldItem.Dispose()
-                End If
-            Next
+            SystemConfigDrgs.PopupMenuItemsClear(Me.contextMenuStripSensors)
         End With
 
         szTitle = BLS_MultiSensorCaption(nHitChkStatus, bTitleActive)

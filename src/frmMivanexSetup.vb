@@ -1131,18 +1131,7 @@ Public Class frmMivanexSetup
         Dim szName As String
 
         'Clear out from previous use
-        Dim oldItems(Me.contextMenuStripPicFWDvMag.Items.Count - 1) As ToolStripItem
-        Me.contextMenuStripPicFWDvMag.Items.CopyTo(oldItems, 0)
-        Me.contextMenuStripPicFWDvMag.Items.Clear()
-        For Each oldItem As ToolStripItem In oldItems
-            If TypeOf oldItem Is ToolStripControlHost Then
-                Dim oldFont As Font = DirectCast(oldItem, ToolStripControlHost).Control.Font
-                oldItem.Dispose()
-                oldFont.Dispose()
-            Else
-                oldItem.Dispose()
-            End If
-        Next
+        SystemConfigDrgs.PopupMenuItemsClear(Me.contextMenuStripPicFWDvMag)
 
         'Set up generic popup characteristics
         'Add in checker results

@@ -857,18 +857,7 @@ Public Class frmStandardSetup
             ' A Single assigned to an Integer rounds to whole points, so 8.25 becomes 8.
             nFontSizeMain = .Font.Size
             ' Cleared each time, so only the lenses from this click appear.
-            Dim oldItems(.Items.Count - 1) As ToolStripItem
-            .Items.CopyTo(oldItems, 0)
-            .Items.Clear()
-            For Each oldItem As ToolStripItem In oldItems
-                If TypeOf oldItem Is ToolStripControlHost Then
-                    Dim oldFont As Font = DirectCast(oldItem, ToolStripControlHost).Control.Font
-                    oldItem.Dispose()
-                    oldFont.Dispose()
-                Else
-                    oldItem.Dispose()
-                End If
-            Next
+            SystemConfigDrgs.PopupMenuItemsClear(contextMenuStripPicFWDvMag)
         End With
 
         Dim tstripitem As ToolStripControlHost

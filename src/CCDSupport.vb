@@ -42,9 +42,10 @@ Friend Class CCommonDialog
             ' Errors from ShowDialog are not raised here; they are picked up through Err.Number
             ' below.
             On Error Resume Next
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Return False
             Select Case Err.Number
                 Case 0
+                    szFolder = .SelectedPath
                     Return True
 
                 Case 32755

@@ -269,9 +269,9 @@ Private Function PlotHitCheckOnLineSeg(ByVal tPoint1 As PointF, ByVal tPoint2 As
    '----------------------------------------
    Dim sX, sY, sW, sH As Single
    sX = tPoint1.X : If (tPoint2.X < sX) Then sX = tPoint2.X
-   sA = sA - HIT_PLOT_RAD  'x1dash
+   sX = sX - HIT_PLOT_RAD  'x1dash
    sY = tPoint1.Y : If tPoint2.Y < sY Then sY = tPoint2.Y
-   sB = sB - HIT_PLOT_RAD  'y1dash
+   sY = sY - HIT_PLOT_RAD  'y1dash
    sW = Math.Abs(sDX) + HIT_PLOT_DIA
    sH = Math.Abs(sDY) + HIT_PLOT_DIA
    Dim rectAreaCurve As New Rectangle(CInt(sX), CInt(sY), CInt(sW), CInt(sH))

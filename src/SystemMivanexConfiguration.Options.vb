@@ -472,13 +472,13 @@ Partial Module SystemMivanexConfiguration
         If ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM Then
             nCount += MirrorCubesInAccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_BELOW, nCount)
         End If
-        If nBranch = MIVANEX_BRANCH_1 Or (nBranch = MIVANEX_BRANCH_2 And ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT) Then
-            nCount += MirrorCubesInAccessoryList(nBranch, MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE, nCount)
+        If nBranch = MIVANEX_BRANCH_1 Or ConfigTypeLayout <> MIVANEX_CONFIG_TYPE_LAYOUT.OCT0_SINGLE Then
+            nCount += MirrorCubesInAccessoryList(BranchLvl3(nBranch), MIVANEX_ACCESS_LIST.LVL3ZM_SPL_ABOVE, nCount)
         End If
         If ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT Then
             nCount += MirrorCubesInAccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL2CT_SPL_BELOW, nCount)
         End If
-        If nBranch = MIVANEX_BRANCH_1 Or (nBranch = MIVANEX_BRANCH_2 And ConfigTypeLayout = MIVANEX_CONFIG_TYPE_LAYOUT.OCT1_DUAL_IN_LVL2CT) Then
+        If nBranch = MIVANEX_BRANCH_1 Or ConfigTypeLayout <> MIVANEX_CONFIG_TYPE_LAYOUT.OCT0_SINGLE Then
             nCount += MirrorCubesInAccessoryList(nBranch, MIVANEX_ACCESS_LIST.LVL2CT_SPL_ABOVE, nCount)
         End If
         If ConfigTypeLayout <> MIVANEX_CONFIG_TYPE_LAYOUT.OCT0_SINGLE Then

@@ -533,14 +533,14 @@ Friend Module SystemStandardSetup 'begin 6 Jan 06
     End Function
 
     ''' <summary>
-    '''  sets the camera adapter from the camera adapter sequence collection at list position nLstItem
+    '''  sets the camera adapter to the lens's allowed camera adapter at list position nLstItem
     ''' </summary>
     ''' <param name="nLstItem">camera adapter item index selected in list</param>
     ''' <remarks></remarks>
     Private Sub SLS_CASet(ByVal nLstItem As Integer)
         Dim nListItem As Integer
         nListItem = nLstItem + COL_LIST_OFFSET
-        mnLinoCameraAdapter = mcolCameraAdapterSeq.Item(nListItem)
+        mnLinoCameraAdapter = mcolCameraAdapterForLens.Item(nListItem)
     End Sub
 
     Private Function SLS_CAGet() As Short
@@ -851,6 +851,7 @@ Friend Module SystemStandardSetup 'begin 6 Jan 06
         bIsReversed = IsLensReversible(tLens) And SLS_RetroGet()
 
         If SLS_KeepMagInRangeGet() = False Then
+            If bInvertMag = True And sValMag <> 0.0# Then sValMag = 1 / sValMag
             GoTo SLSCheckMagWasInRange_InRangeNeg
         End If
 

@@ -8,7 +8,7 @@ Imports System.Diagnostics
 
 Module Updater
 
-    Private Const mszRemoteURI As String = "http://www.vendor.example/valtelix_update/"
+    Private Const mszRemoteURI As String = "https://www.vendor.example/valtelix_update/"
     Private Const mszUpdatesFile As String = "update.txt" ' file listing available updates
     Private Const mszUpdaterEXE = "ValteLixNeu.exe"
     Private Const COM_LINE_DIVIDER As String = "|||"

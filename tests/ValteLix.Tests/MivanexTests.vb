@@ -438,8 +438,28 @@ Public Class MivanexTests
                End Sub)
         Assert.Equal(SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_ANALYSIS.STANDARD, Ui.Run(Function() SystemMivanexConfiguration.ConfigTypeAnalysis))
         Assert.Equal(0, Ui.Run(Function() dlg.lstConfigTypeAnalysis.SelectedIndex))
+        ' A mirror cube on the second branch's path reverses its image: in bino the accessories
+        ' below the zoom module are shared, in stereo that branch has its own zoom and tube ones.
+        Assert.True(MirrorCubeReversesBranchTwo(dlg, dlg.lblLvl3ZM_AccessBr1))
+        Ui.Run(Sub() dlg.lstConfigTypeLayout.SelectedIndex = SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LAYOUT.OCT2_DUAL_IN_LVL3ZM)
+        Assert.True(MirrorCubeReversesBranchTwo(dlg, dlg.lblLvl3ZM_AccessBr2))
+        Assert.True(MirrorCubeReversesBranchTwo(dlg, dlg.lblLvl2CT_AccessBr2))
         CloseDialog(Sub() dlg.tlbbuClose.PerformClick())
     End Sub
+
+    ''' <summary>Adds a mirror cube through an accessory label's dialog; True when the second branch's image caption changes.</summary>
+    Private Function MirrorCubeReversesBranchTwo(ByVal dlg As frmMivanexConfiguration, ByVal lblAccess As Label) As Boolean
+        Dim szImage As String = Ui.Run(Function() dlg.lblSelSystemImageRevBr2.Text)
+        Dim tConfigPosted As Threading.ManualResetEvent = mtPosted
+        Dim dlgAcc As frmMivanexAccessories = OpenDialog(Of frmMivanexAccessories)(Sub() TheProgram.Raise(lblAccess, "OnClick"))
+        Ui.Run(Sub()
+                   dlgAcc.lstAccessOptions.SelectedIndex = 0
+                   dlgAcc.comItemAdd.PerformClick()
+               End Sub)
+        CloseDialog(Sub() dlgAcc.comOK.PerformClick())
+        mtPosted = tConfigPosted
+        Return szImage <> Ui.Run(Function() dlg.lblSelSystemImageRevBr2.Text)
+    End Function
 
     ''' <summary>
     ''' A second branch's camera tube shows in that branch's overview, and the 7:1 zoom stepper's

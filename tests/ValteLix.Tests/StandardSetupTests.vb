@@ -173,6 +173,18 @@ Public Class StandardSetupTests
         PickLens(dlg, "Rodagon 80")
         TheProgram.EnterText(dlg.txtMag, "-0.25")
         Assert.True(Ui.Run(Function() dlg.chkRetro.Enabled))
+        ' With the range check off the magnification is inverted as well.
+        Ui.Run(Sub()
+                   dlg.chkMagInRange.Checked = False
+                   dlg.chkRetro.Checked = True
+               End Sub)
+        Dim szMagFree As String = Ui.Run(Function() dlg.txtMag.Text)
+        Ui.Run(Sub()
+                   dlg.chkRetro.Checked = False
+                   dlg.chkMagInRange.Checked = True
+               End Sub)
+        Assert.Equal("-4.0x", szMagFree)
+        Assert.Equal("-0.25x", Ui.Run(Function() dlg.txtMag.Text))
         Ui.Run(Sub() dlg.chkRetro.Checked = True)
         Dim szMag As String = Ui.Run(Function() dlg.txtMag.Text)
         Dim szLens As String = Ui.Run(Function() dlg.lblLensCurr.Text)
@@ -210,8 +222,15 @@ Public Class StandardSetupTests
         Ui.Run(Sub() dlg.chkUseCurrSensor.Checked = False)
         Ui.Run(Sub() dlg.cmbCameraType.SelectedIndex = 2)     ' KV-5000M, 7.1 x 8.4 mm
         Dim szSensor As String = Ui.Run(Function() dlg.txtSpecImgSizeCustHeight.Text & " x " & dlg.txtSpecImgSizeCustWidth.Text)
+        Ui.Run(Sub() dlg.chkUseCurrSensor.Checked = True)
+        ' The adapter list holds only the lens's adapters (no S-Mount here), so its last item is M90.
+        PickLens(dlg, "Inspec.x L 3.5/105 Float")
+        Ui.Run(Sub() dlg.lstCameraAdapters.SelectedIndex = dlg.lstCameraAdapters.Items.Count - 1)
+        Dim nAdapter As Short = Ui.Run(Function() SystemStandardSetup.ReqsGetLINOCameraAdapterSLS())
+        Ui.Run(Sub() dlg.lstCameraAdapters.SelectedIndex = 0)
         CancelWithTheCurrentSensor(dlg)
         Assert.Equal("7.1mm x 8.4mm", szSensor)
+        Assert.Equal(CShort(CyneTiaCameraAdapt.enCA_M90), nAdapter)
     End Sub
 
     <Fact>
@@ -238,6 +257,13 @@ Public Class StandardSetupTests
     Public Sub ClickOnADrawnLensCurvePicksThatLens()
         Dim dlg = OpenSetup()
         PickLens(dlg, "MeVis-C 1.6/12")
+        ' A click a pixel up and left of the curve's first drawn point is within the hit radius.
+        Dim tFirst As PointF = CurvePixels("Inspec.x L 4/105 3x Prism")(0)
+        Dim aHits As String() = Ui.Run(Function()
+                                          PlotMagFWDStandard.PlotHitCheckSystemsSEL(CInt(tFirst.X) - 1, CInt(tFirst.Y) - 1, 0, 0, 0)
+                                          Return CType(If(Field("PlotMagFWDStandard", "mtPlotStandardsHitLenses"), New Object() {}), Array).Cast(Of Object)().Select(Function(o) CStr(Member(o, "szName"))).ToArray()
+                                      End Function)
+        Assert.Contains("Inspec.x L 4/105 3x Prism", aHits)
         Dim pt As Point = PointOnCurve("Inspec.x L 4/105 3x Prism", Function(n) n = 1)
         Assert.NotEqual(Point.Empty, pt)
         MouseUp(dlg.picFWDvMag, pt)

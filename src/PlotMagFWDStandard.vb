@@ -613,8 +613,8 @@ Private Sub Plot03cLensesSel(ByVal objGraphics As Graphics, ByVal objFontSmall A
       If SystemStandardSetup.SLS_ShowCurvesOptionsGet() = SystemStandardSetup.ShowCurvesOptions.CURVES_NAMES Then
          szName = mtPlotStandards(nC).szName
       Else
-         ' Without names, each label is the curve's index in mtPlotStandards.
-         szName = Format(nC, "0")
+         ' Without names, each label is the curve's number in the lens list, counted from 1.
+         szName = Format(nC + 1, "0")
       End If
       objGraphics.DrawString(szName, objFontSmall, objBrush _
             , CSng(mtPlotStandards(nC).tPointsPixel(0).X), CSng(mtPlotStandards(nC).tPointsPixel(0).Y), objStringFormat)

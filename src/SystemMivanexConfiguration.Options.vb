@@ -433,6 +433,7 @@ Partial Module SystemMivanexConfiguration
 
         ' The tunable lens focus module is listed just before the lower module.
         If HasSysGotTunableLensFocusModule() = True Then tList.Add(New PrintData.MivanexPartPrint(OPTM_GR4_LFMOD_TUNABLE_LENS_FOCUS_MOD, "", "")) 'force even though it is not in print list directly will add to doc
+        If ConfigTypeAnalysis = MIVANEX_CONFIG_TYPE_ANALYSIS.FLUORESCENSE Then tList.Add(New PrintData.MivanexPartPrint(OPTM_GR4_LFMOD_FLUOR_HOLDER_LOWER))
         tList.Add(New PrintData.MivanexPartPrint(LvlPartNosZ(MIVANEX_BRANCH_1, MIVANEX_LEVEL.LVL4_LOWER_MODULE), szBrName, "Lower Function"))
         SysOptoMechPartsGetAccess(AccessoryList(MIVANEX_BRANCH_1, MIVANEX_ACCESS_LIST.LVL4LW), tList)
         ' Microscope objectives need the lens adapter, which is listed before the objective.

@@ -1616,11 +1616,11 @@ SLSCheckMagWasInRange_InRangeNeg:
                     Requirements.SetCameraDataFromList(nCamera)
                 End If
 
+                Requirements.ReqsSetSpecImgSizeLineSensor(ReqsGetSpecImgSizeLineSensorSLS())
                 Requirements.ReqsSetSpecImgSizeTypeVal(ReqsGetSpecImgSizeTypeSLS)
                 If ReqsGetCD_UseCameraDataSLS() = False Then
                     ' if not using camera data then use the user entered values = and check it was the custom entry option selected
                     If ReqsGetSpecImgSizeTypeSLS() = SpecImgSize.enSIS_a_Cust Then
-                        Requirements.ReqsSetSpecImgSizeLineSensor(ReqsGetSpecImgSizeLineSensorSLS())
                         Requirements.ReqsSetSpecImgSizeCustHeight(GetSpecImgSizeCustForDisplaySLS(SpecObjSizeDim.enSOS_height))
                         Requirements.ReqsSetSpecImgSizeCustWidth(GetSpecImgSizeCustForDisplaySLS(SpecObjSizeDim.enSOS_width))
                     End If

@@ -201,6 +201,9 @@ Partial Public Class frmMivanexConfiguration
         ' passed together, so they are updated as one. ASM_AnalyLightControl_AN takes the backup
         ' itself, only when the analysis changes, so one undo step reverses one change.
         Call SystemMivanexConfiguration.ASM_AnalyLightControl_AN(nItem, lstConfigTypeAnalysis, lstConfigTypeLighting, lstLvl4LF_Types, chkLvl4LF_RingLight, chkLvl5LL_RingLight)
+        ' The analysis may switch the coax light on, so the standard light parts follow the lighting.
+        Call SystemMivanexConfiguration.SysLightPartsStandardRefresh(SystemMivanexConfiguration.MIVANEX_SYS_LIGHT.COAXIAL)
+        Call SystemMivanexConfiguration.SysLightPartsStandardRefresh(SystemMivanexConfiguration.MIVANEX_SYS_LIGHT.RING)
 
         Call refreshAuxTabs()
         Call UpdateResults(False)

@@ -431,6 +431,12 @@ Public Class MivanexTests
         Dim tRows As List(Of String()) = PartsRows(dlg)
         Assert.Contains(tRows, Function(r) r(0) = "Branch 2")
         Assert.Contains(tRows, Function(r) r(0) = "Path splitter")
+        ' Fluorescence switches on the coax light, and its parts are listed.
+        Ui.Run(Sub()
+                   dlg.lstConfigTypeLighting.SelectedIndex = SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_LIGHTING.NONE
+                   dlg.lstConfigTypeAnalysis.SelectedIndex = SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_ANALYSIS.FLUORESCENSE
+               End Sub)
+        Assert.Contains(PartsRows(dlg), Function(r) r(0) = "Coax Light")
         ' Polarisation needs the coax light, so a ring light alone steps it down to standard.
         Ui.Run(Sub()
                    dlg.lstConfigTypeAnalysis.SelectedIndex = SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_ANALYSIS.POLARISATION
@@ -569,7 +575,10 @@ Public Class MivanexTests
     <Fact>
     Public Sub QuoteFromTheConfiguratorDraftsTheEmail()
         Dim dlg As frmMivanexConfiguration = OpenConfiguratorOnMivanex()
-        Ui.Run(Sub() dlg.lstConfigTypeLighting.SelectedIndex = 1)
+        Ui.Run(Sub()
+                   dlg.lstConfigTypeLighting.SelectedIndex = 1
+                   dlg.lstConfigTypeAnalysis.SelectedIndex = SystemMivanexConfiguration.MIVANEX_CONFIG_TYPE_ANALYSIS.FLUORESCENSE
+               End Sub)
         Dim szLog As String = IO.Path.Combine(IO.Path.GetTempPath(), "mivanextests-xdg.log")
         IO.File.Delete(szLog)
         Dim szPathPrev As String = Environment.GetEnvironmentVariable("PATH")
@@ -592,6 +601,8 @@ Public Class MivanexTests
         Assert.Contains("Mivanex FUSION: 1xLL 0.5xCT", szMail)
         Assert.Contains("35-08-70-000", szMail)
         Assert.Contains("COAX", szMail.ToUpper())
+        ' The lower fluorescence holder priced in the parts grid is quoted too.
+        Assert.Contains("35-07-03-000", szMail)
         CloseDialog(Sub() dlg.tlbbuClose.PerformClick())
     End Sub
 

@@ -234,6 +234,22 @@ Public Class StandardSetupTests
     End Sub
 
     <Fact>
+    Public Sub LineScanSensorChosenInTheDialogMakesTheSpecificationLineScan()
+        Dim nSensorMain As Integer = Ui.Run(Function() frm.cmbSpecImgSize.SelectedIndex)
+        Dim dlg = OpenSetup()
+        Ui.Run(Sub()
+                   dlg.chkUseCurrSensor.Checked = False
+                   dlg.cmbCameraType.SelectedIndex = 0
+                   dlg.cmbSpecImgSize.SelectedIndex = Enumerable.Range(0, dlg.cmbSpecImgSize.Items.Count).First(Function(i) ValteLixConsts.IsStandardSensorLinear(CShort(ValteLixConsts.SensorDisplayOrderToSensorItem(i))))
+               End Sub)
+        Press(dlg.comOK, mtDone)
+        Dim bLineScan As Boolean = Requirements.ReqsGetSpecImgIsLineScan()
+        CancelWithTheCurrentSensor(OpenSetup())
+        Ui.Run(Sub() frm.cmbSpecImgSize.SelectedIndex = nSensorMain)
+        Assert.True(bLineScan)
+    End Sub
+
+    <Fact>
     Public Sub TheFWDPlotDrawsTheShippedLensesInsideAVisiblePicture()
         ' As on a first start: no window size stored for the dialog yet.
         ' FormPosnGet must keep the dialog's own (autoscaled) size when none is stored.

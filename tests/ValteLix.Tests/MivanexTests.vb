@@ -53,6 +53,20 @@ Public Class MivanexTests
         Assert.True(Ui.mtErrors.Count = mnErrorsAtStart, String.Join(vbLf, Ui.mtErrors))
     End Sub
 
+    ''' <summary>Through an accessory label's dialog, adds the first option and presses OK; gives the dialog's count of chosen accessories before OK.</summary>
+    Private Function AddFirstAccessoryOption(ByVal lblAccess As Label) As Integer
+        Dim tConfigPosted As Threading.ManualResetEvent = mtPosted
+        Dim dlgAcc As frmMivanexAccessories = OpenDialog(Of frmMivanexAccessories)(Sub() TheProgram.Raise(lblAccess, "OnClick"))
+        Ui.Run(Sub()
+                   dlgAcc.lstAccessOptions.SelectedIndex = 0
+                   dlgAcc.comItemAdd.PerformClick()
+               End Sub)
+        Dim nChosen As Integer = Ui.Run(Function() dlgAcc.grdAccessCurr.RowCount)
+        CloseDialog(Sub() dlgAcc.comOK.PerformClick())
+        mtPosted = tConfigPosted
+        Return nChosen
+    End Function
+
     Private Function MivanexMenu(ByVal nItem As Integer) As Action
         Return Sub() frm.tlbdropbuSystemMivanex.DropDownItems(nItem).PerformClick()
     End Function
@@ -456,14 +470,7 @@ Public Class MivanexTests
     ''' <summary>Adds a mirror cube through an accessory label's dialog; True when the second branch's image caption changes.</summary>
     Private Function MirrorCubeReversesBranchTwo(ByVal dlg As frmMivanexConfiguration, ByVal lblAccess As Label) As Boolean
         Dim szImage As String = Ui.Run(Function() dlg.lblSelSystemImageRevBr2.Text)
-        Dim tConfigPosted As Threading.ManualResetEvent = mtPosted
-        Dim dlgAcc As frmMivanexAccessories = OpenDialog(Of frmMivanexAccessories)(Sub() TheProgram.Raise(lblAccess, "OnClick"))
-        Ui.Run(Sub()
-                   dlgAcc.lstAccessOptions.SelectedIndex = 0
-                   dlgAcc.comItemAdd.PerformClick()
-               End Sub)
-        CloseDialog(Sub() dlgAcc.comOK.PerformClick())
-        mtPosted = tConfigPosted
+        AddFirstAccessoryOption(lblAccess)
         Return szImage <> Ui.Run(Function() dlg.lblSelSystemImageRevBr2.Text)
     End Function
 
@@ -492,15 +499,7 @@ Public Class MivanexTests
     <Fact>
     Public Sub AccessoryAddedInTheAccessoriesDialogIsListed()
         Dim dlg As frmMivanexConfiguration = OpenConfiguratorOnMivanex()
-        Dim tConfigPosted As Threading.ManualResetEvent = mtPosted
-        Dim dlgAcc As frmMivanexAccessories = OpenDialog(Of frmMivanexAccessories)(Sub() TheProgram.Raise(dlg.lblLvl4LF_Access, "OnClick"))
-        Ui.Run(Sub()
-                   dlgAcc.lstAccessOptions.SelectedIndex = 0
-                   dlgAcc.comItemAdd.PerformClick()
-               End Sub)
-        Assert.Equal(1, Ui.Run(Function() dlgAcc.grdAccessCurr.RowCount))
-        CloseDialog(Sub() dlgAcc.comOK.PerformClick())
-        mtPosted = tConfigPosted
+        Assert.Equal(1, AddFirstAccessoryOption(dlg.lblLvl4LF_Access))
         Dim szPart As String = SystemMivanexConfiguration.AccessoryList(0, SystemMivanexConfiguration.MIVANEX_ACCESS_LIST.LVL4LW)(0).szPartCode
         Assert.Contains(PartsRows(dlg), Function(r) r(1) = "accessory" AndAlso r(4) = szPart)
         CloseDialog(Sub() dlg.tlbbuClose.PerformClick())
